@@ -1,0 +1,56 @@
+Partial Class FrmNewWhDoc
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lblRowDesc As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtSearchBarcode As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSaveAndNew As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents lblSearchBarCode As DevComponents.DotNetBar.LabelX
+    Friend WithEvents Panel_WhDocH As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents txtDocNo As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents cboFix_WhDocType2_ID As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents lblWarehouse_ID As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cboWarehouse_ID As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents ucfPerson_ID As MelriRia.ucFKSelector
+    Friend WithEvents lblPerson_ID As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblFDate As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucFDate As MelriRia.ucFarsiDate
+    Friend WithEvents Bar1 As DevComponents.DotNetBar.Bar
+    Friend WithEvents PanelToolBar As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents btnDelete As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents ProgressBarItem1 As DevComponents.DotNetBar.Controls.ProgressBarX
+    Friend WithEvents btnSettings As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSelectAll As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnPrint As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents Panel_Summorize As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents txtTaxPrice As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX6 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtDiscountPrice As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents lblDiscountPercent As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtPayablePrice As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtTotalPrice As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents lblTotalPrice As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtTaxPercent As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtDiscountPercent As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbllblDiscountPercentSymbol As DevComponents.DotNetBar.LabelX
+    Friend WithEvents btnNewInvoice As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnNewDocNo As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnEditInvoices As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents btnNewGood As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnEditGood As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnChangeFont As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnSaveSettings As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnResetSettings As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnShowFieldChooser As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents Uc_GoodSelector1 As ValroBex.uc_GoodSelector
+    Friend WithEvents cboFix_GoodType As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents lblInstantNumber As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cboDefaultFix_Reports_ID As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents btnNewPerson As DevComponents.DotNetBar.ButtonItem
+End Class
