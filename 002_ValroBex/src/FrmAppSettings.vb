@@ -119,22 +119,22 @@ Public Class FrmAppSettings
     ''' </summary>
     Private Function Validating_() As Boolean
         Try
-            If IsNumeric(txtDefaultDiscountPercent.Text) = False Then WelmeviaLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا") : txtDefaultDiscountPercent.Focus() : Return False
+            If IsNumeric(txtDefaultDiscountPercent.Text) = False Then AmirLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا") : txtDefaultDiscountPercent.Focus() : Return False
             ' The range is 0 to 100 inclusive. For example, "12.5" passes and "100.5" fails.
-            If CDec(txtDefaultDiscountPercent.Text) < 0 Then WelmeviaLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا") : txtDefaultDiscountPercent.Focus() : Return False
-            If CDec(txtDefaultDiscountPercent.Text) > 100 Then WelmeviaLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا") : txtDefaultDiscountPercent.Focus() : Return False
-            If IsNumeric(txtDefaultTaxPercent.Text) = False Then WelmeviaLibrary.Msg.Err("درصد مالیات صحیح نمی باشد", "خطا") : txtDefaultTaxPercent.Focus() : Return False
-            If CDec(txtDefaultTaxPercent.Text) < 0 Then WelmeviaLibrary.Msg.Err("درصد مالیات صحیح نمی باشد", "خطا") : txtDefaultTaxPercent.Focus() : Return False
-            If CDec(txtDefaultTaxPercent.Text) > 100 Then WelmeviaLibrary.Msg.Err("درصد مالیات صحیح نمی باشد", "خطا") : txtDefaultTaxPercent.Focus() : Return False
+            If CDec(txtDefaultDiscountPercent.Text) < 0 Then AmirLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا") : txtDefaultDiscountPercent.Focus() : Return False
+            If CDec(txtDefaultDiscountPercent.Text) > 100 Then AmirLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا") : txtDefaultDiscountPercent.Focus() : Return False
+            If IsNumeric(txtDefaultTaxPercent.Text) = False Then AmirLibrary.Msg.Err("درصد مالیات صحیح نمی باشد", "خطا") : txtDefaultTaxPercent.Focus() : Return False
+            If CDec(txtDefaultTaxPercent.Text) < 0 Then AmirLibrary.Msg.Err("درصد مالیات صحیح نمی باشد", "خطا") : txtDefaultTaxPercent.Focus() : Return False
+            If CDec(txtDefaultTaxPercent.Text) > 100 Then AmirLibrary.Msg.Err("درصد مالیات صحیح نمی باشد", "خطا") : txtDefaultTaxPercent.Focus() : Return False
             ' -1 is the value the designer gives the selector when nothing is chosen, and
             ' SHOW_INFO_ uses it when the stored ID is null. Any negative id blocks the save.
-            If ucfCodingSystems.ReturnId < 0 Then WelmeviaLibrary.Msg.Err("سیستم کدینگ پیش فرض کالاها را انتخاب نمائید", "خطا") : ucfCodingSystems.Focus() : Return False
-            If IsNumeric(txtChequePayAlarmDays.Text) = False Then WelmeviaLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequePayAlarmDays.Focus() : Return False
-            If IsNumeric(txtChequeRecAlarmDays.Text) = False Then WelmeviaLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequeRecAlarmDays.Focus() : Return False
+            If ucfCodingSystems.ReturnId < 0 Then AmirLibrary.Msg.Err("سیستم کدینگ پیش فرض کالاها را انتخاب نمائید", "خطا") : ucfCodingSystems.Focus() : Return False
+            If IsNumeric(txtChequePayAlarmDays.Text) = False Then AmirLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequePayAlarmDays.Focus() : Return False
+            If IsNumeric(txtChequeRecAlarmDays.Text) = False Then AmirLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequeRecAlarmDays.Focus() : Return False
             ' This runs after both IsNumeric checks, so the implicit conversion of the text to a
             ' number cannot fail here. MaxLength 2 still allows "-1", which this line rejects.
-            If txtChequePayAlarmDays.Text < 0 Then WelmeviaLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequePayAlarmDays.Focus() : Return False
-            If txtChequeRecAlarmDays.Text < 0 Then WelmeviaLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequeRecAlarmDays.Focus() : Return False
+            If txtChequePayAlarmDays.Text < 0 Then AmirLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequePayAlarmDays.Focus() : Return False
+            If txtChequeRecAlarmDays.Text < 0 Then AmirLibrary.Msg.Err("تعداد روزها صحیح نمی باشد", "خطا") : txtChequeRecAlarmDays.Focus() : Return False
         Catch ex As Exception
             PublicVariables.LastErrorDesc_ = Err.Description
             SR_Common.ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function Validating_() As Boolean", Err.Description)
@@ -181,28 +181,28 @@ Public Class FrmAppSettings
             ' With no settings row the controls keep their empty designer values. A save then
             ' stops at the discount check until the user fills the fields in.
             If dt_.Rows.Count > 0 Then
-                txtInvoiceHeader.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0).Item("InvoiceHeader"), "")
-                txtInvoiceFooter.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0).Item("InvoiceFooter"), "")
-                txtDefaultDiscountPercent.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0).Item("DefaultDiscountPercent"), "")
-                txtDefaultTaxPercent.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0).Item("DefaultTaxPercent"), "")
-                chkCanSaleMoreThanStock.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("CanSaleMoreThanStock"), False)
-                chkCanSalePriceLessThanPurchasePrice.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("CanSalePriceLessThanPurchasePrice"), False)
-                chkPreferDocNoBySystem.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("PreferDocNoBySystem"), False)
+                txtInvoiceHeader.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0).Item("InvoiceHeader"), "")
+                txtInvoiceFooter.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0).Item("InvoiceFooter"), "")
+                txtDefaultDiscountPercent.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0).Item("DefaultDiscountPercent"), "")
+                txtDefaultTaxPercent.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0).Item("DefaultTaxPercent"), "")
+                chkCanSaleMoreThanStock.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("CanSaleMoreThanStock"), False)
+                chkCanSalePriceLessThanPurchasePrice.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("CanSalePriceLessThanPurchasePrice"), False)
+                chkPreferDocNoBySystem.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("PreferDocNoBySystem"), False)
                 ' A null column gives -1, the same value the designer uses for no selection.
-                ucfCodingSystems.ID = CDbl(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0).Item("CodingSystems_ID"), -1D))
-                chkChequePayAlarm.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("ChequePayAlarm"), False)
-                chkChequeRecAlarm.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("ChequeRecAlarm"), False)
+                ucfCodingSystems.ID = CDbl(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0).Item("CodingSystems_ID"), -1D))
+                chkChequePayAlarm.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("ChequePayAlarm"), False)
+                chkChequeRecAlarm.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("ChequeRecAlarm"), False)
                 ' A null day count shows as 1 instead of an empty box, so it passes the numeric
                 ' check on save.
-                txtChequePayAlarmDays.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0).Item("ChequePayAlarmDays"), "1")
-                txtChequeRecAlarmDays.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0).Item("ChequeRecAlarmDays"), "1")
-                chkPreventNegateCoffer.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("PreventNegateCoffer"), False)
-                chkPreventNegateBankAccount.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("PreventNegateBankAccount"), False)
-                chkIsChangePurchasePriceWithInvoice.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsChangePurchasePriceWithInvoice"), False)
-                chkIsChangeSalePriceWithInvoice.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsChangeSalePriceWithInvoice"), False)
-                chkIsAutoCompleteActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsAutoCompleteActive"), False)
-                chkOrderPointAlarm.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("OrderPointAlarm"), False)
-                chkIsDibaTarazoUsed.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsDibaTarazoUsed"), False)
+                txtChequePayAlarmDays.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0).Item("ChequePayAlarmDays"), "1")
+                txtChequeRecAlarmDays.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0).Item("ChequeRecAlarmDays"), "1")
+                chkPreventNegateCoffer.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("PreventNegateCoffer"), False)
+                chkPreventNegateBankAccount.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("PreventNegateBankAccount"), False)
+                chkIsChangePurchasePriceWithInvoice.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsChangePurchasePriceWithInvoice"), False)
+                chkIsChangeSalePriceWithInvoice.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsChangeSalePriceWithInvoice"), False)
+                chkIsAutoCompleteActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsAutoCompleteActive"), False)
+                chkOrderPointAlarm.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("OrderPointAlarm"), False)
+                chkIsDibaTarazoUsed.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0).Item("IsDibaTarazoUsed"), False)
             End If
             dt_.Dispose()
             appSetting_ = Nothing

@@ -125,7 +125,7 @@ Public Class FrmChangePassword
         ' LostFocus handlers switch back to Farsi. Failures are ignored so a focus change never
         ' raises an error.
         Try
-            WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToEnglish()
+            AmirLibrary.Common.Common.Set_Application_CurrentLanguageToEnglish()
         Catch ex As Exception
 
         End Try
@@ -135,7 +135,7 @@ Public Class FrmChangePassword
                                            ByVal e As System.EventArgs) _
                                            Handles txtUserLoginName.LostFocus
         Try
-            WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
+            AmirLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
         Catch ex As Exception
 
         End Try
@@ -146,7 +146,7 @@ Public Class FrmChangePassword
                                               ByVal e As System.EventArgs) _
                                               Handles txtUserLoginPassword.GotFocus
         Try
-            WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToEnglish()
+            AmirLibrary.Common.Common.Set_Application_CurrentLanguageToEnglish()
         Catch ex As Exception
 
         End Try
@@ -156,7 +156,7 @@ Public Class FrmChangePassword
                                                ByVal e As System.EventArgs) _
                                                Handles txtUserLoginPassword.LostFocus
         Try
-            WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
+            AmirLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
         Catch ex As Exception
 
         End Try
@@ -167,7 +167,7 @@ Public Class FrmChangePassword
                                                     ByVal e As System.EventArgs) _
                                                     Handles txtUserLoginPasswordRepeat.GotFocus
         Try
-            WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToEnglish()
+            AmirLibrary.Common.Common.Set_Application_CurrentLanguageToEnglish()
         Catch ex As Exception
 
         End Try
@@ -177,7 +177,7 @@ Public Class FrmChangePassword
                                                      ByVal e As System.EventArgs) _
                                                      Handles txtUserLoginPasswordRepeat.LostFocus
         Try
-            WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
+            AmirLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
         Catch ex As Exception
 
         End Try
@@ -223,7 +223,7 @@ Public Class FrmChangePassword
         ' Uses Trim, so a password made only of spaces is rejected. A password with surrounding
         ' spaces passes and is saved untrimmed.
         If txtUserLoginPassword.Text.Trim = "" Then
-            WelmeviaLibrary.Msg.Err("کلمه عبور را وارد کنید", "خطا")
+            AmirLibrary.Msg.Err("کلمه عبور را وارد کنید", "خطا")
             txtUserLoginPassword.Focus()
             Return False
         End If
@@ -231,7 +231,7 @@ Public Class FrmChangePassword
         ' Compares the raw text, so leading or trailing spaces must match in both boxes. An empty
         ' repeat box fails here because the first box is already known to be non-empty.
         If txtUserLoginPassword.Text <> txtUserLoginPasswordRepeat.Text Then
-            WelmeviaLibrary.Msg.Err("تکرار کلمه عبور صحیح نمی باشد" & vbNewLine & _
+            AmirLibrary.Msg.Err("تکرار کلمه عبور صحیح نمی باشد" & vbNewLine & _
                                 "کلمه عبور را با دقت بیشتری وارد نمایید", "خطا")
             ' Clears both boxes on a mismatch so the user must type both again instead of fixing
             ' only one.
@@ -301,8 +301,8 @@ Public Class FrmChangePassword
             If dt.Rows.Count > 0 Then
                 ' Only the first returned row is used. If no row is found, both read-only boxes
                 ' stay empty and the password can still be saved against RowID_.
-                txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
-                txtUserLoginName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("UserLoginName"), "")
+                txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
+                txtUserLoginName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0)("UserLoginName"), "")
             End If
 
             dt.Dispose()

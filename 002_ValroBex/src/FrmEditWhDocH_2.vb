@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports SR_Common.Enums
 Imports SR_Common.LogSystem
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports ValroBex.ClsGeneral
 Imports SR_DatabaseLayer
 Imports SR_DatabaseLayer.ClsDB
@@ -176,13 +176,13 @@ Public Class FrmEditWhDocH_2
 
             ' Answering No still runs Finally. With Error_ False and iRecCount 0 it commits the
             ' empty transaction and shows nothing.
-            If WelmeviaLibrary.Msg.Delete(Msg, "تائید حذف") = MsgBoxResult.No Then Exit Sub
+            If AmirLibrary.Msg.Delete(Msg, "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
             For Each selectedItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 ' This local RowID_ hides the form's invoice RowID_. Inside the loop it is the
                 ' link row's id from the grid, not the invoice id.
-                Dim RowID_ As Long = WelmeviaValidation.Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1)
-                Dim TableName_ As String = WelmeviaValidation.Validating.GetStringValue(selectedItem.GetRow.Cells("TableName").Value, "")
+                Dim RowID_ As Long = AmirValidation.Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1)
+                Dim TableName_ As String = AmirValidation.Validating.GetStringValue(selectedItem.GetRow.Cells("TableName").Value, "")
 
                 ' TableName is compared case-insensitively. A row naming any other table is
                 ' skipped without counting as an error, but it still advances the progress bar.
@@ -219,7 +219,7 @@ Public Class FrmEditWhDocH_2
             If Error_ = False Then
                 transaction.Commit()
                 If iRecCount > 0 Then
-                    WelmeviaLibrary.Msg.Info("تعداد " & iRecCount.ToString & " رکورد حذف گردید ", "توجه")
+                    AmirLibrary.Msg.Info("تعداد " & iRecCount.ToString & " رکورد حذف گردید ", "توجه")
                     ' The grid and totals are reloaded only after a commit that removed at least
                     ' one row.
                     Fill_Grid()
@@ -244,7 +244,7 @@ Public Class FrmEditWhDocH_2
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim TableName_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("TableName").Value, "")
+        Dim TableName_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("TableName").Value, "")
 
         Select Case TableName_.ToUpper
             Case "WhDocHChequePayH".ToUpper
@@ -277,10 +277,10 @@ Public Class FrmEditWhDocH_2
             DT_ = WhDocH_.Select_By_RowID(RowID_)
 
             If DT_.Rows.Count > 0 Then
-                txtPayablePrice.Text = WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("PayablePrice"), 0).ToString("#,##0")
-                txtSettlePrice.Text = WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("SettlePrice"), 0).ToString("#,##0")
+                txtPayablePrice.Text = AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("PayablePrice"), 0).ToString("#,##0")
+                txtSettlePrice.Text = AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("SettlePrice"), 0).ToString("#,##0")
 
-                _WhDocType_ = Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("Fix_WhDocType2_ID"), 0))
+                _WhDocType_ = Convert.ToInt32(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("Fix_WhDocType2_ID"), 0))
             End If
             DT_.Dispose()
 
@@ -366,10 +366,10 @@ Public Class FrmEditWhDocH_2
     ''' </summary>
     Private Sub Calc_Remainder()
         Dim _Rem As Decimal
-        Dim _PayablePrice As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtPayablePrice.Text, 0)
-        Dim _SettlePrice As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSettlePrice.Text, 0)
-        Dim _SumCardReaderPrice As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumCardReaderPrice.Text, 0)
-        Dim _SumChequesPrice As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumChequesPrice.Text, 0)
+        Dim _PayablePrice As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtPayablePrice.Text, 0)
+        Dim _SettlePrice As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtSettlePrice.Text, 0)
+        Dim _SumCardReaderPrice As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtSumCardReaderPrice.Text, 0)
+        Dim _SumChequesPrice As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtSumChequesPrice.Text, 0)
         Dim _SumPrice As Decimal
         _SumPrice = _SettlePrice + _SumChequesPrice + _SumCardReaderPrice
         _Rem = _PayablePrice - _SumPrice
@@ -400,7 +400,7 @@ Public Class FrmEditWhDocH_2
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim ChequeRowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("ChequeRowID").Value, -1)
+        Dim ChequeRowID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("ChequeRowID").Value, -1)
         If Functions.IsAccess_EditOtherUsersRecords("ChequePayH", ChequeRowID_, True) = False Then Exit Sub
         If Functions.IsAccess_EditFixedRecords("ChequePayH", ChequeRowID_, True) = False Then Exit Sub
 
@@ -419,7 +419,7 @@ Public Class FrmEditWhDocH_2
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim ChequeRowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("ChequeRowID").Value, -1)
+        Dim ChequeRowID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("ChequeRowID").Value, -1)
         If Functions.IsAccess_EditOtherUsersRecords("ChequeRecH", ChequeRowID_, True) = False Then Exit Sub
         If Functions.IsAccess_EditFixedRecords("ChequeRecH", ChequeRowID_, True) = False Then Exit Sub
 

@@ -1,4 +1,4 @@
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports DevComponents.DotNetBar
 Imports SR_Common
 

@@ -1,5 +1,5 @@
 Imports SR_Common
-Imports WelmeviaLibrary
+Imports AmirLibrary
 
 ''' <summary>
 ''' Hosts the webcam preview. The caller reads Image after the form has closed.

@@ -12,8 +12,8 @@ Imports SR_Common.ErrorLog
 Imports System.Windows.Forms
 
 Imports SR_Common.PublicVariables
-Imports WelmeviaLibrary
-Imports WelmeviaLibrary.FarsiDate
+Imports AmirLibrary
+Imports AmirLibrary.FarsiDate
 
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
@@ -117,7 +117,7 @@ Partial Public Class FrmMain
             btnToday.Text = "  امروز : " & Fa_Day(Date.Now) & "  " & strFarsiDate & "  "
             btnSoftwareVersion.Text = "  نسخه نرم افزار : " & My.Application.Info.Version.ToString
 
-            WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
+            AmirLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
 
             ' These fixed values overwrite the current fiscal period every time this runs.
             CurrentFinancialYear_.RowID = 1

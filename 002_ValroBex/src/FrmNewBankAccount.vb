@@ -194,20 +194,20 @@ Public Class FrmNewBankAccount
 
         ' The trimmed, blank-collapsed text is written back into the boxes, so the saved value is
         ' the same one that was checked.
-        txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
-        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
+        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         '**********
 
         If txtRowCode.Text.Trim = "" Then
-            WelmeviaLibrary.Msg.Err("شماره حساب را وارد کنید", "خطا")
+            AmirLibrary.Msg.Err("شماره حساب را وارد کنید", "خطا")
             txtRowCode.Focus()
             Return False
         End If
 
         If txtRowName.Text.Trim = "" Then
-            WelmeviaLibrary.Msg.Err("نام حساب را وارد کنید", "خطا")
+            AmirLibrary.Msg.Err("نام حساب را وارد کنید", "خطا")
             txtRowName.Focus()
             Return False
         End If
@@ -215,13 +215,13 @@ Public Class FrmNewBankAccount
         '**********
 
         If Not clsObj_.IsUnique_RowCode(txtRowCode.Text.Trim, Me.RowID_) Then
-            WelmeviaLibrary.Msg.Err("شماره حساب تکراری می باشد", "خطا")
+            AmirLibrary.Msg.Err("شماره حساب تکراری می باشد", "خطا")
             txtRowCode.Focus()
             Return False
         End If
 
         If Not clsObj_.IsUnique_RowName(txtRowName.Text.Trim, Me.RowID_) Then
-            WelmeviaLibrary.Msg.Err("نام حساب تکراری می باشد", "خطا")
+            AmirLibrary.Msg.Err("نام حساب تکراری می باشد", "خطا")
             txtRowName.Focus()
             Return False
         End If
@@ -359,11 +359,11 @@ Public Class FrmNewBankAccount
 
             If myData.Rows.Count > 0 Then
 
-                txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(myData.Rows(0).Item("RowCode"), "")
-                txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(myData.Rows(0).Item("RowName"), "")
-                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(myData.Rows(0).Item("RowDesc"), "")
-                chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(myData.Rows(0).Item("IsActive"), False)
-                chkHasCardReader.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(myData.Rows(0).Item("HasCardReader"), False)
+                txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(myData.Rows(0).Item("RowCode"), "")
+                txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(myData.Rows(0).Item("RowName"), "")
+                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(myData.Rows(0).Item("RowDesc"), "")
+                chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(myData.Rows(0).Item("IsActive"), False)
+                chkHasCardReader.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(myData.Rows(0).Item("HasCardReader"), False)
 
             End If
 

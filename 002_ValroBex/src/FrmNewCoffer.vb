@@ -129,11 +129,11 @@ Public Class FrmNewCoffer
     Private Function Validating_() As Boolean
         Dim CofferTBL_ As New SR_DatabaseLayer.Salesroom.Coffer
 
-        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         If txtRowName.Text.Trim = "" Then
-            WelmeviaLibrary.Msg.Err("نام صندوق را وارد کنید", "خطا")
+            AmirLibrary.Msg.Err("نام صندوق را وارد کنید", "خطا")
             txtRowName.Focus()
             Return False
         End If
@@ -141,7 +141,7 @@ Public Class FrmNewCoffer
         ' RowID_ is passed with the name, so the check knows which row is being edited. In insert
         ' mode it is -1.
         If Not CofferTBL_.IsUnique_RowName(txtRowName.Text.Trim, RowID_) Then
-            WelmeviaLibrary.Msg.Err("نام صندوق تکراری می باشد", "خطا")
+            AmirLibrary.Msg.Err("نام صندوق تکراری می باشد", "خطا")
             txtRowName.Focus()
             Return False
         End If
@@ -229,9 +229,9 @@ Public Class FrmNewCoffer
             ' If no row matches RowID_, the fields keep their empty designer values and no error
             ' is shown.
             If Dt_.Rows.Count > 0 Then
-                txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0).Item("RowName"), "")
-                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0).Item("RowDesc"), "")
-                chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(Dt_.Rows(0).Item("IsActive"), False)
+                txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt_.Rows(0).Item("RowName"), "")
+                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt_.Rows(0).Item("RowDesc"), "")
+                chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(Dt_.Rows(0).Item("IsActive"), False)
             End If
 
             Dt_.Dispose() : CofferTBL_ = Nothing

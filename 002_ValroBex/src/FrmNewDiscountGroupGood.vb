@@ -1,5 +1,5 @@
 Imports SR_Common
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports SR_DatabaseLayer.Salesroom.Functions
 Imports SR_DatabaseLayer.Salesroom
 Imports System.Data.SqlClient
@@ -178,11 +178,11 @@ Public Class FrmNewDiscountGroupGood
         Dim Obj As New SR_DatabaseLayer.Salesroom.DiscountGroupGood
         ' The trimmed, space-collapsed text is written back to the box. The uniqueness check and
         ' the save then use the same text the user sees.
-        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
-        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
+        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
 
         If txtRowName.Text.Trim = "" Then
-            WelmeviaLibrary.Msg.Err("نام گروه را وارد کنید", "خطا")
+            AmirLibrary.Msg.Err("نام گروه را وارد کنید", "خطا")
             txtRowName.Focus()
             Return False
         End If
@@ -190,7 +190,7 @@ Public Class FrmNewDiscountGroupGood
         ' RowID_ is passed with the name. It is -1 when adding and the loaded record's ID when
         ' editing.
         If Not Obj.IsUnique_RowName(txtRowName.Text.Trim(), RowID_) Then
-            WelmeviaLibrary.Msg.Err("نام گروه تکراری می باشد", "خطا")
+            AmirLibrary.Msg.Err("نام گروه تکراری می باشد", "خطا")
             txtRowName.Focus()
             Return False
         End If
@@ -198,20 +198,20 @@ Public Class FrmNewDiscountGroupGood
         ' IsNumeric runs first so that the Decimal conversions below cannot throw on text like
         ' "abc" or an empty box.
         If Not IsNumeric(txtDiscountPercent.Text) Then
-            WelmeviaLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا")
+            AmirLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا")
             txtDiscountPercent.Focus()
             Return False
         End If
 
         ' The accepted range is 0 to 100 inclusive, so "0" and "100" both pass and "100.5" fails.
         If CType(txtDiscountPercent.Text, Decimal) < 0 Then
-            WelmeviaLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا")
+            AmirLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا")
             txtDiscountPercent.Focus()
             Return False
         End If
 
         If CType(txtDiscountPercent.Text, Decimal) > 100 Then
-            WelmeviaLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا")
+            AmirLibrary.Msg.Err("درصد تخفیف صحیح نمی باشد", "خطا")
             txtDiscountPercent.Focus()
             Return False
         End If
@@ -299,10 +299,10 @@ Public Class FrmNewDiscountGroupGood
             DT = Obj.Select_By_RowID(RowID_)
             ' If no row matches RowID_, the fields stay as they were.
             If DT.Rows.Count > 0 Then
-                Me.txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("RowName"), "")
-                Me.txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("RowDesc"), "")
-                chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(DT.Rows(0)("IsActive"), False)
-                Me.txtDiscountPercent.Text = WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("DiscountPercent"), "")
+                Me.txtRowName.Text = AmirValidation.Validating.GetStringValue(DT.Rows(0)("RowName"), "")
+                Me.txtRowDesc.Text = AmirValidation.Validating.GetStringValue(DT.Rows(0)("RowDesc"), "")
+                chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(DT.Rows(0)("IsActive"), False)
+                Me.txtDiscountPercent.Text = AmirValidation.Validating.GetStringValue(DT.Rows(0)("DiscountPercent"), "")
             End If
 
             DT.Dispose()

@@ -1,7 +1,7 @@
 Imports SR_Common
 Imports SR_Common.PublicVariables
 Imports SR_DatabaseLayer
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary.AmirValidation
 
 ''' <summary>
 ''' Form to add, edit or view one keypad group. The caller sets FormMode_, RowID_ and CalledForm_
@@ -157,13 +157,13 @@ Public Class FrmNewGoodNumPadCategory
     ''' </summary>
     Private Function Validating_() As Boolean
         Dim obj As New Salesroom.GoodNumPadCategory()
-        Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank( _
+        Me.txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank( _
             Me.txtRowName.Text.Trim)
-        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank( _
+        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank( _
             Me.txtRowDesc.Text.Trim)
 
         If Me.txtRowName.Text.Trim = "" Then
-            WelmeviaLibrary.Msg.Err("نام گروه را وارد کنید", "خطا")
+            AmirLibrary.Msg.Err("نام گروه را وارد کنید", "خطا")
             Me.txtRowName.Focus()
             Return False
         End If
@@ -171,7 +171,7 @@ Public Class FrmNewGoodNumPadCategory
         ' RowID_ goes along with the name so the check knows which row is being saved. In insert
         ' mode it is -1.
         If Not obj.IsUnique_RowName(Me.txtRowName.Text.Trim, Me.RowID_) Then
-            WelmeviaLibrary.Msg.Err("نام گروه تکراری می باشد", "خطا")
+            AmirLibrary.Msg.Err("نام گروه تکراری می باشد", "خطا")
             Me.txtRowName.Focus()
             Return False
         End If
@@ -248,9 +248,9 @@ Public Class FrmNewGoodNumPadCategory
             Dim dt As New DataTable
             dt = obj.Select_By_RowID(RowID_)
             If dt.Rows.Count > 0 Then
-                Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
-                Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
-                Me.chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
+                Me.txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+                Me.chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
             End If
             dt.Dispose()
             obj = Nothing

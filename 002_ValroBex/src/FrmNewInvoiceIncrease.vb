@@ -8,8 +8,8 @@ Imports SR_DatabaseLayer.Salesroom
 Imports System.Diagnostics.Process
 Imports System.Data.SqlClient.SqlException
 Imports System.ComponentModel
-Imports WelmeviaLibrary
-Imports WelmeviaLibrary.WelmeviaGUI
+Imports AmirLibrary
+Imports AmirLibrary.WelmeviaGUI
 
 Public Class FrmNewInvoiceIncrease
 #Region "Class Designer Declarations"
@@ -128,8 +128,8 @@ Public Class FrmNewInvoiceIncrease
 
         ' The trimmed, space-collapsed text is written back to the box, so the uniqueness check,
         ' the saved value and the displayed text all match.
-        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         If txtRowName.Text.Trim = "" Then
             Msg.Err("نوع اضافات را وارد کنید", "خطا")
             txtRowName.Focus() : Return False
@@ -204,9 +204,9 @@ Public Class FrmNewInvoiceIncrease
             ' If no row matches RowID_, the fields keep their empty defaults and no message is
             ' shown.
             If Dt_.Rows.Count > 0 Then
-                txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0)("RowName"), "")
-                txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0)("RowDesc"), "")
-                chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(Dt_.Rows(0)("IsActive"), False)
+                txtRowName.Text = AmirValidation.Validating.GetStringValue(Dt_.Rows(0)("RowName"), "")
+                txtRowDesc.Text = AmirValidation.Validating.GetStringValue(Dt_.Rows(0)("RowDesc"), "")
+                chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(Dt_.Rows(0)("IsActive"), False)
             End If
             Dt_.Dispose() : InvoiceIncrease = Nothing
         Catch ex As Exception

@@ -3,7 +3,7 @@ Imports SR_DatabaseLayer.Salesroom
 Imports SR_Common
 Imports SR_Common.Enums
 Imports DevComponents.DotNetBar.Controls
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports ValroBex.General
 
 Public Class FrmNewManufactureDoc
@@ -165,7 +165,7 @@ Public Class FrmNewManufactureDoc
             Case GridEX1.CurrentTable.Columns("MeasureUnit_ID_N").Index
                 ' Good_ID_ is a Long, so only its digits reach the SQL text. A value of -1 matches
                 ' no good and leaves only units with no link to any good.
-                Dim Good_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Good_ID").Value, -1)
+                Dim Good_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Good_ID").Value, -1)
 
                 ' The units offered are the active units linked to this good in GoodMeasureUnit,
                 ' plus the good's main unit.
@@ -221,7 +221,7 @@ Public Class FrmNewManufactureDoc
             ' This is set after Show, so it overrides the number Show_NewDocNo suggested while the
             ' new form loaded. For example, 15 here gives 16, and a non-numeric box gives 0, which
             ' Validating_ rejects.
-            .txtDocNo.Text = (WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtDocNo.Text, -1) + 1).ToString
+            .txtDocNo.Text = (AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.txtDocNo.Text, -1) + 1).ToString
         End With
     End Sub
     Private Sub btnEditInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditInvoices.Click
@@ -260,7 +260,7 @@ Public Class FrmNewManufactureDoc
         With frmChild_
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.Edit
-            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Good_ID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Good_ID").Value, -1)
             If My.Settings.IsFormOwnerActive = True Then
                 .Owner = Me
             End If
@@ -310,7 +310,7 @@ Public Class FrmNewManufactureDoc
                                 e.Handled = True
                                 e.SuppressKeyPress = True
 
-                                Dim Quantity_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Quantity").Value, 0)
+                                Dim Quantity_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Quantity").Value, 0)
                                 Quantity_ += 1
                                 GridEX1.CurrentRow.Cells("Quantity").Value = Quantity_
 
@@ -331,7 +331,7 @@ Public Class FrmNewManufactureDoc
                                 e.Handled = True
                                 e.SuppressKeyPress = True
 
-                                Dim Quantity_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Quantity").Value, 0)
+                                Dim Quantity_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Quantity").Value, 0)
                                 ' A value below zero is clamped to 0 by
                                 ' Update_TempManufactureDocD_Quantity, and Fill_Grid then shows
                                 ' the stored value. For example, 0 minus 1 is sent as -1 and
@@ -396,16 +396,16 @@ Continue_:
             ' Grid layouts are stored per form name and user RowID, so each user keeps their own
             ' layout.
             schemaFullName_ = Me.Name & PublicVariables.CurrentUserInfo_.RowID.ToString
-            WelmeviaLibrary.JanusGridEX.Save_GridStructure(CnString, schemaFullName_, GridEX1)
-            WelmeviaLibrary.JanusGridEX.Save_Properties(CnString, schemaFullName_, GridEX1)
-            WelmeviaLibrary.Msg.Info("تغییرات با موفقیت ذخیره شد", "توجه")
+            AmirLibrary.JanusGridEX.Save_GridStructure(CnString, schemaFullName_, GridEX1)
+            AmirLibrary.JanusGridEX.Save_Properties(CnString, schemaFullName_, GridEX1)
+            AmirLibrary.Msg.Info("تغییرات با موفقیت ذخیره شد", "توجه")
         Catch ex As Exception
 
         End Try
     End Sub
     Private Sub btnResetSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetSettings.Click
         Try
-            If WelmeviaLibrary.Msg.Delete("آیا تنظیمات به حالت پیش فرض برگردانده شوند", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+            If AmirLibrary.Msg.Delete("آیا تنظیمات به حالت پیش فرض برگردانده شوند", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
             ' The form size returns to the designer size, which was captured as MinimumSize at
             ' load.
@@ -413,12 +413,12 @@ Continue_:
             Settings_FrmNewManufactureDoc.Default.Save()
             Dim schemaFullName_ As String = ""
             schemaFullName_ = Me.Name & PublicVariables.CurrentUserInfo_.RowID.ToString
-            WelmeviaLibrary.JanusGridEX.Delete_OneSchemaProperties(CnString, schemaFullName_)
-            WelmeviaLibrary.JanusGridEX.Delete_OneSchema(CnString, schemaFullName_)
+            AmirLibrary.JanusGridEX.Delete_OneSchemaProperties(CnString, schemaFullName_)
+            AmirLibrary.JanusGridEX.Delete_OneSchema(CnString, schemaFullName_)
 
-            WelmeviaLibrary.JanusGridEX.GridStructure_From_DataBase(CnString, schemaFullName_, GridEX1)
-            WelmeviaLibrary.JanusGridEX.GridProperties_From_DataBase(CnString, schemaFullName_, GridEX1)
-            WelmeviaLibrary.Msg.Info("تنظیمات پیش فرض با موفقیت بازیابی شد" & vbCrLf & "جهت مشاهده وضعیت جدید فرم را یکبار ببندید", "توجه")
+            AmirLibrary.JanusGridEX.GridStructure_From_DataBase(CnString, schemaFullName_, GridEX1)
+            AmirLibrary.JanusGridEX.GridProperties_From_DataBase(CnString, schemaFullName_, GridEX1)
+            AmirLibrary.Msg.Info("تنظیمات پیش فرض با موفقیت بازیابی شد" & vbCrLf & "جهت مشاهده وضعیت جدید فرم را یکبار ببندید", "توجه")
         Catch ex As Exception
         End Try
     End Sub
@@ -433,7 +433,7 @@ Continue_:
     ''' </summary>
     Private Sub cboWarehouse_ID_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWarehouse_ID.SelectedIndexChanged
         Try
-            Uc_GoodSelector1.Warehouse_ID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(cboWarehouse_ID.SelectedValue, -1))
+            Uc_GoodSelector1.Warehouse_ID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(cboWarehouse_ID.SelectedValue, -1))
 
         Catch ex As Exception
         End Try
@@ -495,7 +495,7 @@ Continue_:
         ' The trimmed and de-spaced values are written back to the boxes, so the saved text
         ' matches what was validated.
         txtDocNo.Text = txtDocNo.Text.Trim
-        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         '  +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
         If FormMode_ = FrmNewEditModes.AddNew Then
             If EXE_ = EXE.Demo Then
@@ -503,7 +503,7 @@ Continue_:
                 ' In Demo builds, new documents stop once the table holds 20 headers, and the
                 ' blank where clause counts every row. Edit and View are not limited.
                 If Functions.Get_RowCount("ManufactureDocH", WhereClause_) >= 20 Then
-                    WelmeviaLibrary.Msg.Info("کاربر گرامی بدلیل محدودیت نسخه دمو ، امکان ادامه این عملیات وجود ندارد" & vbCrLf & _
+                    AmirLibrary.Msg.Info("کاربر گرامی بدلیل محدودیت نسخه دمو ، امکان ادامه این عملیات وجود ندارد" & vbCrLf & _
                                          "جهت تهیه نسخه اصلی نرم افزار با شرکت تولید کننده نرم افزار تماس بگیرید" & vbCrLf & vbCrLf, "توجه")
                     Return False
                 End If
@@ -511,38 +511,38 @@ Continue_:
         End If
         ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
         If cboWarehouse_ID.SelectedIndex < 0 Then
-            WelmeviaLibrary.Msg.Err("انباری انتخاب نشده است", "خطا")
+            AmirLibrary.Msg.Err("انباری انتخاب نشده است", "خطا")
             cboWarehouse_ID.Focus()
             Return False
         End If
 
         ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
         If IsNumeric(txtDocNo.Text) = False Then
-            WelmeviaLibrary.Msg.Err("شماره صحیح نمی باشد", "خطا")
+            AmirLibrary.Msg.Err("شماره صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
         End If
         If CDbl(txtDocNo.Text) <= 0 Then
-            WelmeviaLibrary.Msg.Err("شماره صحیح نمی باشد", "خطا")
+            AmirLibrary.Msg.Err("شماره صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
         End If
         ' Uniqueness is checked within the current financial year. RowID_ is passed so an edited
         ' document does not clash with its own number; in AddNew it is -1.
         If sp_.IsUnique_DocNo(CLng(txtDocNo.Text), CurrentFinancialYear_.RowID, RowID_) = False Then
-            WelmeviaLibrary.Msg.Err("شماره تکراری می باشد", "خطا")
+            AmirLibrary.Msg.Err("شماره تکراری می باشد", "خطا")
             txtDocNo.Focus()
             Return False
         End If
         ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
         If FarsiDate.Test_Date(ucFDate.Value) <> "" Then
-            WelmeviaLibrary.Msg.Err(FarsiDate.Test_Date(ucFDate.Value), "خطا")
+            AmirLibrary.Msg.Err(FarsiDate.Test_Date(ucFDate.Value), "خطا")
             ucFDate.Focus()
             Return False
         End If
         ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
         If GridEX1.RowCount = 0 Then
-            WelmeviaLibrary.Msg.Err("هیچ اقلامی ثبت نشده است ، ادامه عملیات ممکن نیست", "خطا")
+            AmirLibrary.Msg.Err("هیچ اقلامی ثبت نشده است ، ادامه عملیات ممکن نیست", "خطا")
             txtSearchBarcode.Focus()
             Return False
         End If
@@ -644,8 +644,8 @@ Continue_:
             ' and a row with no readable value posts 0. There is one issue line per grid row, even
             ' when AutomaticSummurizeWhDocD merges the ManufactureDocD rows.
             For i = 0 To GridEX1.RowCount - 1
-                Good_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("Good_ID").Value, -1)
-                Quantity_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("CalculatedQuantity").Value, 0)
+                Good_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("Good_ID").Value, -1)
+                Quantity_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("CalculatedQuantity").Value, 0)
                 If sp3_.Insert_2(WhDocH_ID_, Good_ID_, _
                                  Quantity_) = False Then
                     result_ = False
@@ -659,7 +659,7 @@ Continue_:
             End If
 
         Catch ex As Exception
-            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If result_ = True Then
                 tran_.Commit()
@@ -763,8 +763,8 @@ Continue_:
 
             Dim i As Integer
             For i = 0 To GridEX1.RowCount - 1
-                Good_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("Good_ID").Value, -1)
-                Quantity_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("CalculatedQuantity").Value, 0)
+                Good_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("Good_ID").Value, -1)
+                Quantity_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("CalculatedQuantity").Value, 0)
                 If sp33_.Insert_2(WhDocH_ID2_, Good_ID_, _
                                  Quantity_) = False Then
                     result_ = False
@@ -777,7 +777,7 @@ Continue_:
             End If
             ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
         Catch ex As Exception
-            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If result_ = True Then
                 tran_.Commit()
@@ -799,10 +799,10 @@ Continue_:
             Dim dt_ As New DataTable
             dt_ = sp_.Select_By_RowID(RowID_)
             If dt_.Rows.Count > 0 Then
-                txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("DocNo"), "")
-                ucFDate.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("FDate"), "")
-                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
-                cboWarehouse_ID.SelectedValue = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0)("Warehouse_ID"), -1)
+                txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0)("DocNo"), "")
+                ucFDate.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0)("FDate"), "")
+                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
+                cboWarehouse_ID.SelectedValue = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0)("Warehouse_ID"), -1)
             End If
             dt_.Dispose()
             sp_ = Nothing
@@ -958,7 +958,7 @@ Continue_:
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub CLEAR_DATA_()
         txtDocNo.Text = ""
@@ -995,7 +995,7 @@ Continue_:
             Dim sp2_ As New ManufactureDocH
             Dim dt_ As DataTable = sp2_.Select_By_RowID(Me.RowID_)
             If dt_.Rows.Count > 0 Then
-                RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0)("Warehouse_ID"), -1)
+                RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0)("Warehouse_ID"), -1)
             End If
 
             WhereClause_ = (" AND ((IsActive=1) OR (RowID = " & RowID_ & ")) ")
@@ -1055,14 +1055,14 @@ Continue_:
         If dt_.Rows.Count > 0 Then
 
             ' When no unit-level code supplied a unit, the good's default unit is used.
-            If MeasureUnit_ID_ = -1 Then MeasureUnit_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0)("Default_MeasureUnit_ID"), -1)
-            Dim Main_MeasureUnit_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0)("Main_MeasureUnit_ID"), -1)
+            If MeasureUnit_ID_ = -1 Then MeasureUnit_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0)("Default_MeasureUnit_ID"), -1)
+            Dim Main_MeasureUnit_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0)("Main_MeasureUnit_ID"), -1)
             Dim CalculatedQuantity_ As Decimal = Quantity_
             ' CalculatedQuantity is the quantity in the main unit: Quantity × TransformRatio when
             ' the chosen unit differs. For example, 2 of a unit with ratio 12 gives 24. A missing
             ' ratio reads as 0 and gives 0.
             If MeasureUnit_ID_ <> Main_MeasureUnit_ID_ Then
-                Dim TransformRatio_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(sp2_.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
+                Dim TransformRatio_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(sp2_.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
                 CalculatedQuantity_ = Quantity_ * TransformRatio_
             End If
 
@@ -1136,12 +1136,12 @@ Continue_:
             If AppUserSettings_.QuestionBeforeDeleteWhDocD = True Then
                 ' Exit Sub here still runs Finally, which commits the still-empty transaction and
                 ' disposes it.
-                If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+                If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
             End If
             Dim row_ As Janus.Windows.GridEX.GridEXSelectedItem
             Dim RowID_ As Long
             For Each row_ In GridEX1.SelectedItems
-                RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row_.GetRow().Cells("RowID").Value, -1)
+                RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(row_.GetRow().Cells("RowID").Value, -1)
                 If Delete_TempManufactureDocD(RowID_, tran_) = True Then
                     deleteRowCount_ += 1
                 Else
@@ -1164,7 +1164,7 @@ Continue_:
 
                 If deleteRowCount_ > 0 Then
                     If AppUserSettings_.QuestionBeforeDeleteWhDocD = True Then
-                        WelmeviaLibrary.Msg.Info("تعداد " & deleteRowCount_.ToString & " رکورد حذف گردید ", "توجه")
+                        AmirLibrary.Msg.Info("تعداد " & deleteRowCount_.ToString & " رکورد حذف گردید ", "توجه")
                     End If
                     Fill_Grid()
                 End If
@@ -1344,7 +1344,7 @@ Continue_:
             ColumnsValue_(4) = CalculatedQuantity_
             ColumnsValue_(5) = RowDesc_
 
-            comm_ = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Insert_Command("#ManufactureDocD", columnsName_, ColumnsValue_)
+            comm_ = AmirLibrary.AmirSQL.SQL_Builder.Build_Insert_Command("#ManufactureDocD", columnsName_, ColumnsValue_)
             '###########################################################################
             With comm_
                 .Connection = cn_Temp
@@ -1371,7 +1371,7 @@ Continue_:
             columnsName_(0) = "RowID"
             ReDim ColumnsValue_(0)
             ColumnsValue_(0) = RowID_
-            comm_ = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Delete_Command("#ManufactureDocD", columnsName_, ColumnsValue_)
+            comm_ = AmirLibrary.AmirSQL.SQL_Builder.Build_Delete_Command("#ManufactureDocD", columnsName_, ColumnsValue_)
             With comm_
                 .Connection = cn_Temp
                 .Transaction = tran_
@@ -1404,19 +1404,19 @@ Continue_:
             ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
 
             ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
-            Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1)
-            Dim Good_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1)
-            Dim MeasureUnit_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1)
-            Dim Main_MeasureUnit_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1)
+            Dim RowID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1)
+            Dim Good_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1)
+            Dim MeasureUnit_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1)
+            Dim Main_MeasureUnit_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1)
 
-            Dim Quantity_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
+            Dim Quantity_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
             If Quantity_ < 0 Then Quantity_ = 0
 
             Dim CalculatedQuantity_ As Decimal = Quantity_
 
             If MeasureUnit_ID_ <> Main_MeasureUnit_ID_ Then
                 Dim SP2_ As New GoodMeasureUnit
-                Dim TransformRatio_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SP2_.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
+                Dim TransformRatio_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(SP2_.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
                 CalculatedQuantity_ = Quantity_ * TransformRatio_
                 SP2_ = Nothing
             End If
@@ -1436,7 +1436,7 @@ Continue_:
             ColumnsValue_(0) = Quantity_
             ColumnsValue_(1) = CalculatedQuantity_
 
-            comm_ = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Update_Command("#ManufactureDocD", columnsName_, ColumnsValue_, "(RowID = @RowID)")
+            comm_ = AmirLibrary.AmirSQL.SQL_Builder.Build_Update_Command("#ManufactureDocD", columnsName_, ColumnsValue_, "(RowID = @RowID)")
             '###########################################################################
             With comm_
                 .Connection = cn_Temp
@@ -1470,17 +1470,17 @@ Continue_:
             ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
 
             ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
-            Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1)
-            Dim Good_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1)
-            Dim MeasureUnit_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1)
-            Dim Main_MeasureUnit_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1)
+            Dim RowID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1)
+            Dim Good_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1)
+            Dim MeasureUnit_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1)
+            Dim Main_MeasureUnit_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1)
 
-            Dim Quantity_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
+            Dim Quantity_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
             Dim CalculatedQuantity_ As Decimal = Quantity_
 
             If MeasureUnit_ID_ <> Main_MeasureUnit_ID_ Then
                 Dim SP2_ As New GoodMeasureUnit
-                Dim TransformRatio_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SP2_.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
+                Dim TransformRatio_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(SP2_.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
                 CalculatedQuantity_ = Quantity_ * TransformRatio_
                 SP2_ = Nothing
             End If
@@ -1500,7 +1500,7 @@ Continue_:
             ColumnsValue_(1) = CalculatedQuantity_
 
 
-            comm_ = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Update_Command("#ManufactureDocD", columnsName_, ColumnsValue_, "(RowID = @RowID)")
+            comm_ = AmirLibrary.AmirSQL.SQL_Builder.Build_Update_Command("#ManufactureDocD", columnsName_, ColumnsValue_, "(RowID = @RowID)")
             '###########################################################################
             With comm_
                 .Connection = cn_Temp
@@ -1531,8 +1531,8 @@ Continue_:
 
             ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
 
-            Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1)
-            Dim RowDesc_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEXRow_.Cells("RowDesc").Value, "")
+            Dim RowID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1)
+            Dim RowDesc_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEXRow_.Cells("RowDesc").Value, "")
 
             Dim columnsName_() As Object
             Dim ColumnsValue_() As Object
@@ -1547,7 +1547,7 @@ Continue_:
 
 
 
-            comm_ = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Update_Command("#ManufactureDocD", columnsName_, ColumnsValue_, "(RowID = @RowID)")
+            comm_ = AmirLibrary.AmirSQL.SQL_Builder.Build_Update_Command("#ManufactureDocD", columnsName_, ColumnsValue_, "(RowID = @RowID)")
             '###########################################################################
             With comm_
                 .Connection = cn_Temp
@@ -1636,7 +1636,7 @@ Continue_:
                 .Parameters.AddWithValue("@Good_ID", Good_ID_)
             End With
 
-            result_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(comm_.ExecuteScalar(), 0)
+            result_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(comm_.ExecuteScalar(), 0)
 
         Catch ex As SqlClient.SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
@@ -1714,8 +1714,8 @@ Continue_:
 
             Dim schemaFullName_ As String = ""
             schemaFullName_ = Me.Name & PublicVariables.CurrentUserInfo_.RowID.ToString
-            WelmeviaLibrary.JanusGridEX.GridStructure_From_DataBase(CnString, schemaFullName_, GridEX1)
-            WelmeviaLibrary.JanusGridEX.GridProperties_From_DataBase(CnString, schemaFullName_, GridEX1)
+            AmirLibrary.JanusGridEX.GridStructure_From_DataBase(CnString, schemaFullName_, GridEX1)
+            AmirLibrary.JanusGridEX.GridProperties_From_DataBase(CnString, schemaFullName_, GridEX1)
 
         Catch ex As Exception
             LastErrorDesc_ = Err.Description

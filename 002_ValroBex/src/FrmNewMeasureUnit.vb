@@ -5,8 +5,8 @@ Imports System.Windows.Forms
 Imports SR_Common
 Imports SR_DatabaseLayer.Salesroom
 Imports System.Data.SqlClient
-Imports WelmeviaLibrary
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary
+Imports AmirLibrary.AmirValidation
 
 Public Class FrmNewMeasureUnit
 
@@ -132,10 +132,10 @@ Public Class FrmNewMeasureUnit
 
 
         'trim txt fields
-        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
         ' The cleaned text is written back to the boxes, so the uniqueness check and the later
         ' insert or update see the same string.
-        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         'check RowName
         If txtRowName.Text.Trim = "" Then
@@ -218,10 +218,10 @@ Public Class FrmNewMeasureUnit
             ' With no matching row the fields stay empty and the name stays editable.
             If dt_.Rows.Count > 0 Then
 
-                txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
-                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
-                chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
-                DefinedBySystem_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0)("DefinedBySystem"), False)
+                txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
+                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
+                chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
+                DefinedBySystem_ = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0)("DefinedBySystem"), False)
             End If
             dt_.Dispose()
             MeasureUnit_ = Nothing

@@ -1,6 +1,6 @@
 Imports SR_Common
 Imports SR_DatabaseLayer
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports System.Data.SqlClient
 
 Public Class FrmNewPersonCategory
@@ -140,8 +140,8 @@ Public Class FrmNewPersonCategory
         Dim PersonCategory_ As New SR_DatabaseLayer.Salesroom.PersonCategory
 
         'Text Strings
-        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         'Row Name
         If txtRowName.Text.Trim = "" Then
             Msg.Err("نام طبقه بندی را وارد کنید", "خطا")
@@ -231,9 +231,9 @@ Public Class FrmNewPersonCategory
 
             ' If no row matches RowID_, the fields are left empty.
             If Dt_.Rows.Count > 0 Then
-                txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0)("RowName"), "")
-                txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0)("RowDesc"), "")
-                chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(Dt_.Rows(0)("IsActive"), False)
+                txtRowName.Text = AmirValidation.Validating.GetStringValue(Dt_.Rows(0)("RowName"), "")
+                txtRowDesc.Text = AmirValidation.Validating.GetStringValue(Dt_.Rows(0)("RowDesc"), "")
+                chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(Dt_.Rows(0)("IsActive"), False)
             End If
 
             Dt_.Dispose()

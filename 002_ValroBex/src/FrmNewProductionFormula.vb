@@ -4,11 +4,11 @@ Option Strict Off
 Imports SR_Common
 Imports SR_Common.ErrorLog
 Imports SR_DatabaseLayer.Salesroom
-Imports WelmeviaLibrary.Msg
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary.Msg
+Imports AmirLibrary.AmirValidation
 Imports MelriRia
-Imports WelmeviaLibrary.General
-Imports WelmeviaLibrary.DateOperation
+Imports AmirLibrary.General
+Imports AmirLibrary.DateOperation
 
 ''' <summary>
 ''' Add, edit or view window for one component of a product's production formula. The caller sets

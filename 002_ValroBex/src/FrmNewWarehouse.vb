@@ -2,8 +2,8 @@ Imports System.Data.SqlClient
 Imports SR_Common
 Imports SR_DatabaseLayer.Salesroom
 Imports Janus.Windows.GridEX
-Imports WelmeviaLibrary
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary
+Imports AmirLibrary.AmirValidation
 
 ''' <summary>
 ''' Dialog that adds, edits or shows one warehouse. Set FormMode_, RowID_ and CalledForm_ before

@@ -4,14 +4,14 @@ Imports SR_DatabaseLayer.Temporary
 Imports SR_Common.Enums
 Imports SR_Common.CurrentUser
 
-Imports WelmeviaLibrary.Msg
-Imports WelmeviaLibrary.WelmeviaType
-Imports WelmeviaLibrary.WelmeviaSQL
-Imports WelmeviaLibrary.WelmeviaSQL.SQL_Builder
-Imports WelmeviaLibrary.WelmeviaSQL.General
-Imports WelmeviaLibrary.WelmeviaValidation
-Imports WelmeviaLibrary.WelmeviaValidation.Validating
-Imports WelmeviaLibrary.WelmeviaValidation.Extending
+Imports AmirLibrary.Msg
+Imports AmirLibrary.WelmeviaType
+Imports AmirLibrary.AmirSQL
+Imports AmirLibrary.AmirSQL.SQL_Builder
+Imports AmirLibrary.AmirSQL.General
+Imports AmirLibrary.AmirValidation
+Imports AmirLibrary.AmirValidation.Validating
+Imports AmirLibrary.AmirValidation.Extending
 
 Partial Public Class FrmNewWhDoc
     Inherits System.Windows.Forms.Form

@@ -2,8 +2,8 @@
 
 Imports SR_Common
 Imports SR_Common.PublicVariables
-Imports WelmeviaLibrary
-Imports WelmeviaLibrary.Convert_
+Imports AmirLibrary
+Imports AmirLibrary.Convert_
 Imports ValroBex.General
 
 #End Region

@@ -1,5 +1,5 @@
-Imports WelmeviaLibrary.WelmeviaValidation
-Imports WelmeviaLibrary
+Imports AmirLibrary.AmirValidation
+Imports AmirLibrary
 Imports SR_Common
 Imports SR_Common.Enums
 Public Class FrmReportCheckPay
@@ -222,7 +222,7 @@ Public Class FrmReportCheckPay
         If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+        current_RowID = AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -298,7 +298,7 @@ Public Class FrmReportCheckPay
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A RowID cell that cannot be read as a number gives -1.
-        Dim RowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+        Dim RowID As Int64 = AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D)
 
 
         Dim frm As New FrmNewChequePayH

@@ -224,8 +224,8 @@ Public Class FrmReportGoodInvoicesDetails
 
             ' Today's date is set first, so a saved date that fails validation leaves today in
             ' place.
-            UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
-            UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+            UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
+            UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
 
             Call LoadSettings_FDateSave()
             Call Fill_Grid()
@@ -327,7 +327,7 @@ Public Class FrmReportGoodInvoicesDetails
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
     Private Sub SetFastReportDataTable()
         ' Work on a copy so that removing RowID and setting captions leaves the grid's table
@@ -406,7 +406,7 @@ Public Class FrmReportGoodInvoicesDetails
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' Get View RowID
-        Dim prmRowID As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        Dim prmRowID As Long = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
         ' Get prmFix_WhDocType1_ID & prmFix_WhDocType2
         Dim Fix_WhDocType1_ID As Enums.Fix_WhDocType1 = CType(0, Enums.Fix_WhDocType1)
         Dim Fix_WhDocType2 As Enums.Fix_WhDocType2 = CType(0, Enums.Fix_WhDocType2)
@@ -415,8 +415,8 @@ Public Class FrmReportGoodInvoicesDetails
         ' values.
         Dim dt As DataTable = myObj.Select_By_RowID(prmRowID)
         If dt.Rows.Count > 0 Then
-            Fix_WhDocType1_ID = CType(CInt(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType1_ID"), 0D)), Enums.Fix_WhDocType1)
-            Fix_WhDocType2 = CType(CInt(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType2_ID"), 0D)), Enums.Fix_WhDocType2)
+            Fix_WhDocType1_ID = CType(CInt(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType1_ID"), 0D)), Enums.Fix_WhDocType1)
+            Fix_WhDocType2 = CType(CInt(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType2_ID"), 0D)), Enums.Fix_WhDocType2)
         End If
 
         ' Call Form
@@ -476,11 +476,11 @@ Public Class FrmReportGoodInvoicesDetails
             If PublicVariables.AppUserSettings_.IsSaveSearchFDate Then
                 ' Test_Date returns an empty string for an acceptable date. Only such a value
                 ' replaces the default.
-                If WelmeviaLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportGoodInvoicesDetails_1) = "" Then
+                If AmirLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportGoodInvoicesDetails_1) = "" Then
                     UcFarsiDate1.Value = Settings_FDateSave.Default.FrmReportGoodInvoicesDetails_1
                 End If
 
-                If WelmeviaLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportGoodInvoicesDetails_2) = "" Then
+                If AmirLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportGoodInvoicesDetails_2) = "" Then
                     UcFarsiDate2.Value = Settings_FDateSave.Default.FrmReportGoodInvoicesDetails_2
                 End If
             End If

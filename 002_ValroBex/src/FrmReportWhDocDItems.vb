@@ -2,8 +2,8 @@ Imports SR_Common.Enums
 Imports SR_Common
 Imports SR_DatabaseLayer
 Imports System.Data.SqlClient
-Imports WelmeviaLibrary
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary
+Imports AmirLibrary.AmirValidation
 Imports ValroBex.ClsGeneral
 
 ''' <summary>

@@ -89,7 +89,7 @@ Public Class FrmReportWhDocH
     End Sub
 
     Private Sub btnNextYear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNextYear.Click
-        Dim Year As Integer = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtYear.Text, 1300D)
+        Dim Year As Integer = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtYear.Text, 1300D)
         Dim iRet As Integer
         iRet = Year + 1
         ' The year is clamped to 1300..1500. For example 1402 becomes 1403, while 1500 stays at
@@ -101,7 +101,7 @@ Public Class FrmReportWhDocH
         Fill_Chart()
     End Sub
     Private Sub btnPreviousYear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreviousYear.Click
-        Dim Year As Integer = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtYear.Text, 1300D)
+        Dim Year As Integer = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtYear.Text, 1300D)
         Dim iRet As Integer
         iRet = Year - 1
         ' The lower bound mirrors the upper one: 1300 stays at 1300 instead of going to 1299.
@@ -140,7 +140,7 @@ Public Class FrmReportWhDocH
             Set_ucf_Properties()
 
             ' The first four characters of strFarsiDate are taken as the current year.
-            txtYear.Text = WelmeviaLibrary.FarsiDate.strFarsiDate.Substring(0, 4)
+            txtYear.Text = AmirLibrary.FarsiDate.strFarsiDate.Substring(0, 4)
 
             Fill_Grid()
             Fill_Chart()

@@ -199,8 +199,8 @@ Public Class FrmReportWhDocHSummurize
             ' Where clauses are appended after the fixed filters, so they start with "and". "1=1"
             ' keeps every row until a search replaces the whole string.
             WhereCondition_ = "and (1=1)"
-            UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
-            UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+            UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
+            UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
             ' This runs after today's date is set, so a saved date overrides it only when it
             ' passes Test_Date. Otherwise today's date stays.
             LoadSettings_FDateSave()
@@ -269,7 +269,7 @@ Public Class FrmReportWhDocHSummurize
         If GridEX1.CurrentRow.RowIndex < 0 Then
             Exit Sub
         End If
-        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue( _
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue( _
         GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
@@ -379,10 +379,10 @@ Public Class FrmReportWhDocHSummurize
     Private Sub LoadSettings_FDateSave()
         Try
             If PublicVariables.AppUserSettings_.IsSaveSearchFDate Then
-                If WelmeviaLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportWhDocHSummurize_1) = "" Then
+                If AmirLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportWhDocHSummurize_1) = "" Then
                     Me.UcFarsiDate1.Value = Settings_FDateSave.Default.FrmReportWhDocHSummurize_1
                 End If
-                If WelmeviaLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportWhDocHSummurize_2) = "" Then
+                If AmirLibrary.FarsiDate.Test_Date(Settings_FDateSave.Default.FrmReportWhDocHSummurize_2) = "" Then
                     Me.UcFarsiDate2.Value = Settings_FDateSave.Default.FrmReportWhDocHSummurize_2
                 End If
             End If

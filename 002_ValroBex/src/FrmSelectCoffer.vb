@@ -211,7 +211,7 @@ Public Class FrmSelectCoffer
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         Dim dt As DataTable = dt_.Copy
@@ -265,7 +265,7 @@ Public Class FrmSelectCoffer
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.Edit
-            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             Select Case My.Settings.AppFormsViewMode
                 Case Is = 0
                     If My.Settings.IsFormOwnerActive Then .Owner = Me
@@ -286,7 +286,7 @@ Public Class FrmSelectCoffer
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             Select Case My.Settings.AppFormsViewMode
                 Case Is = 0
                     If My.Settings.IsFormOwnerActive Then .Owner = Me
@@ -319,10 +319,10 @@ Public Class FrmSelectCoffer
         End With
 
         Try
-            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Try
+            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Try
 
             For Each SelectedRowItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedRowItem.GetRow.Cells("RowID").Value, -1)
+                Dim RowID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(SelectedRowItem.GetRow.Cells("RowID").Value, -1)
                 If obj.Delete_(RowID) Then
                     DeleteCount += 1
                 Else
@@ -341,7 +341,7 @@ Public Class FrmSelectCoffer
             If Not IsError Then
                 transaction.Commit()
                 If DeleteCount > 0 Then
-                    WelmeviaLibrary.Msg.Info("تعداد " & DeleteCount.ToString & " رکورد حذف گردید ", "توجه")
+                    AmirLibrary.Msg.Info("تعداد " & DeleteCount.ToString & " رکورد حذف گردید ", "توجه")
                     Fill_Grid()
                 End If
             Else

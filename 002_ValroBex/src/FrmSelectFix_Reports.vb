@@ -10,7 +10,7 @@ Imports SR_Common
 Imports SR_Common.ErrorLog
 Imports SR_Common.PublicVariables
 Imports MelriRia
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary.AmirValidation
 Imports SR_Common.Enums
 #End Region
 

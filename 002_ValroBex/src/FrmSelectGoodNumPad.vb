@@ -326,7 +326,7 @@ Public Class FrmSelectGoodNumPad
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
         With GridEX1.CurrentRow
-            current_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue( _
+            current_RowID = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue( _
                     .Cells("RowID").Value, -1))
         End With
     End Sub
@@ -366,7 +366,7 @@ Public Class FrmSelectGoodNumPad
         ' ReturnId -1 means no category is chosen. A new link is always created under the chosen
         ' category.
         If ucfGoodNumPadCategory.ReturnId = -1 Then
-            WelmeviaLibrary.Msg.Err("گروهی انتخاب نشده است", "خطا")
+            AmirLibrary.Msg.Err("گروهی انتخاب نشده است", "خطا")
             ucfGoodNumPadCategory.Focus()
             Exit Sub
         End If
@@ -383,7 +383,7 @@ Public Class FrmSelectGoodNumPad
         If SR_DatabaseLayer.Salesroom.Functions.IsAccess(6039, True) = False Then Exit Sub
 
         If ucfGoodNumPadCategory.ReturnId = -1 Then
-            WelmeviaLibrary.Msg.Err("گروهی انتخاب نشده است", "خطا")
+            AmirLibrary.Msg.Err("گروهی انتخاب نشده است", "خطا")
             ucfGoodNumPadCategory.Focus()
             Exit Sub
         End If
@@ -397,7 +397,7 @@ Public Class FrmSelectGoodNumPad
         With New FrmNewGoodNumPad()
             .CalledForm_ = Me
             .FormMode_ = SR_Common.Enums.FrmNewEditModes.Edit
-            .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue( _
+            .RowID_ = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue( _
                    GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .GoodNumPadCategory_ID_ = CLng(ucfGoodNumPadCategory.ReturnId)
             .txtGoodNumPadCategory_ID_N.Text = ucfGoodNumPadCategory.ReturnDesc
@@ -407,7 +407,7 @@ Public Class FrmSelectGoodNumPad
 
     Private Sub ShowViewForm()
         If ucfGoodNumPadCategory.ReturnId = -1 Then
-            WelmeviaLibrary.Msg.Err("گروهی انتخاب نشده است", "خطا")
+            AmirLibrary.Msg.Err("گروهی انتخاب نشده است", "خطا")
             ucfGoodNumPadCategory.Focus()
             Exit Sub
         End If
@@ -419,7 +419,7 @@ Public Class FrmSelectGoodNumPad
         With New FrmNewGoodNumPad()
             .CalledForm_ = Me
             .FormMode_ = SR_Common.Enums.FrmNewEditModes.View
-            .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue( _
+            .RowID_ = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue( _
                    GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .GoodNumPadCategory_ID_ = CLng(ucfGoodNumPadCategory.ReturnId)
             .txtGoodNumPadCategory_ID_N.Text = ucfGoodNumPadCategory.ReturnDesc
@@ -454,13 +454,13 @@ Public Class FrmSelectGoodNumPad
         End With
 
         Try
-            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then
+            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then
                 Exit Sub
             End If
 
             Dim tmpGridExSelectedItem As Janus.Windows.GridEX.GridEXSelectedItem
             For Each tmpGridExSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue( _
+                Dim RowID As Int64 = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue( _
                                                       tmpGridExSelectedItem.GetRow.Cells("RowID").Value, -1))
                 ' All deletes share one transaction, so stopping at the first failed row and
                 ' rolling back in Finally also undoes the rows already deleted in this run. The
@@ -485,7 +485,7 @@ Public Class FrmSelectGoodNumPad
                 tr.Commit()
                 If RowDeletedCount > 0 Then
                     Fill_Grid()
-                    WelmeviaLibrary.Msg.Info("تعداد " & RowDeletedCount.ToString() & " رکورد حذف گردید ", "توجه")
+                    AmirLibrary.Msg.Info("تعداد " & RowDeletedCount.ToString() & " رکورد حذف گردید ", "توجه")
                 End If
             Else
                 tr.Rollback()

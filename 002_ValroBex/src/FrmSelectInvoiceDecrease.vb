@@ -1,6 +1,6 @@
 Imports SR_DatabaseLayer
 Imports SR_Common
-Imports WelmeviaLibrary
+Imports AmirLibrary
 
 ''' <summary>
 ''' List form for invoice deduction types. Add, edit and view open a separate form, and delete runs
@@ -244,7 +244,7 @@ Public Class FrmSelectInvoiceDecrease
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         '
-        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         ' The copy keeps column removal away from the table the grid is bound to.
@@ -298,7 +298,7 @@ Public Class FrmSelectInvoiceDecrease
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditMode
             ' A non-numeric RowID cell gives -1.
-            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             Select Case My.Settings.AppFormsViewMode
                 Case 0      'Windows form
@@ -324,7 +324,7 @@ Public Class FrmSelectInvoiceDecrease
         With ViewForm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewMode
-            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             Select Case My.Settings.AppFormsViewMode
                 Case 0      'Windows form
@@ -366,7 +366,7 @@ Public Class FrmSelectInvoiceDecrease
             If Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
             '
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID_ As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
+                Dim RowID_ As Int64 = CLng(AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
                 ' A True result counts one deleted row. False stops the loop and moves the grid to
                 ' the row that failed.
                 If myFinance.Delete_(RowID_) Then

@@ -4,7 +4,7 @@ Imports SR_Common
 Imports SR_Common.PublicVariables
 Imports SR_Common.Enums
 Imports MelriRia.Enums
-Imports WelmeviaLibrary
+Imports AmirLibrary
 
 Public Class FrmSelectRoles
 
@@ -244,7 +244,7 @@ Public Class FrmSelectRoles
             .IsShowMaximized = False
             ' GetNumericValue gives -1 when the cell is not numeric, and -1 is passed on to the
             ' editor as the role ID.
-            .Roles_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .Roles_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             If My.Settings.IsFormOwnerActive Then
                 .Owner = Me
@@ -333,7 +333,7 @@ Public Class FrmSelectRoles
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
 
@@ -386,7 +386,7 @@ Public Class FrmSelectRoles
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.Edit
 
-            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             If My.Settings.IsFormOwnerActive Then
                 .Owner = Me
@@ -408,7 +408,7 @@ Public Class FrmSelectRoles
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             If My.Settings.IsFormOwnerActive Then
                 .Owner = Me
             End If
@@ -447,13 +447,13 @@ Public Class FrmSelectRoles
 
         Try
 
-            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
             Dim SelectedItem As Janus.Windows.GridEX.GridEXSelectedItem
             Dim RowID As Int64
 
             For Each SelectedItem In GridEX1.SelectedItems
-                RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedItem.GetRow.Cells("RowID").Value, -1)
+                RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(SelectedItem.GetRow.Cells("RowID").Value, -1)
 
                 If obj.Delete_(RowID) Then
                     DeletedRowCount = DeletedRowCount + 1

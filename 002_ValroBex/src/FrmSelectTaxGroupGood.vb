@@ -4,7 +4,7 @@ Imports MelriRia
 Imports SR_DatabaseLayer.Salesroom
 Imports SR_Common
 Imports Janus.Windows.GridEX
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports DevComponents.DotNetBar
 
 Public Class FrmSelectTaxGroupGood
@@ -286,7 +286,7 @@ Public Class FrmSelectTaxGroupGood
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -354,7 +354,7 @@ Public Class FrmSelectTaxGroupGood
             .CalledForm_ = Me
             .FormMode_ = SR_Common.Enums.FrmNewEditModes.Edit
             ' A RowID that is not numeric becomes -1.
-            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             Select Case My.Settings.AppFormsViewMode
 
@@ -388,7 +388,7 @@ Public Class FrmSelectTaxGroupGood
 
             .CalledForm_ = Me
             .FormMode_ = SR_Common.Enums.FrmNewEditModes.View
-            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             Select Case My.Settings.AppFormsViewMode
 
@@ -448,7 +448,7 @@ Public Class FrmSelectTaxGroupGood
 
             For Each row As GridEXSelectedItem In GridEX1.SelectedItems
 
-                _RowID = WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+                _RowID = AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
 
                 ' Delete_ runs on Trans, so nothing is final until the Finally block commits. A
                 ' False result stops the loop and moves the grid to the row that failed.

@@ -1,7 +1,7 @@
 Imports System.Data
 Imports System.Data.SqlClient
 
-Imports WelmeviaLibrary
+Imports AmirLibrary
 
 Imports ValroBex.ClsGeneral
 Imports SR_Common
@@ -270,7 +270,7 @@ Public Class FrmSelectUserInfo
         With child_FrmSelectUserInfoRoles
             .IsShowMaximized = False
 
-            .UserInfo_ID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .UserInfo_ID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
 
             If My.Settings.IsFormOwnerActive = True Then
@@ -291,7 +291,7 @@ Public Class FrmSelectUserInfo
 
         Dim child_FrmAppUserSettings As New FrmAppUserSettings
 
-        child_FrmAppUserSettings.RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        child_FrmAppUserSettings.RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
 
         child_FrmAppUserSettings.ShowDialog()
@@ -305,7 +305,7 @@ Public Class FrmSelectUserInfo
 
         Dim child_FrmChangePassword As New FrmChangePassword
 
-        child_FrmChangePassword.RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        child_FrmChangePassword.RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         child_FrmChangePassword.ShowDialog()
     End Sub
@@ -392,7 +392,7 @@ Public Class FrmSelectUserInfo
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
 
@@ -448,7 +448,7 @@ Public Class FrmSelectUserInfo
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.frmEdit
 
-            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             If My.Settings.IsFormOwnerActive = True Then
                 .Owner = Me
@@ -474,7 +474,7 @@ Public Class FrmSelectUserInfo
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.frmView
 
-            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             If My.Settings.IsFormOwnerActive = True Then
                 .Owner = Me
@@ -518,7 +518,7 @@ Public Class FrmSelectUserInfo
         End With
 
         Try
-            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then
+            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then
                 Exit Sub
             End If
 
@@ -527,7 +527,7 @@ Public Class FrmSelectUserInfo
 
             For Each Item_ In GridEX1.SelectedItems
 
-                Row_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Item_.GetRow.Cells("RowID").Value, -1)
+                Row_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Item_.GetRow.Cells("RowID").Value, -1)
 
                 If UserInfo.Delete_(Row_ID) = True Then
 
@@ -559,7 +559,7 @@ Public Class FrmSelectUserInfo
                 SQLTrans.Commit()
 
                 If _Count > 0 Then
-                    WelmeviaLibrary.Msg.Info("تعداد " & _Count.ToString & " رکورد حذف گردید ", "توجه")
+                    AmirLibrary.Msg.Info("تعداد " & _Count.ToString & " رکورد حذف گردید ", "توجه")
                     Fill_Grid()
                 End If
 

@@ -3,7 +3,7 @@ Imports System.ServiceModel
 Imports SR_Common
 Imports SR_Common.Enums
 Imports SR_DatabaseLayer.Salesroom
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary.AmirValidation
 Public Class FrmSelectWhDocHTemp
     ''' <summary>
     ''' Prefix for every error log entry written by this form.
@@ -195,7 +195,7 @@ Public Class FrmSelectWhDocHTemp
         Dim dt As DataTable = obj.Select_By_RowID(WhDocHTemp_ID)
         obj = Nothing
         If dt.Rows.Count = 0 Then
-            WelmeviaLibrary.Msg.Err("رکورد انتخاب شده در پایگاه داده یافت نشد", "خطا")
+            AmirLibrary.Msg.Err("رکورد انتخاب شده در پایگاه داده یافت نشد", "خطا")
             Return
         End If
         Dim cn As New SqlClient.SqlConnection(PublicVariables.CnString)
@@ -346,11 +346,11 @@ Public Class FrmSelectWhDocHTemp
         Try
             ' Answering No still runs Finally. The empty transaction is committed, and nothing is
             ' reported because Deleted_Count is 0.
-            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Return
+            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Return
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 ' All or nothing: the first failed delete stops the loop, moves the grid to that
                 ' row, and rolls back every delete done so far.
-                If obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)) Then
+                If obj.Delete_(AmirLibrary.AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)) Then
                     Deleted_Count += 1
                 Else
                     MustRollback = True
@@ -368,7 +368,7 @@ Public Class FrmSelectWhDocHTemp
                 trans.Commit()
                 ' The grid is reloaded only when something was deleted.
                 If Deleted_Count > 0 Then
-                    WelmeviaLibrary.Msg.Info("تعداد " + Deleted_Count.ToString + " رکورد حذف گردید ", "توجه")
+                    AmirLibrary.Msg.Info("تعداد " + Deleted_Count.ToString + " رکورد حذف گردید ", "توجه")
                     Fill_Grid()
                 End If
             Else

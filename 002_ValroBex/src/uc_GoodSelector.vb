@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 Imports SR_Common
 Imports SR_DatabaseLayer
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports Janus.Windows.GridEX
 
 ''' <summary>
@@ -313,15 +313,15 @@ Public Class uc_GoodSelector
         ' Empty text returns "". Otherwise each word adds one "and" group, so a row must contain
         ' every word in any order.
         If value_.Length > 0 Then
-            Dim arr_ As String() = Split(WelmeviaValidation.Validating.GetRemoveExtraBlank(value_), " ")
+            Dim arr_ As String() = Split(AmirValidation.Validating.GetRemoveExtraBlank(value_), " ")
             For i As Integer = LBound(arr_) To UBound(arr_)
                 If arr_(i).Length > 0 Then
                     ' Each word is tried as typed, as GetFarsi gives it and as GetArabic gives it,
                     ' so any of these spellings matches. Single quotes are doubled so the word
                     ' stays inside the N'...' literal.
                     mystr_ &= " and ((" & FieldName_ & " Like N'%" & arr_(i).Trim.Replace("'", "''") & "%') " & vbNewLine
-                    mystr_ &= " or (" & FieldName_ & " Like N'%" & WelmeviaValidation.Validating.GetFarsi(arr_(i).Trim).Replace("'", "''") & "%') " & vbNewLine
-                    mystr_ &= " or (" & FieldName_ & " Like N'%" & WelmeviaValidation.Validating.GetArabic(arr_(i).Trim).Replace("'", "''") & "%') " & vbNewLine
+                    mystr_ &= " or (" & FieldName_ & " Like N'%" & AmirValidation.Validating.GetFarsi(arr_(i).Trim).Replace("'", "''") & "%') " & vbNewLine
+                    mystr_ &= " or (" & FieldName_ & " Like N'%" & AmirValidation.Validating.GetArabic(arr_(i).Trim).Replace("'", "''") & "%') " & vbNewLine
                     mystr_ &= " )" & vbNewLine
                 End If
             Next

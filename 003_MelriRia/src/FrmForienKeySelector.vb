@@ -279,12 +279,12 @@ Public Class FrmForienKeySelector
 		mQuery &= "FROM " & TableNameValue & " " & vbCrLf
 
 		mQuery &= "WHERE ((" & FieldDescValue & " LIKE N'%" & mStringSearch & "%') " & vbCrLf
-		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(mStringSearch) & "%') " & vbCrLf
-		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi2(mStringSearch) & "%') " & vbCrLf
-		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi3(mStringSearch) & "%') " & vbCrLf
-		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & WelmeviaLibrary.WelmeviaValidation.Validating.GetArabic(mStringSearch) & "%') " & vbCrLf
-		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & WelmeviaLibrary.WelmeviaValidation.Validating.GetArabic2(mStringSearch) & "%') " & vbCrLf
-		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & WelmeviaLibrary.WelmeviaValidation.Validating.GetArabic3(mStringSearch) & "%')) " & vbCrLf
+		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetFarsi(mStringSearch) & "%') " & vbCrLf
+		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetFarsi2(mStringSearch) & "%') " & vbCrLf
+		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetFarsi3(mStringSearch) & "%') " & vbCrLf
+		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetArabic(mStringSearch) & "%') " & vbCrLf
+		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetArabic2(mStringSearch) & "%') " & vbCrLf
+		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetArabic3(mStringSearch) & "%')) " & vbCrLf
 
 		If WhereClauseValue.Trim <> String.Empty Then mQuery &= "AND " & WhereClauseValue & " " & vbCrLf
 		If OrderByFieldValue.Trim <> String.Empty Then
@@ -299,7 +299,7 @@ Public Class FrmForienKeySelector
 		mQuery &= " " & vbCrLf
 
 		Dim mDataTable As New DataTable
-		mDataTable = WelmeviaLibrary.WelmeviaSQL.SQL_Direct.ReturnDataset(ConnectionStringValue, mQuery, TableNameValue).Tables(0)
+		mDataTable = AmirLibrary.AmirSQL.SQL_Direct.ReturnDataset(ConnectionStringValue, mQuery, TableNameValue).Tables(0)
 		GridEX1.DataSource = mDataTable
 	End Sub
 

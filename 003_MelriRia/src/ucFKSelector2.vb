@@ -301,7 +301,7 @@ Public Class ucFKSelector2
         sql += " " & vbCrLf
         dt = New DataTable
         ' Only the first table of the returned set is read.
-        dt = WelmeviaLibrary.WelmeviaSQL.SQL_Direct.ReturnDataset(Me.ConnectionStringValue, sql, TableNameValue).Tables(0)
+        dt = AmirLibrary.AmirSQL.SQL_Direct.ReturnDataset(Me.ConnectionStringValue, sql, TableNameValue).Tables(0)
         If dt.Rows.Count > 0 Then
             ' Only the first row is used if several match.
             txtDesc.Text = dt.Rows(0).Item(Me.FieldDescValue)

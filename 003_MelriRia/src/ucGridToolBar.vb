@@ -2,11 +2,11 @@ Imports System.Data
 Imports System.Data.Sql
 Imports System.Data.SqlClient
 Imports Janus.Windows.GridEX
-Imports WelmeviaLibrary.JanusGridEX
-Imports WelmeviaLibrary.Commands
-Imports WelmeviaLibrary.Enums
+Imports AmirLibrary.JanusGridEX
+Imports AmirLibrary.Commands
+Imports AmirLibrary.Enums
 
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports System.Drawing.Printing
 
 ''' <summary>
@@ -738,7 +738,7 @@ Public Class ucGridToolBar
 #Region " btnSaveXLS_Click "
 
     Private Sub btnSaveXLS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveXLS.Click
-        WelmeviaLibrary.JanusGridEX.Save_In_XLS(Grid_EX_)
+        AmirLibrary.JanusGridEX.Save_In_XLS(Grid_EX_)
     End Sub
 
 #End Region
@@ -765,7 +765,7 @@ Public Class ucGridToolBar
         Catch ex As Exception
             ' Any failure while building or showing the preview is reported with a Persian title,
             ' whatever the current language is.
-            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            AmirLibrary.Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
@@ -801,7 +801,7 @@ Public Class ucGridToolBar
 #Region " btnGridEXFont_Click "
 
     Private Sub btnGridEXFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGridEXFont.Click
-        WelmeviaLibrary.JanusGridEX.Change_GridEX_Font(Grid_EX_)
+        AmirLibrary.JanusGridEX.Change_GridEX_Font(Grid_EX_)
     End Sub
 
 #End Region
@@ -821,7 +821,7 @@ Public Class ucGridToolBar
 #Region " btnGridExAutoResize_2_Click "
 
     Private Sub btnGridExAutoResize_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGridExAutoResize_2.Click
-        WelmeviaLibrary.JanusGridEX.Ghange_WordRap_MaxLine(Grid_EX_)
+        AmirLibrary.JanusGridEX.Ghange_WordRap_MaxLine(Grid_EX_)
     End Sub
 
 #End Region
@@ -881,9 +881,9 @@ Public Class ucGridToolBar
 
         ' Structure and properties are stored under the same UniqName. Two screens that share a
         ' UniqName overwrite each other's saved layout.
-        WelmeviaLibrary.JanusGridEX.Save_GridStructure(ConnectionStringValue, UniqName_, Grid_EX_)
-        WelmeviaLibrary.JanusGridEX.Save_Properties(ConnectionStringValue, UniqName_, Grid_EX_)
-        WelmeviaLibrary.Msg.Info(msgInfo, titleInfo)
+        AmirLibrary.JanusGridEX.Save_GridStructure(ConnectionStringValue, UniqName_, Grid_EX_)
+        AmirLibrary.JanusGridEX.Save_Properties(ConnectionStringValue, UniqName_, Grid_EX_)
+        AmirLibrary.Msg.Info(msgInfo, titleInfo)
     End Sub
 
 #End Region
@@ -940,10 +940,10 @@ Public Class ucGridToolBar
         ' on save. The grid on screen is left unchanged; the default layout appears only when the
         ' form is reopened and UserControl_Load runs again. That is why the message asks the user
         ' to close the form.
-        WelmeviaLibrary.JanusGridEX.Delete_OneSchema(ConnectionStringValue, UniqName_)
-        WelmeviaLibrary.JanusGridEX.Delete_OneSchemaProperties(ConnectionStringValue, UniqName_)
+        AmirLibrary.JanusGridEX.Delete_OneSchema(ConnectionStringValue, UniqName_)
+        AmirLibrary.JanusGridEX.Delete_OneSchemaProperties(ConnectionStringValue, UniqName_)
 
-        WelmeviaLibrary.Msg.Info(msgInfo, titleInfo)
+        AmirLibrary.Msg.Info(msgInfo, titleInfo)
 
     End Sub
 

@@ -1,4 +1,4 @@
-Imports WelmeviaLibrary
+Imports AmirLibrary
 Imports System.Math
 <System.Drawing.ToolboxBitmap(GetType(ucWhereBuilder), "ucWhereBuilder.bmp")> _
 Public Class ucWhereBuilder

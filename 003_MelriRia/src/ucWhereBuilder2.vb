@@ -1,5 +1,5 @@
 Imports DevComponents.DotNetBar
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary.AmirValidation
 Imports Janus.Data
 Imports Janus.Windows.GridEX
 
