@@ -33,11 +33,25 @@ Namespace AmirSQL
             Return cmd
         End Function
 
+        ''' <summary>WhereClause may name parameters, which the caller adds.</summary>
+        Public Function Build_SelectAll_Command(ByVal TableName As String, ByVal WhereClause As String) As SqlCommand
+            Return New SqlCommand("SELECT * FROM " & TableName & " WHERE " & WhereClause)
+        End Function
+
         Private Sub Add_Parameters(ByVal cmd As SqlCommand, ByVal Fields() As Object, ByVal Values() As Object)
             For i = 0 To Fields.Length - 1
                 cmd.Parameters.AddWithValue("@" & Fields(i).ToString, If(Values(i), DBNull.Value))
             Next
         End Sub
+
+    End Module
+
+    Public Module General
+
+        ''' <summary>A new key for a row's UniqueIdentifierValue.</summary>
+        Public Function Get_UniqueIdentifier() As Guid
+            Return Guid.NewGuid
+        End Function
 
     End Module
 

@@ -1,18 +1,18 @@
 Namespace Common
 
-    Public Module Common
+    Public NotInheritable Class Common
 
         ''' <summary>Switches typing to an installed English keyboard; without one nothing changes.</summary>
-        Public Sub Set_Application_CurrentLanguageToEnglish()
+        Public Shared Sub Set_Application_CurrentLanguageToEnglish()
             Set_InputLanguage("en")
         End Sub
 
         ''' <summary>Switches typing to an installed Persian keyboard; without one nothing changes.</summary>
-        Public Sub Set_Application_CurrentLanguageToFarsi()
+        Public Shared Sub Set_Application_CurrentLanguageToFarsi()
             Set_InputLanguage("fa")
         End Sub
 
-        Private Sub Set_InputLanguage(ByVal LanguageName As String)
+        Private Shared Sub Set_InputLanguage(ByVal LanguageName As String)
             For Each lang As InputLanguage In InputLanguage.InstalledInputLanguages
                 If lang.Culture.TwoLetterISOLanguageName = LanguageName Then
                     InputLanguage.CurrentInputLanguage = lang
@@ -21,6 +21,6 @@ Namespace Common
             Next
         End Sub
 
-    End Module
+    End Class
 
 End Namespace

@@ -1,29 +1,38 @@
 ''' <summary>
 ''' Right-to-left message boxes. Each returns the button the user pressed.
 ''' </summary>
-Public Module Msg
+Public NotInheritable Class Msg
 
     Private Const Rtl As MsgBoxStyle = MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading
 
-    Public Function Err(ByVal Text As String, Optional ByVal Title As String = "خطا") As MsgBoxResult
+    ''' <summary>Without arguments Err is Visual Basic's own error object, so files that import Msg still read Err.Number and Err.Description.</summary>
+    Public Shared Function Err() As ErrObject
+        Return Information.Err
+    End Function
+
+    Public Shared Function Err(ByVal Text As String, ByVal Title As String) As MsgBoxResult
         Return MsgBox(Text, MsgBoxStyle.Critical Or Rtl, Title)
     End Function
 
-    Public Function Info(ByVal Text As String, Optional ByVal Title As String = "توجه") As MsgBoxResult
+    Public Shared Function Info(ByVal Text As String, ByVal Title As String) As MsgBoxResult
         Return MsgBox(Text, MsgBoxStyle.Information Or Rtl, Title)
     End Function
 
-    Public Function Question(ByVal Text As String, Optional ByVal Title As String = "تایید عملیات") As MsgBoxResult
+    Public Shared Function Question(ByVal Text As String, ByVal Title As String) As MsgBoxResult
         Return MsgBox(Text, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or Rtl, Title)
     End Function
 
     ''' <summary>No is the default button, so a hasty Enter deletes nothing.</summary>
-    Public Function Delete(ByVal Text As String, Optional ByVal Title As String = "تائید حذف") As MsgBoxResult
+    Public Shared Function Delete(ByVal Text As String, ByVal Title As String) As MsgBoxResult
         Return MsgBox(Text, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or Rtl, Title)
     End Function
 
+    Public Shared Function ErrMsg(ByVal Text As String) As MsgBoxResult
+        Return Err(Text, "خطا")
+    End Function
+
     ''' <summary>Shows a database error already put in words by GetFarsiException.</summary>
-    Public Function ErrSql(ByVal Text As String) As MsgBoxResult
+    Public Shared Function ErrSql(ByVal Text As String) As MsgBoxResult
         Return Err(Text, "خطای پایگاه داده")
     End Function
 
@@ -31,7 +40,7 @@ Public Module Msg
     ''' The Persian text for the database errors a user can cause; any other error keeps its own
     ''' message.
     ''' </summary>
-    Public Function GetFarsiException(ByVal ex As Exception) As String
+    Public Shared Function GetFarsiException(ByVal ex As Exception) As String
         Dim sqlEx = TryCast(ex, SqlClient.SqlException)
         If sqlEx Is Nothing Then Return ex.Message
         Select Case sqlEx.Number
@@ -47,4 +56,4 @@ Public Module Msg
         Return ex.Message
     End Function
 
-End Module
+End Class

@@ -6,12 +6,12 @@ Namespace AmirValidation
     ''' </summary>
     Public Module Validating
 
-        Public Function GetNumericValue(ByVal Value As Object, ByVal DefaultValue As Decimal) As Decimal
+        Public Function GetNumericValue(ByVal Value As Object, Optional ByVal DefaultValue As Decimal = 0) As Decimal
             If Value Is Nothing OrElse IsDBNull(Value) OrElse Not IsNumeric(Value) Then Return DefaultValue
             Return CDec(Value)
         End Function
 
-        Public Function GetStringValue(ByVal Value As Object, ByVal DefaultValue As String) As String
+        Public Function GetStringValue(ByVal Value As Object, Optional ByVal DefaultValue As String = "") As String
             If Value Is Nothing OrElse IsDBNull(Value) Then Return DefaultValue
             Return Value.ToString
         End Function
@@ -25,43 +25,80 @@ Namespace AmirValidation
             End Try
         End Function
 
-        ''' <summary>Runs of blanks inside the text become one blank.</summary>
         Public Function GetRemoveExtraBlank(ByVal Text As String) As String
-            If Text Is Nothing Then Return ""
-            Return Text_RegEx.Replace(Text, " ")
+            Return Text.RemoveExtraBlank
         End Function
-        Private ReadOnly Text_RegEx As New System.Text.RegularExpressions.Regex(" {2,}")
-
-        ' Persian and Arabic keyboards give different letters for Yeh and Kaf. A search tries the
-        ' text with both letters Persian or Arabic, or with only one of the two changed.
-        Private Const FaYeh As Char = ChrW(&H6CC), ArYeh As Char = ChrW(&H64A), FaKaf As Char = ChrW(&H6A9), ArKaf As Char = ChrW(&H643)
 
         Public Function GetFarsi(ByVal Text As String) As String
-            Return GetFarsi2(GetFarsi3(Text))
+            Return Text.ToFarsi
         End Function
 
-        ''' <summary>Only Yeh is made Persian.</summary>
         Public Function GetFarsi2(ByVal Text As String) As String
-            Return GetStringValue(Text, "").Replace(ArYeh, FaYeh)
+            Return Text.ToFarsi2
         End Function
 
-        ''' <summary>Only Kaf is made Persian.</summary>
         Public Function GetFarsi3(ByVal Text As String) As String
-            Return GetStringValue(Text, "").Replace(ArKaf, FaKaf)
+            Return Text.ToFarsi3
         End Function
 
         Public Function GetArabic(ByVal Text As String) As String
-            Return GetArabic2(GetArabic3(Text))
+            Return Text.ToArabic
         End Function
 
-        ''' <summary>Only Yeh is made Arabic.</summary>
         Public Function GetArabic2(ByVal Text As String) As String
-            Return GetStringValue(Text, "").Replace(FaYeh, ArYeh)
+            Return Text.ToArabic2
         End Function
 
-        ''' <summary>Only Kaf is made Arabic.</summary>
         Public Function GetArabic3(ByVal Text As String) As String
-            Return GetStringValue(Text, "").Replace(FaKaf, ArKaf)
+            Return Text.ToArabic3
+        End Function
+
+    End Module
+
+    ''' <summary>
+    ''' The same text helpers as extensions of String. Persian and Arabic keyboards give different
+    ''' letters for Yeh and Kaf, so a search tries the text with both letters Persian or Arabic
+    ''' (ToFarsi, ToArabic), with only Yeh changed (…2) or with only Kaf changed (…3).
+    ''' </summary>
+    Public Module Extending
+
+        Private Const FaYeh As Char = ChrW(&H6CC), ArYeh As Char = ChrW(&H64A), FaKaf As Char = ChrW(&H6A9), ArKaf As Char = ChrW(&H643)
+
+        ''' <summary>Runs of blanks inside the text become one blank.</summary>
+        <Runtime.CompilerServices.Extension>
+        Public Function RemoveExtraBlank(ByVal Text As String) As String
+            Return Text_RegEx.Replace(If(Text, ""), " ")
+        End Function
+        Private ReadOnly Text_RegEx As New System.Text.RegularExpressions.Regex(" {2,}")
+
+        <Runtime.CompilerServices.Extension>
+        Public Function ToFarsi(ByVal Text As String) As String
+            Return Text.ToFarsi2.ToFarsi3
+        End Function
+
+        <Runtime.CompilerServices.Extension>
+        Public Function ToFarsi2(ByVal Text As String) As String
+            Return If(Text, "").Replace(ArYeh, FaYeh)
+        End Function
+
+        <Runtime.CompilerServices.Extension>
+        Public Function ToFarsi3(ByVal Text As String) As String
+            Return If(Text, "").Replace(ArKaf, FaKaf)
+        End Function
+
+        <Runtime.CompilerServices.Extension>
+        Public Function ToArabic(ByVal Text As String) As String
+            Return Text.ToArabic2.ToArabic3
+        End Function
+
+        <Runtime.CompilerServices.Extension>
+        Public Function ToArabic2(ByVal Text As String) As String
+            Return If(Text, "").Replace(FaYeh, ArYeh)
+        End Function
+
+        <Runtime.CompilerServices.Extension>
+        Public Function ToArabic3(ByVal Text As String) As String
+            Return If(Text, "").Replace(FaKaf, ArKaf)
         End Function
 
     End Module

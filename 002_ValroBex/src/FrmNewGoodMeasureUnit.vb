@@ -49,9 +49,9 @@ Public Class FrmNewGoodMeasureUnit
             Dim Obj As Good = New Good
             Dim Dt = Obj.Select_By_RowID(Good_ID_)
             If Dt.Rows.Count > 0 Then
-                txtRowCode_Good.Text = Validating.GetStringValue(Dt.Rows(0)("RowCode"), "")
-                txtRowName_Good.Text = Validating.GetStringValue(Dt.Rows(0)("RowName"), "")
-                Main_MeasureUnit_ID_ = CLng(Validating.GetStringValue(Dt.Rows(0)("Main_MeasureUnit_ID"), ""))
+                txtRowCode_Good.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0)("RowCode"), "")
+                txtRowName_Good.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0)("RowName"), "")
+                Main_MeasureUnit_ID_ = CLng(AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0)("Main_MeasureUnit_ID"), ""))
             End If
             Dt.Dispose()
             Obj = Nothing
@@ -61,7 +61,7 @@ Public Class FrmNewGoodMeasureUnit
             Dim Obj2 As MeasureUnit = New MeasureUnit
             Dim Dt2 = Obj2.Select_By_RowID(Main_MeasureUnit_ID_)
             If Dt2.Rows.Count > 0 Then
-                txtMain_MeasureUnit_ID_N.Text = Validating.GetStringValue(Dt2.Rows(0)("RowName"), "")
+                txtMain_MeasureUnit_ID_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt2.Rows(0)("RowName"), "")
             End If
             Dt2.Dispose()
             Obj2 = Nothing
@@ -251,7 +251,7 @@ Public Class FrmNewGoodMeasureUnit
         Dim ObjGood As Good = New Good
         Dt = ObjGood.Select_By_RowID(Good_ID_)
         If Dt.Rows.Count > 0 Then
-            Main_MeasureUnit_ID = CType(Validating.GetNumericValue(Dt.Rows(0)("Main_MeasureUnit_ID"), -1), Long)
+            Main_MeasureUnit_ID = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt.Rows(0)("Main_MeasureUnit_ID"), -1), Long)
         End If
         If Main_MeasureUnit_ID = ucfMeasureUnit_ID.ReturnId Then
             Msg.Err("واحد اندازه گیری فرعی و واحد اندازه گیری اصلی نمی توانند یکی باشند", "خطا")
@@ -294,11 +294,11 @@ Public Class FrmNewGoodMeasureUnit
         ' count as duplicates. Empty codes are skipped. The first duplicate found stops the
         ' search, and the grid moves to that row.
         For i As Integer = 0 To GridEX1.RowCount - 1
-            Dim CurentCode_ = Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")
+            Dim CurentCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")
             If CurentCode_.Trim.Length > 0 Then
                 For j As Integer = 0 To GridEX1.RowCount - 1
                     If i <> j Then
-                        Dim RowCode_ = Validating.GetStringValue(GridEX1.GetRow(j).Cells("RowCode").Value, "")
+                        Dim RowCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(j).Cells("RowCode").Value, "")
                         If CurentCode_.ToUpper = RowCode_.ToUpper Then
                             Result = False
                             GridEX1.Focus()
@@ -322,8 +322,8 @@ Public Class FrmNewGoodMeasureUnit
         ' Each non-empty barcode must not already be used by another measure unit row in the
         ' coding systems table.
         For i As Integer = 0 To GridEX1.RowCount - 1
-            Dim Coe_ = Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")
-            Dim CodSysName_ = Validating.GetStringValue(GridEX1.GetRow(i).Cells("CodingSystems_ID_N").Value, "")
+            Dim Coe_ = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")
+            Dim CodSysName_ = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(i).Cells("CodingSystems_ID_N").Value, "")
             If Coe_.Trim.Length > 0 Then
                 If Not CodingSystems.IsUnique_RowCode(Coe_, RowID_) Then
                     Msg.Err("بارکد وارد شده برای سیستم کدینگ" & vbNewLine & _
@@ -338,8 +338,8 @@ Public Class FrmNewGoodMeasureUnit
         Next
         ' Each non-empty barcode also must not match a barcode stored on a good itself.
         For i As Integer = 0 To GridEX1.RowCount - 1
-            Dim Coe_ = Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")
-            Dim CodSysName_ = Validating.GetStringValue(GridEX1.GetRow(i).Cells("CodingSystems_ID_N").Value, "")
+            Dim Coe_ = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")
+            Dim CodSysName_ = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(i).Cells("CodingSystems_ID_N").Value, "")
             If Coe_.Trim.Length > 0 Then
                 If CodingSystems.IsExist_RowCode_In_Good(Coe_) Then
                     Msg.Err("بارکد وارد شده برای سیستم کدینگ" & vbNewLine & _
@@ -404,8 +404,8 @@ Public Class FrmNewGoodMeasureUnit
                 ' empty codes when checking uniqueness.
                 For i As Integer = 0 To GridEX1.RowCount - 1
                     If ObjM_CS.Insert_(RowID, _
-                                       CLng(Validating.GetNumericValue(GridEX1.GetRow(i).Cells("RowID").Value, -1)), _
-                                       Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")) = False Then
+                                       CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("RowID").Value, -1)), _
+                                       AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")) = False Then
                         Status = False
                         Exit For
                     End If
@@ -466,8 +466,8 @@ Public Class FrmNewGoodMeasureUnit
             If Status = True Then
                 For i As Integer = 0 To GridEX1.RowCount - 1
                     If ObjM_CS.Insert_(RowID_, _
-                                       CLng(Validating.GetNumericValue(GridEX1.GetRow(i).Cells("RowID").Value, -1)), _
-                                       Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")) = False Then
+                                       CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.GetRow(i).Cells("RowID").Value, -1)), _
+                                       AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(i).Cells("RowCode").Value, "")) = False Then
                         Status = False
                         Exit For
                     End If
@@ -502,14 +502,14 @@ Public Class FrmNewGoodMeasureUnit
             Dim Dt As New DataTable
             Dt = Obj.Select_By_RowID(RowID_)
             If Dt.Rows.Count > 0 Then
-                Good_ID_ = CType(Validating.GetNumericValue(Dt.Rows(0)("Good_ID"), -1), Long)
-                txtRowDesc.Text = Validating.GetStringValue(Dt.Rows(0)("RowDesc"), "")
-                chkIsActive.Checked = Validating.GetBooleanValue(Dt.Rows(0)("IsActive"), False)
+                Good_ID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt.Rows(0)("Good_ID"), -1), Long)
+                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0)("RowDesc"), "")
+                chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(Dt.Rows(0)("IsActive"), False)
 
-                ucfMeasureUnit_ID.ID = CDbl(Validating.GetNumericValue(Dt.Rows(0)("MeasureUnit_ID"), -1))
-                txtTransformRatio.Text = Validating.GetStringValue(Dt.Rows(0)("TransformRatio"), "")
-                ucmPurchasePrice.Value = CDec(Validating.GetNumericValue(Dt.Rows(0)("PurchasePrice"), 0))
-                ucmSalePrice.Value = CDec(Validating.GetNumericValue(Dt.Rows(0)("SalePrice"), 0))
+                ucfMeasureUnit_ID.ID = CDbl(AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt.Rows(0)("MeasureUnit_ID"), -1))
+                txtTransformRatio.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0)("TransformRatio"), "")
+                ucmPurchasePrice.Value = CDec(AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt.Rows(0)("PurchasePrice"), 0))
+                ucmSalePrice.Value = CDec(AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt.Rows(0)("SalePrice"), 0))
             End If
             Dt.Dispose()
             Obj = Nothing

@@ -44,9 +44,9 @@ Public Class FrmNewProductionFormula
             ' If no product row is found, Main_MeasureUnit_ID_ keeps its previous value, and the
             ' unit lookup below uses that value.
             If dt.Rows.Count > 0 Then
-                txtRowCode_Good.Text = Validating.GetStringValue(dt.Rows(0).Item("RowCode"))
-                txtRowName_Good.Text = Validating.GetStringValue(dt.Rows(0).Item("RowName"))
-                Main_MeasureUnit_ID_ = Validating.GetStringValue(dt.Rows(0).Item("Main_MeasureUnit_ID"))
+                txtRowCode_Good.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowCode"))
+                txtRowName_Good.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"))
+                Main_MeasureUnit_ID_ = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("Main_MeasureUnit_ID"))
             End If
             dt.Dispose()
             g = Nothing
@@ -55,7 +55,7 @@ Public Class FrmNewProductionFormula
             Dim mnu As New MeasureUnit
             dt_M_N_U = mnu.Select_By_RowID(Main_MeasureUnit_ID_)
             If dt_M_N_U.Rows.Count > 0 Then
-                txtMain_MeasureUnit_ID_N_Product.Text = Validating.GetStringValue(dt_M_N_U.Rows(0).Item("RowName"))
+                txtMain_MeasureUnit_ID_N_Product.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_M_N_U.Rows(0).Item("RowName"))
             End If
             dt_M_N_U.Dispose()
             mnu = Nothing
@@ -151,7 +151,7 @@ Public Class FrmNewProductionFormula
 
             If dt.Rows.Count > 0 Then
                 ' A missing or non-numeric unit id becomes -1.
-                Main_MeasureUnit_ID = Validating.GetNumericValue(dt.Rows(0).Item("Main_MeasureUnit_ID"), -1)
+                Main_MeasureUnit_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Main_MeasureUnit_ID"), -1)
             End If
             dt.Dispose()
             Good = Nothing
@@ -159,7 +159,7 @@ Public Class FrmNewProductionFormula
             Dim mnu As New MeasureUnit
             dt_M_N_U = mnu.Select_By_RowID(Main_MeasureUnit_ID)
             If dt_M_N_U.Rows.Count > 0 Then
-                txtMainMasureUnit_ID_N_Primary.Text = Validating.GetStringValue(dt_M_N_U.Rows(0).Item("RowName"))
+                txtMainMasureUnit_ID_N_Primary.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_M_N_U.Rows(0).Item("RowName"))
             End If
             dt_M_N_U.Dispose()
             mnu = Nothing
@@ -352,10 +352,10 @@ Public Class FrmNewProductionFormula
             Dim ProductionFormula_ As New ProductionFormula, dt As New DataTable
             dt = ProductionFormula_.Select_By_RowID(RowID_)
             If dt.Rows.Count > 0 Then
-                last_productionFormula_Good_ID = Validating.GetNumericValue(dt.Rows(0).Item("Product_Good_ID"))
-                txtRowDesc.Text = Validating.GetStringValue(dt.Rows(0).Item("RowDesc"))
-                ucfGood.ID = Validating.GetNumericValue(dt.Rows(0).Item("Primary_Good_ID"))
-                txtConsumeValue.Text = Validating.GetStringValue(dt.Rows(0).Item("ConsumeValue"))
+                last_productionFormula_Good_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Product_Good_ID"))
+                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"))
+                ucfGood.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Primary_Good_ID"))
+                txtConsumeValue.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("ConsumeValue"))
             End If
             dt.Dispose()
             ProductionFormula_ = Nothing

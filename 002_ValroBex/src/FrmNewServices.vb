@@ -154,9 +154,9 @@ Public Class FrmNewServices
 
         ' The trimmed text is written back to the boxes, so the checks below and the saved values
         ' all use the trimmed text.
-        txtRowCode.Text = Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
+        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         If txtRowCode.Text.Trim = "" Then
             Msg.Err("کد را وارد کنید", "خطا")
@@ -322,12 +322,12 @@ Public Class FrmNewServices
             Dim DT_ As New DataTable : DT_ = M.Select_By_RowID(Me.RowID_)
 
             If DT_.Rows.Count > 0 Then
-                txtRowCode.Text = Validating.GetStringValue(DT_.Rows(0)("RowCode"), "")
-                txtRowName.Text = Validating.GetStringValue(DT_.Rows(0)("RowName"), "")
-                txtRowDesc.Text = Validating.GetStringValue(DT_.Rows(0)("RowDesc"), "")
-                chkIsActive.Checked = Validating.GetBooleanValue(DT_.Rows(0)("IsActive"), False)
-                ucmPurchasePrice.Value = Validating.GetNumericValue(DT_.Rows(0)("PurchasePrice"), 0D)
-                ucmSalePrice.Value = Validating.GetNumericValue(DT_.Rows(0)("SalePrice"), 0D)
+                txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("RowCode"), "")
+                txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("RowName"), "")
+                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("RowDesc"), "")
+                chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(DT_.Rows(0)("IsActive"), False)
+                ucmPurchasePrice.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_.Rows(0)("PurchasePrice"), 0D)
+                ucmSalePrice.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_.Rows(0)("SalePrice"), 0D)
 
             End If
 

@@ -171,8 +171,8 @@ Public Class FrmNewTaxGroupGood
         Dim _Obj As New Salesroom.TaxGroupGood
 
         ' Extra blanks are removed here, so the saved text matches what the user then sees.
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         If txtRowName.Text.Trim = "" Then
             Msg.Err("نام گروه را وارد کنید", "خطا")

@@ -178,8 +178,8 @@ Public Class FrmNewWarehouse
 
         ' The normalized text is written back to the boxes. INSERT_ and UPDATE_ read the boxes
         ' again, so the value saved is the value that was checked.
-        Me.txtRowName.Text = Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
-        Me.txtRowDesc.Text = Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
+        Me.txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
+        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
 
         If Me.txtRowName.Text.Trim = "" Then
             Msg.Err("نام انبار را وارد کنید", "خطا")
@@ -270,9 +270,9 @@ Public Class FrmNewWarehouse
 
             Dt = Warehouse.Select_By_RowID(Me.RowID_)
             If Dt.Rows.Count > 0 Then
-                Me.txtRowName.Text = Validating.GetStringValue(Dt.Rows(0).Item("RowName"), "")
-                Me.txtRowDesc.Text = Validating.GetStringValue(Dt.Rows(0).Item("RowDesc"), "")
-                Me.chkIsActive.Checked = Validating.GetBooleanValue(Dt.Rows(0).Item("IsActive"), False)
+                Me.txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0).Item("RowName"), "")
+                Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0).Item("RowDesc"), "")
+                Me.chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(Dt.Rows(0).Item("IsActive"), False)
             End If
             Dt.Dispose()
             Warehouse = Nothing

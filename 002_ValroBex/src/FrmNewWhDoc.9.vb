@@ -312,13 +312,13 @@ Partial Public Class FrmNewWhDoc
 
             ' An empty RowID gives -1, which matches no row. The UPDATE then affects nothing and
             ' the method returns False.
-            Dim RowID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1))
+            Dim RowID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1))
 
-            Dim Good_ID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1))
-            Dim MeasureUnit_ID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1))
-            Dim Main_MeasureUnit_ID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1))
+            Dim Good_ID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1))
+            Dim MeasureUnit_ID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1))
+            Dim Main_MeasureUnit_ID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1))
 
-            Dim Quantity_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
+            Dim Quantity_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
             ' A negative quantity is stored as 0, so all derived amounts become 0.
             If Quantity_ < 0 Then Quantity_ = 0
 
@@ -329,16 +329,16 @@ Partial Public Class FrmNewWhDoc
             ' with ratio 12 gives 36. A missing ratio gives 0.
             If MeasureUnit_ID_ <> Main_MeasureUnit_ID_ Then
                 Dim _GoodMeasureUnit As New GoodMeasureUnit
-                Dim TransformRatio_ As Decimal = Validating.GetNumericValue(_GoodMeasureUnit.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
+                Dim TransformRatio_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(_GoodMeasureUnit.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
                 CalculatedQuantity_ = Quantity_ * TransformRatio_
                 _GoodMeasureUnit = Nothing
             End If
 
-            Dim UnitPrice_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("UnitPrice").Value, 0)
+            Dim UnitPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("UnitPrice").Value, 0)
 
             'Validating DiscountPercent
-            Dim DiscountPercent_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("DiscountPercent").Value, 0)
-            Dim DiscountPrice_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("DiscountPrice").Value, 0)
+            Dim DiscountPercent_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("DiscountPercent").Value, 0)
+            Dim DiscountPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("DiscountPrice").Value, 0)
 
             ' The stored DiscountPrice is recalculated only when a percent is set. With a percent
             ' of 0, the amount already in the grid is kept as a fixed price discount.
@@ -352,7 +352,7 @@ Partial Public Class FrmNewWhDoc
             End If
 
             'Validating TaxPercent
-            Dim TaxPercent_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("TaxPercent").Value, 0)
+            Dim TaxPercent_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("TaxPercent").Value, 0)
             If TaxPercent_ > 100 Then TaxPercent_ = 100
 
             'Calculating TaxPrice
@@ -361,7 +361,7 @@ Partial Public Class FrmNewWhDoc
             'Calculating TotalPrice
             Dim TotalPrice_ As Decimal = ((UnitPrice_ * Quantity_) - DiscountPrice_) + TaxPrice_
 
-            Dim PurchaseUnitPrice_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("PurchaseUnitPrice").Value, 0)
+            Dim PurchaseUnitPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("PurchaseUnitPrice").Value, 0)
             Dim PurchaseTotalPrice_ As Decimal = PurchaseUnitPrice_ * Quantity_
 
             ' QuantityInUnitPrice is the gross amount before discount and tax. For example, 2,500
@@ -431,19 +431,19 @@ Partial Public Class FrmNewWhDoc
             Dim cols() As Object
             Dim vals() As Object
 
-            Dim RowID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1))
+            Dim RowID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1))
 
-            Dim Good_ID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1))
-            Dim MeasureUnit_ID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1))
-            Dim Main_MeasureUnit_ID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1))
+            Dim Good_ID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Good_ID").Value, -1))
+            Dim MeasureUnit_ID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("MeasureUnit_ID").Value, -1))
+            Dim Main_MeasureUnit_ID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Main_MeasureUnit_ID").Value, -1))
 
-            Dim Quantity_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
+            Dim Quantity_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, 0)
 
             'Calculate CalculatedQuantity_
             Dim CalculatedQuantity_ As Decimal = Quantity_
             If MeasureUnit_ID_ <> Main_MeasureUnit_ID_ Then
                 Dim _GoodMeasureUnit As New GoodMeasureUnit
-                Dim TransformRatio_ As Decimal = Validating.GetNumericValue(_GoodMeasureUnit.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
+                Dim TransformRatio_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(_GoodMeasureUnit.Get_TransformRatio(Good_ID_, MeasureUnit_ID_), 0)
                 CalculatedQuantity_ = Quantity_ * TransformRatio_
                 _GoodMeasureUnit = Nothing
             End If
@@ -452,8 +452,8 @@ Partial Public Class FrmNewWhDoc
             Dim UnitPrice_ As Decimal = CDec(Get_UnitPrice(Good_ID_, MeasureUnit_ID_))
 
             'Validating DiscountPercent
-            Dim DiscountPercent_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("DiscountPercent").Value, 0)
-            Dim DiscountPrice_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("DiscountPrice").Value, 0)
+            Dim DiscountPercent_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("DiscountPercent").Value, 0)
+            Dim DiscountPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("DiscountPrice").Value, 0)
 
             If DiscountPercent_ > 0 Then
                 If DiscountPercent_ > 100 Then DiscountPercent_ = 100
@@ -463,7 +463,7 @@ Partial Public Class FrmNewWhDoc
             End If
 
             'Validating TaxPercent
-            Dim TaxPercent_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("TaxPercent").Value, 0)
+            Dim TaxPercent_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("TaxPercent").Value, 0)
             If TaxPercent_ > 100 Then TaxPercent_ = 100
 
             'Calculating TaxPrice
@@ -475,11 +475,11 @@ Partial Public Class FrmNewWhDoc
             'Calculating Purchase Price_ in relation to selected MeasureUnit
             Dim _Good As New Good
 
-            Dim PurchaseUnitPrice_ As Decimal = Validating.GetNumericValue(_Good.Get_PurchasePrice(Good_ID_, MeasureUnit_ID_), 0)
+            Dim PurchaseUnitPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(_Good.Get_PurchasePrice(Good_ID_, MeasureUnit_ID_), 0)
             Dim PurchaseTotalPrice_ As Decimal = PurchaseUnitPrice_ * Quantity_
 
             ' -1 is stored as SaleUnitPrice when no sale price is found for this unit.
-            Dim SalePrice_ As Decimal = Validating.GetNumericValue(_Good.Get_SalePrice(Good_ID_, MeasureUnit_ID_), -1)
+            Dim SalePrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(_Good.Get_SalePrice(Good_ID_, MeasureUnit_ID_), -1)
 
             Dim QuantityInUnitPrice_ As Decimal = UnitPrice_ * Quantity_
             _Good = Nothing
@@ -557,18 +557,18 @@ Partial Public Class FrmNewWhDoc
             Dim cols() As Object
             Dim vals() As Object
 
-            Dim RowID_ As Int64 = CLng(Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1))
+            Dim RowID_ As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("RowID").Value, -1))
 
-            Dim UnitPrice_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("UnitPrice").Value, -1)
+            Dim UnitPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("UnitPrice").Value, -1)
             ' Assigning Nothing to a Decimal gives 0, not NULL. A missing or negative price is
             ' therefore stored as 0.
             If UnitPrice_ < 0 Then UnitPrice_ = Nothing
 
-            Dim Quantity_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, -1)
+            Dim Quantity_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("Quantity").Value, -1)
 
             'Validating DiscountPercent
-            Dim DiscountPercent_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("DiscountPercent").Value, 0)
-            Dim DiscountPrice_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("DiscountPrice").Value, 0)
+            Dim DiscountPercent_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("DiscountPercent").Value, 0)
+            Dim DiscountPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("DiscountPrice").Value, 0)
 
             If DiscountPercent_ > 0 Then
                 If DiscountPercent_ > 100 Then DiscountPercent_ = 100
@@ -578,14 +578,14 @@ Partial Public Class FrmNewWhDoc
             End If
 
             'Validating TaxPercent
-            Dim TaxPercent_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("TaxPercent").Value, 0)
+            Dim TaxPercent_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("TaxPercent").Value, 0)
             If TaxPercent_ > 100 Then TaxPercent_ = 100
 
             'Calculating TaxPrice
             Dim TaxPrice_ As Decimal = (TaxPercent_ * (UnitPrice_ * Quantity_)) / 100
 
             ' The purchase unit price is taken from the grid as is. Only its total is recomputed.
-            Dim PurchaseUnitPrice_ As Decimal = Validating.GetNumericValue(GridEXRow_.Cells("PurchaseUnitPrice").Value, 0)
+            Dim PurchaseUnitPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXRow_.Cells("PurchaseUnitPrice").Value, 0)
             Dim PurchaseTotalPrice_ As Decimal = PurchaseUnitPrice_ * Quantity_
 
             'Calculating TotalPrice

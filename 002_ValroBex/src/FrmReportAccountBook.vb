@@ -290,7 +290,7 @@ Public Class FrmReportAccountBook
             If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
             If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
             ' A RowID cell that is not numeric gives -1.
-            current_RowID = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Catch ex As Exception
             SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
             SR_Common.ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Sub Set_current_RowID()", Err.Description)

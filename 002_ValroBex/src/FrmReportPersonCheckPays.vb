@@ -227,7 +227,7 @@ Public Class FrmReportPersonCheckPays
         ' If no data row is current, current_RowID stays -1.
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' An empty or non-numeric RowID cell becomes -1.
-        current_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
     Private Sub SetFastReportDataTable()
         Dim temp As DataTable
@@ -284,7 +284,7 @@ Public Class FrmReportPersonCheckPays
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A RowID of -1 is passed on when the cell has no numeric value.
-        Dim RowID As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        Dim RowID As Int64 = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
         With New FrmNewChequePayH
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View

@@ -254,7 +254,7 @@ Public Class FrmReportPersonInvoices
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         '----------------------------------
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
     Private Sub SetFastReportDataTable()
@@ -316,15 +316,15 @@ Public Class FrmReportPersonInvoices
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         '---------------------------------------
-        Dim RowID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ' Both document types stay None when no header row is found for the RowID.
         Dim Fix_WhDocType1_ID As Int32 = CType(Enums.Fix_WhDocType1.None, Int32)
         Dim Fix_WhDocType2 As Enums.Fix_WhDocType2 = CType(Enums.Fix_WhDocType2.None, Int32)
         With New Salesroom.WhDocH
             Dim dt As DataTable = .Select_By_RowID(RowID)
             If dt.Rows.Count > 0 Then
-                Fix_WhDocType1_ID = Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType1_ID"), 0)
-                Fix_WhDocType2 = Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType2_ID"), 0)
+                Fix_WhDocType1_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType1_ID"), 0)
+                Fix_WhDocType2 = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Fix_WhDocType2_ID"), 0)
             End If
         End With
         '----------------------------------------------

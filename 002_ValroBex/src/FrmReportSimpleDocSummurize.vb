@@ -262,7 +262,7 @@ Public Class FrmReportSimpleDocSummurize
         ElseIf GridEX1.CurrentRow.RowIndex < 0 Then
             Exit Sub
         End If
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         Dim dt As DataTable = dt_.Copy

@@ -182,7 +182,7 @@ Public Class FrmReportStockOneGood
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A RowID cell that cannot be read as a number gives -1.
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub Fill_Combo()
 
@@ -200,8 +200,8 @@ Public Class FrmReportStockOneGood
             ' If no product matches Good_ID_, both text boxes are left as they are.
             If dt_.Rows.Count > 0 Then
 
-                txtRowCode.Text = Validating.GetStringValue(dt_.Rows.Item(0).Item("RowCode"), String.Empty)
-                txtRowName.Text = Validating.GetStringValue(dt_.Rows.Item(0).Item("RowName"), String.Empty)
+                txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows.Item(0).Item("RowCode"), String.Empty)
+                txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows.Item(0).Item("RowName"), String.Empty)
 
             End If
 

@@ -228,7 +228,7 @@ Public Class FrmSelectChequeRecH_5
         ''''''''''''''''''''''''''''''''''''''''''
 
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        Dim ChequeRecH_ID_ As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim ChequeRecH_ID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' Is_Access_EditOtherUsersRecords
@@ -363,7 +363,7 @@ Public Class FrmSelectChequeRecH_5
         If IsNothing(GridEX1.CurrentRow) = True Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
         ''''''''''''''''''''''''''''''''''''''''''''''
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -431,7 +431,7 @@ Public Class FrmSelectChequeRecH_5
         Dim ChequeRecH_ID_ As Int64 = -1
         If IsNothing(GridEX1.CurrentRow) = False Then
             If GridEX1.CurrentRow.RowIndex >= 0 Then
-                ChequeRecH_ID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+                ChequeRecH_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             End If
         End If
 
@@ -462,7 +462,7 @@ Public Class FrmSelectChequeRecH_5
         If IsNothing(GridEX1.CurrentRow) = True Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
-        Dim ChequeRecH_ID_ As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim ChequeRecH_ID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Dim NewForm As New FrmNewChequeRecH
@@ -504,7 +504,7 @@ Public Class FrmSelectChequeRecH_5
         Dim Result As Boolean = False
         Dim SucceedFlag As Boolean = True
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        Dim ChequeRecH_ID_ As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim ChequeRecH_ID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' Is_Access_EditOtherUsersRecords
         If Functions.IsAccess_EditOtherUsersRecords("ChequeRecH", ChequeRecH_ID_, True) = False Then
@@ -522,9 +522,9 @@ Public Class FrmSelectChequeRecH_5
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Dim Message As String = ""
         Message += "آیا از لغو آخرین عملیات انجام گرفته بر روی چک انتخاب شده مطمئن هستید" & vbCrLf & vbCrLf
-        Message += "شماره چک : " & Validating.GetStringValue(GridEX1.CurrentRow.Cells("PageSerial").Value, "") & vbCrLf
+        Message += "شماره چک : " & AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("PageSerial").Value, "") & vbCrLf
         ' The price is shown with thousands separators, for example 1234567 becomes "1,234,567".
-        Message += "مبلغ چک : " & Validating.GetNumericValue(GridEX1.CurrentRow.Cells("ChequePrice").Value, 0).ToString("#,##0") & vbCrLf
+        Message += "مبلغ چک : " & AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("ChequePrice").Value, 0).ToString("#,##0") & vbCrLf
 
         Message += vbCrLf
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -621,7 +621,7 @@ Public Class FrmSelectChequeRecH_5
 
             Dim obj As New ChequeRecD
 
-            Dim Fix_ChequeRecStatus_ID_Grid As Enums.Fix_ChequeRecStatus = CInt(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Fix_ChequeRecStatus_ID").Value, -1))
+            Dim Fix_ChequeRecStatus_ID_Grid As Enums.Fix_ChequeRecStatus = CInt(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Fix_ChequeRecStatus_ID").Value, -1))
             Dim Fix_ChequeRecStatus_ID_DB As Enums.Fix_ChequeRecStatus = obj.Get_Fix_ChequeRecStatus_ID(ChequeRecH_ID_)
 
             If Fix_ChequeRecStatus_ID_Grid <> Fix_ChequeRecStatus_ID_DB Then

@@ -237,7 +237,7 @@ Public Class FrmSelectDiscountGroupGood
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -292,7 +292,7 @@ Public Class FrmSelectDiscountGroupGood
         With myForm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.Edit
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             Select Case My.Settings.AppFormsViewMode
                 Case Enums.AppFormsViewMode.Maximized
@@ -314,7 +314,7 @@ Public Class FrmSelectDiscountGroupGood
         With myForm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             Select Case My.Settings.AppFormsViewMode
                 Case Enums.AppFormsViewMode.Maximized
@@ -359,7 +359,7 @@ Public Class FrmSelectDiscountGroupGood
             If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
             For Each RowIndex As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Int64 = Validating.GetNumericValue(RowIndex.GetRow.Cells("RowID").Value, -1)
+                Dim RowID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(RowIndex.GetRow.Cells("RowID").Value, -1)
                 If dc.Delete_(RowID) Then
                     delete_Count += 1
                 Else

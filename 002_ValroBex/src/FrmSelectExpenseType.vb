@@ -266,7 +266,7 @@ Public Class FrmSelectExpenseType
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' Save current record RowID (selected)
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -345,7 +345,7 @@ Public Class FrmSelectExpenseType
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditMode
             ' A RowID that is not numeric becomes -1.
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
             Select Case My.Settings.AppFormsViewMode
                 Case Enums.AppFormsViewMode.ShowSingleForm
                     If My.Settings.IsFormOwnerActive Then .Owner = Me
@@ -368,7 +368,7 @@ Public Class FrmSelectExpenseType
             ' Set caller form for refresh event after save
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewMode
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
             Select Case My.Settings.AppFormsViewMode
                 Case Enums.AppFormsViewMode.ShowSingleForm
                     If My.Settings.IsFormOwnerActive Then .Owner = Me
@@ -411,7 +411,7 @@ Public Class FrmSelectExpenseType
             ' hides the progress bar and closes the connection.
             If Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID_ As Int64 = Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1D)
+                Dim RowID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1D)
 
                 If oExpenseType.Delete_(RowID_) Then
                     deletedItemsCount += 1      ' Increase deleted recordes number

@@ -192,7 +192,7 @@ Public Class FrmSelectFix_Reports
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' With -1 as the fallback, a missing RowID keeps the "no row" value.
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
 
     ''' <summary>
@@ -220,7 +220,7 @@ Public Class FrmSelectFix_Reports
         Dim frm As FrmFix_ReportDesiner = New FrmFix_ReportDesiner
         With frm
             ' With no readable RowID, the designer receives -1.
-            .RowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+            .RowID_ = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
             .ShowDialog()
         End With
     End Sub

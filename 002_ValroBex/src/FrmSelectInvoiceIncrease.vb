@@ -250,7 +250,7 @@ Public Class FrmSelectInvoiceIncrease
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -310,7 +310,7 @@ Public Class FrmSelectInvoiceIncrease
         With frm_
             .CalledForm_ = Me
             .FormMode_ = SR_Common.Enums.FrmNewEditModes.EditMode
-            .RowID_ = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+            .RowID_ = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
             Select Case My.Settings.AppFormsViewMode
                 Case Enums.FormViewMode.FormViewMode_NormalSizeAndDock
                     .MdiParent = My.Forms.FrmMain
@@ -334,7 +334,7 @@ Public Class FrmSelectInvoiceIncrease
         With frm_
             .CalledForm_ = Me
             .FormMode_ = SR_Common.Enums.FrmNewEditModes.ViewMode
-            .RowID_ = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+            .RowID_ = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
             Select Case My.Settings.AppFormsViewMode
                 Case Enums.FormViewMode.FormViewMode_NormalSizeAndDock
                     .MdiParent = My.Forms.FrmMain
@@ -379,7 +379,7 @@ Public Class FrmSelectInvoiceIncrease
             If R = MsgBoxResult.No Then Exit Sub
 
             For Each SelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Int64 = Convert.ToInt64(Validating.GetNumericValue(SelectedItem.GetRow.Cells("RowID").Value, -1D))
+                Dim RowID As Int64 = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(SelectedItem.GetRow.Cells("RowID").Value, -1D))
 
                 If DC_sepidar.Delete_(RowID) = True Then
                     CountDeleted += 1

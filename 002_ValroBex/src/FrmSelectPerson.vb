@@ -214,7 +214,7 @@ Public Class FrmSelectPerson
         If Me.GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(Me.GridEX1.CurrentRow) = True Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Me.current_RowID = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Me.current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -300,7 +300,7 @@ Public Class FrmSelectPerson
         With oForm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditMode
-            .RowID_ = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
             Select Case My.Settings.AppFormsViewMode
                 Case 0
                     If My.Settings.IsFormOwnerActive = True Then .Owner = Me
@@ -320,7 +320,7 @@ Public Class FrmSelectPerson
         With oForm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewMode
-            .RowID_ = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
             Select Case My.Settings.AppFormsViewMode
                 Case 0
                     If My.Settings.IsFormOwnerActive = True Then .Owner = Me
@@ -358,7 +358,7 @@ Public Class FrmSelectPerson
             Dim item As Janus.Windows.GridEX.GridEXSelectedItem
             Dim current_ID As Long
             For Each item In Me.GridEX1.SelectedItems
-                current_ID = Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1)
+                current_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1)
                 If obj.Delete_(current_ID) = True Then
                     cntDeleted = cntDeleted + 1
                 Else

@@ -188,7 +188,7 @@ Public Class FrmSelectWhDocHTemp
         If GridEX1.CurrentRow Is Nothing Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
-        Dim WhDocHTemp_ID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim WhDocHTemp_ID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         Dim obj As New SR_DatabaseLayer.Temporary.WhDocHTemp
         ' The draft may have been deleted since the grid was loaded.
@@ -321,7 +321,7 @@ Public Class FrmSelectWhDocHTemp
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
     End Sub

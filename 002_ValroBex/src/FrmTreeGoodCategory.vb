@@ -149,10 +149,10 @@ Public Class FrmTreeGoodCategory
             End If
 
             Dim tmpNode As TreeNode = TreeView1.SelectedNode
-            Dim TreeViewNodeRowType As String = Validating.GetStringValue(tmpNode.Tag, "")
-            Dim TreeViewNodeRowName As String = Validating.GetStringValue(tmpNode.Name, "")
+            Dim TreeViewNodeRowType As String = AmirLibrary.AmirValidation.Validating.GetStringValue(tmpNode.Tag, "")
+            Dim TreeViewNodeRowName As String = AmirLibrary.AmirValidation.Validating.GetStringValue(tmpNode.Name, "")
             ' Only the GC branch uses the ID. The root node's Name is not a number.
-            Dim TreeViewNodeRowID As Long = Validating.GetNumericValue(tmpNode.Name, -1D)
+            Dim TreeViewNodeRowID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(tmpNode.Name, -1D)
             Select Case TreeViewNodeRowType
                 Case RT
 
@@ -280,16 +280,16 @@ Public Class FrmTreeGoodCategory
         For Each All_dr As DataRow In All_dt.Rows
             Dim tmpNode As New TreeNode
             With tmpNode
-                .Name = Validating.GetNumericValue(All_dr("RowID"), -1D)
+                .Name = AmirLibrary.AmirValidation.Validating.GetNumericValue(All_dr("RowID"), -1D)
                 .Tag = GC
-                .Text = Validating.GetStringValue(All_dr("RowCode") & " - " & All_dr("RowName"), "")
+                .Text = AmirLibrary.AmirValidation.Validating.GetStringValue(All_dr("RowCode") & " - " & All_dr("RowName"), "")
             End With
             ProgressBarItem1.Value += 1
             ' Keeps the window painting during the load, but it also lets other events run in the
             ' middle of the rebuild.
             System.Windows.Forms.Application.DoEvents()
 
-            tmpNode = AddNodes(tmpNode, Validating.GetNumericValue(All_dr("RowID"), -1D))
+            tmpNode = AddNodes(tmpNode, AmirLibrary.AmirValidation.Validating.GetNumericValue(All_dr("RowID"), -1D))
             RootTreeNode.Nodes.Add(tmpNode)
 
         Next
@@ -325,13 +325,13 @@ Public Class FrmTreeGoodCategory
         For Each All_dr As DataRow In All_dt.Rows
             Dim tmpNode As New TreeNode
             With tmpNode
-                .Name = Validating.GetNumericValue(All_dr("RowID"), -1D)
+                .Name = AmirLibrary.AmirValidation.Validating.GetNumericValue(All_dr("RowID"), -1D)
                 .Tag = GC
-                .Text = Validating.GetStringValue(All_dr("RowCode") & " - " & All_dr("RowName"), "")
+                .Text = AmirLibrary.AmirValidation.Validating.GetStringValue(All_dr("RowCode") & " - " & All_dr("RowName"), "")
             End With
             System.Windows.Forms.Application.DoEvents()
 
-            tmpNode = AddNodes(tmpNode, Validating.GetNumericValue(All_dr("RowID"), -1D))
+            tmpNode = AddNodes(tmpNode, AmirLibrary.AmirValidation.Validating.GetNumericValue(All_dr("RowID"), -1D))
             node_.Nodes.Add(tmpNode)
 
         Next
@@ -359,7 +359,7 @@ Public Class FrmTreeGoodCategory
             If TreeView1.SelectedNode.Name = RootNode Then
                 Exit Sub
             Else
-                ReturnRowIDValue = Validating.GetNumericValue(TreeView1.SelectedNode.Name, -1D)
+                ReturnRowIDValue = AmirLibrary.AmirValidation.Validating.GetNumericValue(TreeView1.SelectedNode.Name, -1D)
             End If
         End If
 

@@ -223,70 +223,70 @@ Public Class uc_KalaShortKey
                     ' ReturnBarCode_ is overwritten even when the key is empty, so after an empty
                     ' key it reads "". On_Select fires only for a non-blank value, but it passes
                     ' the untrimmed one.
-                    ReturnBarCode_ = Validating.GetStringValue(lbl0.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl0.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad1
-                    ReturnBarCode_ = Validating.GetStringValue(lbl1.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl1.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad2
-                    ReturnBarCode_ = Validating.GetStringValue(lbl2.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl2.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad3
-                    ReturnBarCode_ = Validating.GetStringValue(lbl3.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl3.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad4
-                    ReturnBarCode_ = Validating.GetStringValue(lbl4.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl4.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad5
-                    ReturnBarCode_ = Validating.GetStringValue(lbl5.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl5.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad6
-                    ReturnBarCode_ = Validating.GetStringValue(lbl6.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl6.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad7
-                    ReturnBarCode_ = Validating.GetStringValue(lbl7.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl7.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad8
-                    ReturnBarCode_ = Validating.GetStringValue(lbl8.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl8.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If
                     Exit Select
 
                 Case Keys.NumPad9
-                    ReturnBarCode_ = Validating.GetStringValue(lbl9.Tag, "")
+                    ReturnBarCode_ = AmirLibrary.AmirValidation.Validating.GetStringValue(lbl9.Tag, "")
                     If ReturnBarCode_.Trim <> String.Empty Then
                         RaiseEvent On_Select(ReturnBarCode_)
                     End If

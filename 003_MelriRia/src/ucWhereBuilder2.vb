@@ -149,12 +149,12 @@ Public Class ucWhereBuilder2
 
         WhereClause_ = ""
         For index As Integer = 0 To GridEX1.RowCount - 1
-            Dim FieldName = Validating.GetStringValue(GridEX1.GetRow(index).Cells("FieldName").Value, "")
-            Dim DataType = Validating.GetStringValue(GridEX1.GetRow(index).Cells("FieldDataType").Value, "")
-            Dim Condition = Validating.GetStringValue(GridEX1.GetRow(index).Cells("Condition").Value, "")
-            Dim Value1 = Validating.GetStringValue(GridEX1.GetRow(index).Cells("Value1").Value, "").Replace("'", "''")
-            Dim Value2 = Validating.GetStringValue(GridEX1.GetRow(index).Cells("Value2").Value, "").Replace("'", "''")
-            Dim Checked = Validating.GetBooleanValue(GridEX1.GetRow(index).Cells("chkSearch").Value, False)
+            Dim FieldName = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(index).Cells("FieldName").Value, "")
+            Dim DataType = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(index).Cells("FieldDataType").Value, "")
+            Dim Condition = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(index).Cells("Condition").Value, "")
+            Dim Value1 = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(index).Cells("Value1").Value, "").Replace("'", "''")
+            Dim Value2 = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.GetRow(index).Cells("Value2").Value, "").Replace("'", "''")
+            Dim Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(GridEX1.GetRow(index).Cells("chkSearch").Value, False)
 
             Dim SearchField = " cast(" & FieldName & " as nvarchar(500)) "
             Select Case DataType
