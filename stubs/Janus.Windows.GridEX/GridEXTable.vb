@@ -203,11 +203,13 @@ Namespace Janus.Windows.GridEX
             End Set
         End Property
 
+        Private EditType_ As EditType
         Public Property EditType As EditType
             Get
-                Return If(Col.ReadOnly, EditType.NoEdit, EditType.TextBox)
+                Return EditType_
             End Get
             Set(value As EditType)
+                EditType_ = value
                 Col.ReadOnly = (value = EditType.NoEdit)
             End Set
         End Property
