@@ -210,7 +210,7 @@ Namespace Janus.Windows.GridEX
             End Get
             Set(value As EditType)
                 EditType_ = value
-                Col.ReadOnly = (value = EditType.NoEdit)
+                If value = EditType.NoEdit OrElse Not Table.Grid.ReadOnly Then Col.ReadOnly = (value = EditType.NoEdit)
             End Set
         End Property
 
