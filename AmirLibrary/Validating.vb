@@ -16,7 +16,7 @@ Namespace AmirValidation
             Return Value.ToString
         End Function
 
-        Public Function GetBooleanValue(ByVal Value As Object, ByVal DefaultValue As Boolean) As Boolean
+        Public Function GetBooleanValue(ByVal Value As Object, Optional ByVal DefaultValue As Boolean = False) As Boolean
             If Value Is Nothing OrElse IsDBNull(Value) Then Return DefaultValue
             Try
                 Return CBool(Value)
