@@ -1,4 +1,8 @@
-Namespace Common
+''' <summary>
+''' Common.Common is a class in a class, not a namespace, so files that also import another
+''' library's Common namespace still find it.
+''' </summary>
+Public NotInheritable Class Common
 
     Public NotInheritable Class Common
 
@@ -23,4 +27,4 @@ Namespace Common
 
     End Class
 
-End Namespace
+End Class
