@@ -3,34 +3,25 @@ Imports System.Data.SqlClient
 Namespace AmirSQL
 
     ''' <summary>
-    ''' Builds INSERT, UPDATE and DELETE commands from a table name, an array of field names and
-    ''' an array of their values. Each value goes in as the parameter @FieldName; the caller sets
-    ''' the connection (and transaction) and runs the command.
+    ''' Builds INSERT, UPDATE, DELETE and SELECT commands from a table name, an array of field names
+    ''' and an array of their values. Each value goes in as the parameter @FieldName; the caller
+    ''' sets the connection (and transaction) and runs the command.
     ''' </summary>
     Public Module SQL_Builder
 
         Public Function Build_Insert_Command(ByVal TableName As String, ByVal Fields() As Object, ByVal Values() As Object) As SqlCommand
-            Dim cmd As New SqlCommand
             Dim names = Fields.Select(Function(f) f.ToString).ToArray
-            cmd.CommandText = "INSERT INTO " & TableName & " (" & String.Join(", ", names) & ") VALUES (@" & String.Join(", @", names) & ")"
-            Add_Parameters(cmd, Fields, Values)
-            Return cmd
+            Return Command("INSERT INTO " & TableName & " (" & String.Join(", ", names) & ") VALUES (@" & String.Join(", @", names) & ")", Fields, Values)
         End Function
 
         ''' <summary>WhereClause may name parameters of its own, which the caller adds.</summary>
         Public Function Build_Update_Command(ByVal TableName As String, ByVal Fields() As Object, ByVal Values() As Object, ByVal WhereClause As String) As SqlCommand
-            Dim cmd As New SqlCommand
-            cmd.CommandText = "UPDATE " & TableName & " SET " & String.Join(", ", Fields.Select(Function(f) f.ToString & " = @" & f.ToString)) & " WHERE " & WhereClause
-            Add_Parameters(cmd, Fields, Values)
-            Return cmd
+            Return Command("UPDATE " & TableName & " SET " & String.Join(", ", Fields.Select(Function(f) f.ToString & " = @" & f.ToString)) & " WHERE " & WhereClause, Fields, Values)
         End Function
 
         ''' <summary>Deletes the rows where every given field equals its value.</summary>
         Public Function Build_Delete_Command(ByVal TableName As String, ByVal WhereFields() As Object, ByVal WhereValues() As Object) As SqlCommand
-            Dim cmd As New SqlCommand
-            cmd.CommandText = "DELETE FROM " & TableName & " WHERE " & String.Join(" AND ", WhereFields.Select(Function(f) "(" & f.ToString & " = @" & f.ToString & ")"))
-            Add_Parameters(cmd, WhereFields, WhereValues)
-            Return cmd
+            Return Command("DELETE FROM " & TableName & " WHERE " & String.Join(" AND ", WhereFields.Select(Function(f) "(" & f.ToString & " = @" & f.ToString & ")")), WhereFields, WhereValues)
         End Function
 
         ''' <summary>WhereClause may name parameters, which the caller adds.</summary>
@@ -38,11 +29,13 @@ Namespace AmirSQL
             Return New SqlCommand("SELECT * FROM " & TableName & " WHERE " & WhereClause)
         End Function
 
-        Private Sub Add_Parameters(ByVal cmd As SqlCommand, ByVal Fields() As Object, ByVal Values() As Object)
+        Private Function Command(ByVal Sql As String, ByVal Fields() As Object, ByVal Values() As Object) As SqlCommand
+            Dim cmd As New SqlCommand(Sql)
             For i = 0 To Fields.Length - 1
                 cmd.Parameters.AddWithValue("@" & Fields(i).ToString, If(Values(i), DBNull.Value))
             Next
-        End Sub
+            Return cmd
+        End Function
 
     End Module
 

@@ -76,13 +76,15 @@ Public NotInheritable Class JanusGridEX
     Private Shared Sub Write_XLS(ByVal Grid As GridEX, ByVal FileName As String)
         Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
         Dim cols = Grid.RootTable.Columns.Where(Function(c) c.Visible).ToList
-        Dim cell = Function(v As Object) New XElement(ss + "Cell", New XElement(ss + "Data",
-            New XAttribute(ss + "Type", If(TypeOf v Is String OrElse TypeOf v Is Boolean OrElse Not IsNumeric(v), "String", "Number")),
-            If(IsNumeric(v) AndAlso Not TypeOf v Is String, CDec(v).ToString(Globalization.CultureInfo.InvariantCulture), If(v, "").ToString)))
+        Dim cell = Function(v As Object)
+                       Dim num = v IsNot Nothing AndAlso Not TypeOf v Is String AndAlso Not TypeOf v Is Boolean AndAlso IsNumeric(v)
+                       Return New XElement(ss + "Cell", New XElement(ss + "Data", New XAttribute(ss + "Type", If(num, "Number", "String")),
+                           If(num, CDec(v).ToString(Globalization.CultureInfo.InvariantCulture), If(v, "").ToString)))
+                   End Function
         Dim table As New XElement(ss + "Table", New XElement(ss + "Row", cols.Select(Function(c) cell(c.Caption))))
         For i = 0 To Grid.RowCount - 1
             Dim r = Grid.GetRow(i)
-            table.Add(New XElement(ss + "Row", cols.Select(Function(c) cell(If(IsDBNull(r.Cells(c.Key).Value), Nothing, r.Cells(c.Key).Value)))))
+            table.Add(New XElement(ss + "Row", cols.Select(Function(c) cell(r.Cells(c.Key).Value))))
         Next
         Dim book As New XElement(ss + "Workbook", New XAttribute(XNamespace.Xmlns + "ss", ss),
             New XElement(ss + "Worksheet", New XAttribute(ss + "Name", "Sheet1"), table,
