@@ -14,6 +14,7 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             Items = New SubItemsCollection(Me)
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             SetStrip(New ToolStrip())
         End Sub
 

@@ -68,6 +68,7 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             SubItems = New SubItemsCollection(Me)
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             TextImageRelation = TextImageRelation.ImageBeforeText
         End Sub
         Public ReadOnly Property SubItems As SubItemsCollection
@@ -227,6 +228,7 @@ Namespace DevComponents.DotNetBar
         Private _selected As Integer = -1
 
         Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             Controls.Add(_strip)
         End Sub
         Public ReadOnly Property Tabs As New TabsCollection(Me)
