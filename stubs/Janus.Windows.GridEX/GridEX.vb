@@ -393,6 +393,15 @@ Namespace Janus.Windows.GridEX
             Return MyBase.ProcessDataGridViewKey(e)
         End Function
 
+        ''' <summary>A column with a value list shows the text of the item its value names.</summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            MyBase.OnCellFormatting(e)
+            If e.ColumnIndex < 0 OrElse e.RowIndex < 0 OrElse e.Value Is Nothing OrElse IsDBNull(e.Value) Then Exit Sub
+            Dim c = Table_.Columns.Of(Columns(e.ColumnIndex))
+            Dim item = If(c Is Nothing, Nothing, c.ValueList.FirstOrDefault(Function(i) CStr(i.Value) = CStr(e.Value)))
+            If item IsNot Nothing Then e.Value = item.Text : e.FormattingApplied = True
+        End Sub
+
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             e.ThrowException = False
             MyBase.OnDataError(False, e)
