@@ -62,6 +62,13 @@ Public Class GridEXTests
         Assert.Null(h.CurrentTable.Columns("Extra"))
         Assert.Equal(1L, h.GetRow(0).Cells("RowID").Value)
         h.FindForm().Dispose()
+
+        ' a layout loaded over a bound grid (as a saved one is) shows the data under its columns
+        Dim k = Shown(Goods())
+        k.LoadLayout(New GridEXLayout With {.LayoutString = text})
+        Assert.Equal("Name", k.Columns("RowName").HeaderText)
+        Assert.Equal("Rice", k.Rows(1).Cells("RowName").Value)
+        k.FindForm().Dispose()
     End Sub
 
     <Fact>
