@@ -81,4 +81,22 @@ Public Class GridEXTests
         Assert.Equal({"Tea", "Salt"}, g.SelectedItems.Select(Function(i) CStr(i.GetRow.Cells("RowName").Value)).ToArray())
         g.FindForm().Dispose()
     End Sub
+
+    <Fact>
+    Public Sub EditedCellRaisesCellUpdatedOnceAndItsHandlerMayRebind()
+        Dim g = Shown(Goods())
+        Dim updated As New List(Of String)
+        AddHandler g.CellUpdated, Sub(s, e)
+                                      updated.Add(e.Column.Key & "=" & CStr(g.CurrentRow.Cells("Price").Value))
+                                      g.DataSource = Goods()
+                                  End Sub
+        g.MoveTo(1)
+        g.CurrentColumn = g.CurrentTable.Columns("Price")
+        g.BeginEdit(True)
+        g.EditingControl.Text = "30"
+        g.EndEdit()
+        Assert.Equal({"Price=30"}, updated.ToArray())
+        Assert.Equal(25D, g.GetRow(1).Cells("Price").Value)
+        g.FindForm().Dispose()
+    End Sub
 End Class

@@ -365,17 +365,51 @@ Namespace Janus.Windows.GridEX
             End If
         End Sub
 
+        Private Editor_ As Control
+
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            If Editor_ IsNot Nothing Then RemoveHandler Editor_.TextChanged, AddressOf EditorChanged
+            Editor_ = e.Control
+            AddHandler Editor_.TextChanged, AddressOf EditorChanged
+        End Sub
+
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            If Editor_ IsNot Nothing Then RemoveHandler Editor_.TextChanged, AddressOf EditorChanged
+            Editor_ = Nothing
+            MyBase.OnCellBeginEdit(e)
+        End Sub
+
+        ''' <summary>The user typing in a cell's editor changes its value.</summary>
+        Private Sub EditorChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If CurrentCell IsNot Nothing Then RaiseEvent CellValueChanged(Me, New ColumnActionEventArgs(Table_.Columns.Of(CurrentCell.OwningColumn)))
+        End Sub
+
         Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellDirtyStateChanged(e)
             If Not IsCurrentCellDirty OrElse CurrentCell Is Nothing Then Exit Sub
-            RaiseEvent CellValueChanged(Me, New ColumnActionEventArgs(Table_.Columns.Of(CurrentCell.OwningColumn)))
+            If TypeOf CurrentCell Is DataGridViewCheckBoxCell Then EditorChanged(Me, e)
             If TypeOf CurrentCell Is DataGridViewCheckBoxCell OrElse TypeOf CurrentCell Is DataGridViewComboBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
+
+        Private Updated_ As DataGridViewColumn
 
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellValueChanged(e)
             If Quiet OrElse Binding_ OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
-            RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(Table_.Columns.Of(Columns(e.ColumnIndex))))
+            If IsCurrentCellInEditMode Then
+                Updated_ = Columns(e.ColumnIndex)
+            Else
+                RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(Table_.Columns.Of(Columns(e.ColumnIndex))))
+            End If
+        End Sub
+
+        ''' <summary>CellUpdated comes once the edit is over, so its handler may rebind the grid.</summary>
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            Dim col = Updated_
+            Updated_ = Nothing
+            If col IsNot Nothing Then RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(Table_.Columns.Of(col)))
         End Sub
 
         ''' <summary>Enter commits the cell and goes to the form's KeyDown; it does not move down a row.</summary>
