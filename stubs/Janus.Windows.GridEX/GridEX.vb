@@ -414,8 +414,8 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>Enter commits the cell and goes to the form's KeyDown; it does not move down a row.</summary>
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
-            If keyData = Keys.Enter AndAlso IsCurrentCellInEditMode Then
-                EndEdit()
+            If keyData = Keys.Enter Then
+                If IsCurrentCellInEditMode Then EndEdit()
                 OnKeyDown(New KeyEventArgs(keyData))
                 Return True
             End If
