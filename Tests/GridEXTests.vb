@@ -28,7 +28,7 @@ Public Class GridEXTests
     Public Sub NoLayoutShowsTheDataRowsAndColumns()
         Dim g = Shown(Goods(), New GridEXLayout)
         Assert.Equal(3, g.RowCount)
-        Assert.Equal({"RowID", "RowName", "Price"}, g.RootTable.Columns.Select(Function(c) c.Caption).ToArray())
+        Assert.Equal({"RowID", "RowName", "Price"}, g.CurrentTable.Columns.Select(Function(c) c.Caption).ToArray())
         Assert.Equal("Rice", g.GetRow(1).Cells("rowname").Value)
         g.FindForm().Dispose()
     End Sub
@@ -75,7 +75,7 @@ Public Class GridEXTests
     Public Sub SelectedItemsFollowTheGridOrder()
         Dim g = Shown(Goods())
         g.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
-        g.SelectedItems.Clear()
+        g.ClearSelection()
         g.SelectedItems.Add(2)
         g.SelectedItems.Add(0)
         Assert.Equal({"Tea", "Salt"}, g.SelectedItems.Select(Function(i) CStr(i.GetRow.Cells("RowName").Value)).ToArray())

@@ -194,21 +194,6 @@ Namespace Janus.Windows.GridEX
             BindColumns()
         End Sub
 
-        Public Sub RetrieveStructure()
-            Table_.Clear()
-            BindColumns()
-        End Sub
-
-        Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
-            Me.DataMember = dataMember
-            Me.DataSource = dataSource
-        End Sub
-
-        Public Sub Refetch()
-            Dim cm = TryCast(BindingContext(DataSource, DataMember), CurrencyManager)
-            If cm IsNot Nothing Then cm.Refresh()
-        End Sub
-
         ''' <summary>The table the grid shows, whatever form the data source has.</summary>
         Friend ReadOnly Property DataTable As DataTable
             Get
@@ -278,17 +263,9 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
-        Public Function GetRow() As GridEXRow
-            Return CurrentRow
-        End Function
-
         Public Function GetRow(ByVal index As Integer) As GridEXRow
             If index < 0 OrElse index >= Rows.Count Then Return Nothing
             Return New GridEXRow(Me, index)
-        End Function
-
-        Public Function GetRows() As GridEXRow()
-            Return Enumerable.Range(0, Rows.Count).Select(Function(i) New GridEXRow(Me, i)).ToArray()
         End Function
 
         ''' <summary>A row whose cells give each column's sum over all rows.</summary>
@@ -330,10 +307,6 @@ Namespace Janus.Windows.GridEX
 
         Public Sub MoveNext()
             If MyBase.CurrentRow IsNot Nothing Then MoveTo(MyBase.CurrentRow.Index + 1)
-        End Sub
-
-        Public Sub MovePrevious()
-            If MyBase.CurrentRow IsNot Nothing Then MoveTo(MyBase.CurrentRow.Index - 1)
         End Sub
 
         ''' <summary>Moves to the first row after startRow whose cell in column matches value.</summary>

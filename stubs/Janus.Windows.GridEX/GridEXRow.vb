@@ -25,7 +25,7 @@ Namespace Janus.Windows.GridEX
         End Property
 
         ''' <summary>The bound data row, or Nothing for the total row.</summary>
-        Public ReadOnly Property DataRow As DataRow
+        Friend ReadOnly Property DataRow As DataRow
             Get
                 If RowIndex < 0 Then Return Nothing
                 Dim v = TryCast(Grid.Rows(RowIndex).DataBoundItem, DataRowView)
@@ -56,12 +56,6 @@ Namespace Janus.Windows.GridEX
         Default Public ReadOnly Property Item(ByVal key As String) As GridEXCell
             Get
                 Return New GridEXCell(Row, key)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As GridEXCell
-            Get
-                Return New GridEXCell(Row, Row.Grid.RootTable.Columns(index).Key)
             End Get
         End Property
     End Class
@@ -118,13 +112,6 @@ Namespace Janus.Windows.GridEX
                 End Try
             End Set
         End Property
-
-        Public ReadOnly Property Text As String
-            Get
-                Dim v = Value
-                Return If(v Is Nothing OrElse IsDBNull(v), "", v.ToString())
-            End Get
-        End Property
     End Class
 
     Public Class GridEXSelectedItem
@@ -137,12 +124,6 @@ Namespace Janus.Windows.GridEX
         Public Function GetRow() As GridEXRow
             Return Row
         End Function
-
-        Public ReadOnly Property Position As Integer
-            Get
-                Return Row.RowIndex
-            End Get
-        End Property
     End Class
 
     ''' <summary>The selected rows, in the grid's order.</summary>
@@ -165,19 +146,9 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As GridEXSelectedItem
-            Get
-                Return Items()(index)
-            End Get
-        End Property
-
         ''' <summary>Selects the row at this position.</summary>
         Public Sub Add(ByVal position As Integer)
             If position >= 0 AndAlso position < Grid.RowCount Then Grid.Rows(position).Selected = True
-        End Sub
-
-        Public Sub Clear()
-            Grid.ClearSelection()
         End Sub
 
         Public Function GetEnumerator() As IEnumerator(Of GridEXSelectedItem) Implements IEnumerable(Of GridEXSelectedItem).GetEnumerator
@@ -261,8 +232,4 @@ Namespace Janus.Windows.GridEX
         End Sub
     End Class
 
-End Namespace
-
-Namespace Janus.Windows.GridEX.EditControls
-    ' The forms import this namespace; they use none of its editors.
 End Namespace

@@ -98,12 +98,6 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-
         Friend Function [Of](ByVal col As DataGridViewColumn) As GridEXColumn
             Return List.FirstOrDefault(Function(c) c.Col Is col)
         End Function
@@ -274,11 +268,6 @@ Namespace Janus.Windows.GridEX
     Public Class GridEXValueList
         Inherits List(Of GridEXValueListItem)
         Friend Column As DataGridViewColumn
-
-        Public Overloads Sub Add(ByVal value As Object, ByVal text As String)
-            MyBase.Add(New GridEXValueListItem(value, text))
-            Refresh()
-        End Sub
 
         Friend Sub Refresh()
             For Each i In Me
