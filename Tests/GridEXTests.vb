@@ -28,7 +28,7 @@ Public Class GridEXTests
     Public Sub NoLayoutShowsTheDataRowsAndColumns()
         Dim g = Shown(Goods(), New GridEXLayout)
         Assert.Equal(3, g.RowCount)
-        Assert.Equal({"RowID", "RowName", "Price"}, g.RootTable.Columns.Select(Function(c) c.Caption).ToArray())
+        Assert.Equal({"RowID", "RowName", "Price"}, g.CurrentTable.Columns.Select(Function(c) c.Caption).ToArray())
         Assert.Equal("Rice", g.GetRow(1).Cells("rowname").Value)
         g.FindForm().Dispose()
     End Sub
@@ -62,16 +62,41 @@ Public Class GridEXTests
         Assert.Null(h.CurrentTable.Columns("Extra"))
         Assert.Equal(1L, h.GetRow(0).Cells("RowID").Value)
         h.FindForm().Dispose()
+
+        ' a layout loaded over a bound grid (as a saved one is) shows the data under its columns
+        Dim k = Shown(Goods())
+        k.LoadLayout(New GridEXLayout With {.LayoutString = text})
+        Assert.Equal("Name", k.Columns("RowName").HeaderText)
+        Assert.Equal("Rice", k.Rows(1).Cells("RowName").Value)
+        k.FindForm().Dispose()
     End Sub
 
     <Fact>
     Public Sub SelectedItemsFollowTheGridOrder()
         Dim g = Shown(Goods())
         g.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
-        g.SelectedItems.Clear()
+        g.ClearSelection()
         g.SelectedItems.Add(2)
         g.SelectedItems.Add(0)
         Assert.Equal({"Tea", "Salt"}, g.SelectedItems.Select(Function(i) CStr(i.GetRow.Cells("RowName").Value)).ToArray())
+        g.FindForm().Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub EditedCellRaisesCellUpdatedOnceAndItsHandlerMayRebind()
+        Dim g = Shown(Goods())
+        Dim updated As New List(Of String)
+        AddHandler g.CellUpdated, Sub(s, e)
+                                      updated.Add(e.Column.Key & "=" & CStr(g.CurrentRow.Cells("Price").Value))
+                                      g.DataSource = Goods()
+                                  End Sub
+        g.MoveTo(1)
+        g.CurrentColumn = g.CurrentTable.Columns("Price")
+        g.BeginEdit(True)
+        g.EditingControl.Text = "30"
+        g.EndEdit()
+        Assert.Equal({"Price=30"}, updated.ToArray())
+        Assert.Equal(25D, g.GetRow(1).Cells("Price").Value)
         g.FindForm().Dispose()
     End Sub
 End Class
