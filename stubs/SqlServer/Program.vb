@@ -23,22 +23,15 @@ Module Program
         If IO.File.Exists(file) Then IO.File.Delete(file)
         Dim dir = Path.GetDirectoryName(Path.GetFullPath(file))
         Directory.CreateDirectory(dir)
-        SqlSession.OpenFile(file).Dispose()
-        Dim name = "make_" & Guid.NewGuid().ToString("N")
-        Dim master As New SqlSession("master")
+        Dim db As New SqlSession(Path.GetFileNameWithoutExtension(file), file)
         Try
-            master.CallProcedure("sp_attach_db", New List(Of Object) From {name, Path.GetFullPath(file)})
-            Dim db As New SqlSession(name)
-            Dim sql = IO.File.ReadAllText(script)
-            For Each batch In Regex.Split(sql, "^\s*GO\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
+            For Each batch In Regex.Split(IO.File.ReadAllText(script), "^\s*GO\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
                 For Each r In db.Execute(batch, Nothing)
                     If r.Err IsNot Nothing Then Throw New Exception("Msg " & r.Err.Number & ": " & r.Err.Message)
                 Next
             Next
-            db.Close()
         Finally
-            master.CallProcedure("sp_detach_db", New List(Of Object) From {name})
-            master.Close()
+            db.Close()
         End Try
     End Sub
 End Module

@@ -46,6 +46,12 @@ Public Class SqlSession
         Open(database)
     End Sub
 
+    ''' <summary>A session on a database file that is not attached (for making it from a script).</summary>
+    Public Sub New(ByVal name As String, ByVal file As String)
+        Cn_ = OpenFile(file)
+        Database = name
+    End Sub
+
 #Region " Files "
     Public Shared Function MasterFile() As String
         Return Path.Combine(DataDir, "master.mdf")
