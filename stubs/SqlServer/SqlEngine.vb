@@ -113,6 +113,23 @@ Public Class SqlSession
         Open(Database)
         Vars_.Clear()
     End Sub
+
+    ''' <summary>Runs a T-SQL script (GO lines split its batches) into a new database file.</summary>
+    Public Shared Sub MakeDatabase(ByVal script As String, ByVal file As String)
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim dir = Path.GetDirectoryName(Path.GetFullPath(file))
+        Directory.CreateDirectory(dir)
+        Dim db As New SqlSession(Path.GetFileNameWithoutExtension(file), file)
+        Try
+            For Each batch In Text.RegularExpressions.Regex.Split(IO.File.ReadAllText(script), "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline Or Text.RegularExpressions.RegexOptions.IgnoreCase)
+                For Each r In db.Execute(batch, Nothing)
+                    If r.Err IsNot Nothing Then Throw New Exception("Msg " & r.Err.Number & ": " & r.Err.Message)
+                Next
+            Next
+        Finally
+            db.Close()
+        End Try
+    End Sub
 #End Region
 
 #Region " Transactions "

@@ -370,11 +370,7 @@ Public Module TSql
         Dim out As New List(Of TSqlToken)
         For Each d In defs
             Dim isTableConstraint = d(0).Upper = "CONSTRAINT" OrElse d(0).Upper = "PRIMARY" OrElse d(0).Upper = "FOREIGN" OrElse d(0).Upper = "UNIQUE" OrElse d(0).Upper = "CHECK"
-            If identCol IsNot Nothing AndAlso isTableConstraint AndAlso d.Any(Function(x) x.Upper = "PRIMARY") Then
-                ' PRIMARY KEY (identity column) is the rowid key below
-                Dim cols = d.SkipWhile(Function(x) x.Text <> "(").Where(Function(x) x.Kind = "W"c OrElse x.Kind = "Q"c).ToList()
-                If cols.Count = 1 AndAlso cols(0).Name.Equals(identCol(0).Name, StringComparison.OrdinalIgnoreCase) Then Continue For
-            End If
+            If identCol IsNot Nothing AndAlso isTableConstraint AndAlso pkCols.Count = 1 AndAlso pkCols(0) Is d AndAlso IsKeyOf(d, identCol(0).Name) Then Continue For
             Dim col As New List(Of TSqlToken)
             Dim k = 0
             While k < d.Count
@@ -382,8 +378,7 @@ Public Module TSql
                 Dim u = x.Upper
                 If u = "IDENTITY" Then
                     If k + 1 < d.Count AndAlso d(k + 1).Text = "(" Then k = CloseOf(d, k + 1)
-                    If Not isTableConstraint AndAlso (pkCols.Count = 0 OrElse pkCols.Contains(d) OrElse
-                            pkCols.All(Function(pk) pk IsNot d AndAlso pk.Where(Function(y) y.Kind = "W"c OrElse y.Kind = "Q"c).Count() <= 4 AndAlso pk.Any(Function(y) y.Name.Equals(d(0).Name, StringComparison.OrdinalIgnoreCase)))) Then
+                    If Not isTableConstraint AndAlso (pkCols.Count = 0 OrElse pkCols.Contains(d) OrElse (pkCols.Count = 1 AndAlso IsKeyOf(pkCols(0), d(0).Name))) Then
                         col(1) = W("INTEGER")
                         col.RemoveRange(2, col.Count - 2)
                         col.AddRange({W("PRIMARY"), W("KEY"), W("AUTOINCREMENT")})
@@ -419,6 +414,12 @@ Public Module TSql
         t.AddRange(out)
         t.Add(P(")"))
     End Sub
+
+    ''' <summary>Whether a PRIMARY KEY (...) table constraint keys on this one column alone.</summary>
+    Private Function IsKeyOf(ByVal d As List(Of TSqlToken), ByVal column As String) As Boolean
+        Dim cols = d.SkipWhile(Function(x) x.Text <> "(").Where(Function(x) (x.Kind = "W"c OrElse x.Kind = "Q"c) AndAlso x.Upper <> "ASC" AndAlso x.Upper <> "DESC").ToList()
+        Return cols.Count = 1 AndAlso cols(0).Name.Equals(column, StringComparison.OrdinalIgnoreCase)
+    End Function
 
     ''' <summary>a + b is string concatenation when a string stands beside the + in its chain.</summary>
     Private Sub Concat(ByVal t As List(Of TSqlToken))
