@@ -46,6 +46,12 @@ Public Class SqlSession
         Open(database)
     End Sub
 
+    ''' <summary>A session on a database file that is not attached (for making it from a script).</summary>
+    Public Sub New(ByVal name As String, ByVal file As String)
+        Cn_ = OpenFile(file)
+        Database = name
+    End Sub
+
 #Region " Files "
     Public Shared Function MasterFile() As String
         Return Path.Combine(DataDir, "master.mdf")
@@ -106,6 +112,23 @@ Public Class SqlSession
     Public Sub Reset()
         Open(Database)
         Vars_.Clear()
+    End Sub
+
+    ''' <summary>Runs a T-SQL script (GO lines split its batches) into a new database file.</summary>
+    Public Shared Sub MakeDatabase(ByVal script As String, ByVal file As String)
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim dir = Path.GetDirectoryName(Path.GetFullPath(file))
+        Directory.CreateDirectory(dir)
+        Dim db As New SqlSession(Path.GetFileNameWithoutExtension(file), file)
+        Try
+            For Each batch In Text.RegularExpressions.Regex.Split(IO.File.ReadAllText(script), "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline Or Text.RegularExpressions.RegexOptions.IgnoreCase)
+                For Each r In db.Execute(batch, Nothing)
+                    If r.Err IsNot Nothing Then Throw New Exception("Msg " & r.Err.Number & ": " & r.Err.Message)
+                Next
+            Next
+        Finally
+            db.Close()
+        End Try
     End Sub
 #End Region
 
