@@ -529,14 +529,14 @@ Namespace Enums
         COFFERS = 1
         BANK_ACCOUNTS = 2
         CHECK_RECIVE = 3
-        SALE = 4
+        SALE = 7
     End Enum
 
     ''' <summary>Fix_Acc2Type: what a second level account stands for.</summary>
     Public Enum Fix_Acc2Type
-        Coffer = 1
+        Person = 1
+        Coffer = 2
         Coffers = Coffer
-        Person = 2
         BankAccount = 3
         Banks = BankAccount
         ExpenseType = 4
@@ -544,16 +544,16 @@ Namespace Enums
 
     ''' <summary>Fix_DocHType: what made an accounting document.</summary>
     Public Enum Fix_DocHType
-        DocH_AccDoc_Faktor_Kharid = 1
-        DocH_AccDoc_Faktor_Froush = 2
-        DocH_AccDoc_Faktor_Masraf_Daxeli_NonRecord = 3
-        DocH_AccDoc_Faktor_Masraf_Daxeli_Record = 4
-        SimpleDoc = 5
+        DocH_AccDoc_Faktor_Kharid = 1 ' purchase invoice
+        DocH_AccDoc_Faktor_Froush = 2 ' sale invoice
+        DocH_AccDoc_Faktor_Masraf_Daxeli_NonRecord = 3 ' purchase return
+        DocH_AccDoc_Faktor_Masraf_Daxeli_Record = 4 ' sales return
+        ChequeRec = 5
         ChequePayH = 6
-        ChequeRec = 7
-        Get_ChequeRec_PaidStatuseReocord = 8
-        OpenCloseCashBankBalance = 9
-        Get_ChequeRec_ConvertedStatuseReocord = 11
+        SimpleDoc = 7
+        Get_ChequeRec_PaidStatuseReocord = 8 ' FrmSelectChequeRecH_2: a cashed cheque's document is type 8
+        OpenCloseCashBankBalance = 10
+        Get_ChequeRec_ConvertedStatuseReocord = 11 ' FrmSelectChequeRecH_2: type 11
     End Enum
 
     ''' <summary>Fix_NumPad: the keys 0 to 9 of the num-pad good buttons.</summary>
@@ -571,9 +571,9 @@ Namespace Enums
     End Enum
 
     ''' <summary>Fix_WhDocHTempType: what became of a temporary invoice.</summary>
-    Public Enum Fix_WhDocHTempType
-        Cancel = 1
-        Restored_ByUser = 2
+    Public Enum Fix_WhDocHTempType ' 1 is a temporary invoice still open
+        Cancel = 2
+        Restored_ByUser = 3
     End Enum
 
     ' Access codes (the Access table): 5xxx add, 6xxx edit, 7xxx delete, 8xxx other rights.
