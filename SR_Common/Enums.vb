@@ -686,14 +686,46 @@ Namespace Enums
         Normal = 1
     End Enum
 
-    Public Enum ApplicationFormsViewMode
-        Maximized = 0
-        Normal = 1
-    End Enum
-
     Public Enum frmWindowState
         Max = 0
         min = 1
     End Enum
 
+    Public Enum AppFormsViewModeEnum
+        MdiChildMaximized = 0
+        MdiChildNormal = 1
+    End Enum
+
+    Public Enum ForminWindowsModes
+        Maximized = 0
+        Normal = 1
+    End Enum
+
+    ''' <summary>
+    ''' The invoice kinds FrmEditWhDocH_2 (settling an invoice) groups: Forosh holds the invoices
+    ''' this side pays for (no received cheque is registered on them), kharid the ones it is paid
+    ''' for (no cheque is paid or spent on them).
+    ''' </summary>
+    Public NotInheritable Class Fix_WhuttAl_
+        Public Enum Forosh
+            pFac = Fix_WhDocType2.Purchase
+            pFac_Mosadar = Fix_WhDocType2.SaleReturn
+        End Enum
+        Public Enum kharid
+            pFac_moshtaree = Fix_WhDocType2.Sale
+            pFac_Bar_gasht_AZ_forush = Fix_WhDocType2.PurchaseReturn
+        End Enum
+    End Class
+
 End Namespace
+
+' Two names of the AppFormsViewMode setting that files importing only SR_Common use.
+Public Enum ApplicationFormsViewMode
+    Maximized = 0
+    Normal = 1
+End Enum
+
+Public Enum eAppFormsViewMode
+    FromOwner = 0
+    FromMDI = 1
+End Enum

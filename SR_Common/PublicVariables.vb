@@ -7,7 +7,7 @@ Imports System.IO
 Public Module PublicVariables
 
     ''' <summary>The user who logged in (FrmLogin fills it from the UserInfo row).</summary>
-    Public Structure UserInfo
+    Public Structure UserInfoRow
         Public RowID As Int64
         Public RowName As String
         Public RowDesc As String
@@ -16,7 +16,7 @@ Public Module PublicVariables
     End Structure
 
     ''' <summary>The financial period documents are numbered in.</summary>
-    Public Structure FinancialYear
+    Public Structure FinancialYearRow
         Public RowID As Int64
         Public RowName As String
         Public RowDesc As String
@@ -27,7 +27,7 @@ Public Module PublicVariables
     End Structure
 
     ''' <summary>The AppSettings row (one for the whole program), loaded by General.AppSettings.Load_AppSettings.</summary>
-    Public Structure AppSettings
+    Public Structure AppSettingsRow
         Public DefaultDiscountPercent As Decimal
         Public DefaultTaxPercent As Decimal
         Public CanSalePriceLessThanPurchasePrice As Boolean
@@ -47,7 +47,7 @@ Public Module PublicVariables
     End Structure
 
     ''' <summary>The AppUserSettings row of the logged-in user, loaded by General.AppUserSettings.Load_AppUserSettings.</summary>
-    Public Structure AppUserSettings
+    Public Structure AppUserSettingsRow
         Public Coffer_ID As Int64
         Public DefaultFix_Reports_ID As Int64
         Public IsDefaultPerson_ID_FactorForosh As Boolean
@@ -95,11 +95,11 @@ Public Module PublicVariables
         End Get
     End Property
 
-    Public CurrentUserInfo_ As UserInfo
+    Public CurrentUserInfo_ As UserInfoRow
     Public IsSuperUser_Logged As Boolean = False
-    Public CurrentFinancialYear_ As FinancialYear
-    Public AppSettings_ As AppSettings
-    Public AppUserSettings_ As AppUserSettings
+    Public CurrentFinancialYear_ As FinancialYearRow
+    Public AppSettings_ As AppSettingsRow
+    Public AppUserSettings_ As AppUserSettingsRow
 
     ''' <summary>The product this build is; the forms' LoadProductSettings choose images and skins by it.</summary>
     Public ProductName_ As Enums.ProductName = Enums.ProductName.CH

@@ -1,7 +1,7 @@
 Imports System.Data
 Imports SR_Common
 Imports SR_Common.Enums
-Imports SR_Common.Public_Enums
+Imports Public_Enums = SR_Common.Enums
 Imports SR_DatabaseLayer.Salesroom
 Imports AmirLibrary.FarsiDate
 Imports AmirLibrary.DateValidation

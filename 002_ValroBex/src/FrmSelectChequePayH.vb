@@ -313,7 +313,7 @@ Public Class FrmSelectChequePayH
             ' table is bound.
             Set_current_RowID()
             With New SalesRoom.ChequePayH
-                dt_ = .Select_All(UcFarsiDate1.Value, UcFarsiDate2.Value, CLng(ucfBankAccount.ReturnId), SR_Common.Enums.Fix_ChequePayStatus.Pass, WhereCondition_)
+                dt_ = .Select_All(UcFarsiDate1.Value, UcFarsiDate2.Value, CLng(ucfBankAccount.ReturnId), SR_Common.Enums.Fix_ChequePayStatus.UnConfirm, WhereCondition_)
             End With
             GridEX1.DataSource = Me.dt_
             SetFastReportDataTable()

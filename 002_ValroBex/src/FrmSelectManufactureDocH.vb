@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Janus.Windows.GridEX
 Imports SR_DatabaseLayer.Salesroom
-Imports SR_Common.Common
+Imports SR_Common.Enums
 Imports AmirLibrary
 Imports SR_Common
 Public Class FrmSelectManufactureDocH
