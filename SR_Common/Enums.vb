@@ -96,6 +96,7 @@ Namespace Enums
         Lifely_POS
         Light
         Lite
+        LordeNia
         ManategSystems
         MeliPayamak
         MellaZa
@@ -215,6 +216,7 @@ Namespace Enums
         WelmeviaRestaurant
         WelmeviaShop
         WelmeviaTakhfifAfzar
+        Welneren
         WHR
         WorkShopSalesRoom
         Works_Mehvar
@@ -637,8 +639,10 @@ Namespace Enums
     Public Enum AppFormsViewModes
         SinglePage = 0
         ShowFormOnTabPage = 0
+        ShowMaxmized = 0
         MDI = 1
         ShowFormNormal = 1
+        Restored = 1
         ShowFormAsMDIChild = 2
     End Enum
 
@@ -652,9 +656,11 @@ Namespace Enums
         Dialog = 0
         Normal = 0
         Default_ViewMode = 0
+        MDI_Children = 0
         Forms = 1
         MDI = 1
         SmallSize_ViewMode = 1
+        Tabbed_MDI_Children = 1
     End Enum
 
     Public Enum FormViewMode
