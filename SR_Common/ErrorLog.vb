@@ -25,7 +25,7 @@ Public Class ErrorLog
     Private Shared Sub AppendLine(ByVal FileName As String, ByVal Text As String)
         Try
             SyncLock GetType(ErrorLog)
-                File.AppendAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, FileName), _
+                File.AppendAllText(Path.Combine(AppFolder, FileName), _
                                    Now.ToString("yyyy-MM-dd HH:mm:ss") & vbTab & Text & Environment.NewLine)
             End SyncLock
         Catch

@@ -75,6 +75,9 @@ Public Module PublicVariables
         Public ShowChequeFormAfterSaleReturn As Boolean
     End Structure
 
+    ''' <summary>The exe's folder: the folder this library is copied to beside the exe.</summary>
+    Friend ReadOnly AppFolder As String = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
+
     ''' <summary>The text file beside the exe that holds the connection string.</summary>
     Public Const CnStringFileName As String = "CnString.txt"
 
@@ -88,7 +91,7 @@ Public Module PublicVariables
     Public ReadOnly Property CnString() As String
         Get
             If CnString_ Is Nothing Then
-                Dim Path_ As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, CnStringFileName)
+                Dim Path_ As String = Path.Combine(AppFolder, CnStringFileName)
                 CnString_ = If(File.Exists(Path_), File.ReadAllText(Path_).Trim(), "")
             End If
             Return CnString_
