@@ -79,7 +79,7 @@ Public Module PublicVariables
     Friend ReadOnly AppFolder As String = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
 
     ''' <summary>The text file beside the exe that holds the connection string.</summary>
-    Public Const CnStringFileName As String = "CnString.txt"
+    Private Const CnStringFileName As String = "CnString.txt"
 
     Private CnString_ As String
 
