@@ -327,8 +327,9 @@ Namespace Enums
     End Enum
 
     ''' <summary>
-    ''' Fix_WhDocType2: the kind of a warehouse document. 1 to 20 bring goods in, 21 and up take
-    ''' them out (purchase 1, sales return 2, sale 21, purchase return 22, wastage 23).
+    ''' Fix_WhDocType2: the kind of a warehouse document. FrmUpdateRecordStatusType names purchase 1,
+    ''' sales return 2, sale 21, purchase return 22 and wastage 23; a production document's receipt is
+    ''' 3 and its issue 24 (FrmSelectManufactureDocH); the transfer and stock-count pairs follow.
     ''' </summary>
     Public Enum Fix_WhDocType2
         None = 0
