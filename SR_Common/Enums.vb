@@ -278,17 +278,21 @@ Namespace Enums
         ShowMode = View
     End Enum
 
-    ''' <summary>Which rows a list shows: every row, or only the active ones (IsActive = 1).</summary>
+    ''' <summary>
+    ''' Which rows a list shows. The values are the indexes of the lists' IsActive combos (active,
+    ''' inactive, all), which the forms pass as they are.
+    ''' </summary>
     Public Enum IsActive
-        All = 0
-        Both = All
-        NotView = All
-        Active = 1
+        Active = 0
         ActiveOnly = Active
         ActiveItems = Active
         Yes = Active
         [True] = Active
         Verified = Active
+        InActive = 1
+        All = 2
+        Both = All
+        NotView = All
     End Enum
 
     ''' <summary>The build kind (PublicVariables.EXE_).</summary>
