@@ -21,6 +21,7 @@ Public Module DatabaseHelper
                 Dim V As Object = Params(i + 1)
                 If V Is Nothing Then V = DBNull.Value
                 If TypeOf V Is [Enum] Then V = Convert.ToInt64(V)
+                If TypeOf V Is Guid Then V = V.ToString()
                 Cmd.Parameters.AddWithValue(CStr(Params(i)), V)
             Next
         End If
@@ -76,12 +77,22 @@ Public Module DatabaseHelper
     End Function
 
     ''' <summary>The IsActive filter of the list windows: 0 active rows, 1 inactive rows, else all.</summary>
-    Public Function IsActiveCondition(ByVal IsActive As Integer) As String
+    Public Function IsActiveCondition(ByVal IsActive As Integer, Optional ByVal Prefix As String = "") As String
         Select Case IsActive
-            Case 0 : Return "(IsActive = 1)"
-            Case 1 : Return "(IsActive = 0)"
+            Case 0 : Return "(" & Prefix & "IsActive = 1)"
+            Case 1 : Return "(" & Prefix & "IsActive = 0)"
             Case Else : Return "(1 = 1)"
         End Select
+    End Function
+
+    ''' <summary>The Gregorian date of a Persian date (1392/05/09), Nothing when it is not one.</summary>
+    Public Function FDateToDate(ByVal FDate As String) As Object
+        Dim P() As String = (FDate & "").Split("/"c)
+        Try
+            Return New Globalization.PersianCalendar().ToDateTime(CInt(P(0)), CInt(P(1)), CInt(P(2)), 0, 0, 0, 0)
+        Catch ex As Exception
+            Return Nothing
+        End Try
     End Function
 
     ''' <summary>Records a failure where the forms look for it (ClsGeneral.MsgLastError) and in the error log.</summary>
@@ -135,9 +146,13 @@ Public MustInherit Class DBObject
             Values &= "@" & NameValues(i) & ", "
             P.Add("@" & NameValues(i)) : P.Add(NameValues(i + 1))
         Next
-        P.AddRange(New Object() {"@UserID_", PublicVariables.CurrentUserInfo_.RowID, "@FDate_", FDateNow(), "@FTime_", FTimeNow(), "@Guid_", Guid.NewGuid().ToString()})
-        Return CLng(Scalar("INSERT INTO " & TableName & " (" & Names & "InsertedBy, FDateInsert, FTimeInsert, InsertServerDateTime, RowUpdateVersion, UniqueIdentifierValue, IsSend) VALUES (" &
-                           Values & "@UserID_, @FDate_, @FTime_, GETDATE(), 1, @Guid_, 0); SELECT SCOPE_IDENTITY()", P.ToArray()))
+        If Not P.Contains("@UniqueIdentifierValue") Then
+            Names &= "UniqueIdentifierValue, " : Values &= "@UniqueIdentifierValue, "
+            P.Add("@UniqueIdentifierValue") : P.Add(Guid.NewGuid().ToString())
+        End If
+        P.AddRange(New Object() {"@UserID_", PublicVariables.CurrentUserInfo_.RowID, "@FDate_", FDateNow(), "@FTime_", FTimeNow()})
+        Return CLng(Scalar("INSERT INTO " & TableName & " (" & Names & "InsertedBy, FDateInsert, FTimeInsert, InsertServerDateTime, RowUpdateVersion, IsSend) VALUES (" &
+                           Values & "@UserID_, @FDate_, @FTime_, GETDATE(), 1, 0); SELECT SCOPE_IDENTITY()", P.ToArray()))
     End Function
 
     ''' <summary>Updates the given columns of one row and the common update columns.</summary>
@@ -171,6 +186,30 @@ Public MustInherit Class DBObject
         Return Table("SELECT * FROM (SELECT T.*" & Extra & ", UI_.RowName AS InsertedBy_N, UU_.RowName AS UpdatedBy_N FROM " & TableName & " T " & Joins &
                      " LEFT JOIN UserInfo UI_ ON UI_.RowID = T.InsertedBy LEFT JOIN UserInfo UU_ ON UU_.RowID = T.UpdatedBy) Q WHERE (1 = 1) " & Where &
                      " ORDER BY RowID", Params)
+    End Function
+
+    ''' <summary>The number a query gives, -1 when it gives none.</summary>
+    Protected Function ScalarID(ByVal Sql As String, ByVal ParamArray Params() As Object) As Int64
+        Dim V As Object = Scalar(Sql, Params)
+        Return If(V Is Nothing, -1, CLng(V))
+    End Function
+
+    ''' <summary>
+    ''' One row per coding system (RowID and name CodingSystems_ID_N of the system), with the code
+    ''' (RowCode) that the row KeyValue of a codes table has in it, and IsDefaultCodingSystems for
+    ''' the system that AppSettings names.
+    ''' </summary>
+    Protected Function CodesOf(ByVal CodesTable As String, ByVal KeyColumn As String, ByVal KeyValue As Int64, ByVal IsActive As Integer, ByVal Where As String) As DataTable
+        Return Table("SELECT * FROM (SELECT C.RowID, C.RowName AS CodingSystems_ID_N, C.IsActive, K.RowCode, " &
+                     "CASE WHEN C.RowID = (SELECT MAX(CodingSystems_ID) FROM AppSettings) THEN 1 ELSE 0 END AS IsDefaultCodingSystems FROM CodingSystems C " &
+                     "LEFT JOIN " & CodesTable & " K ON K.CodingSystems_ID = C.RowID AND K." & KeyColumn & " = @Key_) Q WHERE " & IsActiveCondition(IsActive) & " " & Where & " ORDER BY RowID",
+                     "@Key_", KeyValue)
+    End Function
+
+    ''' <summary>The RowID of a row moved from the older version under its id there, -1 when none.</summary>
+    Protected Function GetRowIDByConvertRowID(ByVal TableName As String, ByVal ConvertRowID As String) As Int64
+        Dim V As Object = Scalar("SELECT RowID FROM " & TableName & " WHERE ConvertRowID = @ConvertRowID", "@ConvertRowID", ConvertRowID)
+        Return If(V Is Nothing, -1, CLng(V))
     End Function
 
     ''' <summary>True when no other row (RowID &lt;&gt; ExceptRowID) holds Value in Column.</summary>
