@@ -3,7 +3,7 @@ Imports System.ServiceModel
 Imports SR_Common
 Imports SR_Common.Enums
 Imports SR_DatabaseLayer.Salesroom
-Imports WelmeviaLibrary.WelmeviaValidation
+Imports AmirLibrary.AmirValidation
 Public Class FrmSelectWhDocHTemp
     ''' <summary>
     ''' Prefix for every error log entry written by this form.
@@ -188,14 +188,14 @@ Public Class FrmSelectWhDocHTemp
         If GridEX1.CurrentRow Is Nothing Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
-        Dim WhDocHTemp_ID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim WhDocHTemp_ID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         Dim obj As New SR_DatabaseLayer.Temporary.WhDocHTemp
         ' The draft may have been deleted since the grid was loaded.
         Dim dt As DataTable = obj.Select_By_RowID(WhDocHTemp_ID)
         obj = Nothing
         If dt.Rows.Count = 0 Then
-            WelmeviaLibrary.Msg.Err("رکورد انتخاب شده در پایگاه داده یافت نشد", "خطا")
+            AmirLibrary.Msg.Err("رکورد انتخاب شده در پایگاه داده یافت نشد", "خطا")
             Return
         End If
         Dim cn As New SqlClient.SqlConnection(PublicVariables.CnString)
@@ -321,7 +321,7 @@ Public Class FrmSelectWhDocHTemp
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
     End Sub
@@ -346,11 +346,11 @@ Public Class FrmSelectWhDocHTemp
         Try
             ' Answering No still runs Finally. The empty transaction is committed, and nothing is
             ' reported because Deleted_Count is 0.
-            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Return
+            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Return
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 ' All or nothing: the first failed delete stops the loop, moves the grid to that
                 ' row, and rolls back every delete done so far.
-                If obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)) Then
+                If obj.Delete_(AmirLibrary.AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)) Then
                     Deleted_Count += 1
                 Else
                     MustRollback = True
@@ -368,7 +368,7 @@ Public Class FrmSelectWhDocHTemp
                 trans.Commit()
                 ' The grid is reloaded only when something was deleted.
                 If Deleted_Count > 0 Then
-                    WelmeviaLibrary.Msg.Info("تعداد " + Deleted_Count.ToString + " رکورد حذف گردید ", "توجه")
+                    AmirLibrary.Msg.Info("تعداد " + Deleted_Count.ToString + " رکورد حذف گردید ", "توجه")
                     Fill_Grid()
                 End If
             Else
