@@ -194,21 +194,6 @@ Namespace Janus.Windows.GridEX
             BindColumns()
         End Sub
 
-        Public Sub RetrieveStructure()
-            Table_.Clear()
-            BindColumns()
-        End Sub
-
-        Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
-            Me.DataMember = dataMember
-            Me.DataSource = dataSource
-        End Sub
-
-        Public Sub Refetch()
-            Dim cm = TryCast(BindingContext(DataSource, DataMember), CurrencyManager)
-            If cm IsNot Nothing Then cm.Refresh()
-        End Sub
-
         ''' <summary>The table the grid shows, whatever form the data source has.</summary>
         Friend ReadOnly Property DataTable As DataTable
             Get
@@ -278,17 +263,9 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
-        Public Function GetRow() As GridEXRow
-            Return CurrentRow
-        End Function
-
         Public Function GetRow(ByVal index As Integer) As GridEXRow
             If index < 0 OrElse index >= Rows.Count Then Return Nothing
             Return New GridEXRow(Me, index)
-        End Function
-
-        Public Function GetRows() As GridEXRow()
-            Return Enumerable.Range(0, Rows.Count).Select(Function(i) New GridEXRow(Me, i)).ToArray()
         End Function
 
         ''' <summary>A row whose cells give each column's sum over all rows.</summary>
@@ -332,10 +309,6 @@ Namespace Janus.Windows.GridEX
             If MyBase.CurrentRow IsNot Nothing Then MoveTo(MyBase.CurrentRow.Index + 1)
         End Sub
 
-        Public Sub MovePrevious()
-            If MyBase.CurrentRow IsNot Nothing Then MoveTo(MyBase.CurrentRow.Index - 1)
-        End Sub
-
         ''' <summary>Moves to the first row after startRow whose cell in column matches value.</summary>
         Public Function Find(ByVal column As GridEXColumn, ByVal op As ConditionOperator, ByVal value As Object,
                              Optional ByVal startRow As Integer = -1, Optional ByVal mode As Janus.Data.SearchMode = Janus.Data.SearchMode.Default) As Boolean
@@ -365,23 +338,57 @@ Namespace Janus.Windows.GridEX
             End If
         End Sub
 
+        Private Editor_ As Control
+
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            If Editor_ IsNot Nothing Then RemoveHandler Editor_.TextChanged, AddressOf EditorChanged
+            Editor_ = e.Control
+            AddHandler Editor_.TextChanged, AddressOf EditorChanged
+        End Sub
+
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            If Editor_ IsNot Nothing Then RemoveHandler Editor_.TextChanged, AddressOf EditorChanged
+            Editor_ = Nothing
+            MyBase.OnCellBeginEdit(e)
+        End Sub
+
+        ''' <summary>The user typing in a cell's editor changes its value.</summary>
+        Private Sub EditorChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If CurrentCell IsNot Nothing Then RaiseEvent CellValueChanged(Me, New ColumnActionEventArgs(Table_.Columns.Of(CurrentCell.OwningColumn)))
+        End Sub
+
         Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellDirtyStateChanged(e)
             If Not IsCurrentCellDirty OrElse CurrentCell Is Nothing Then Exit Sub
-            RaiseEvent CellValueChanged(Me, New ColumnActionEventArgs(Table_.Columns.Of(CurrentCell.OwningColumn)))
+            If TypeOf CurrentCell Is DataGridViewCheckBoxCell Then EditorChanged(Me, e)
             If TypeOf CurrentCell Is DataGridViewCheckBoxCell OrElse TypeOf CurrentCell Is DataGridViewComboBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
+
+        Private Updated_ As DataGridViewColumn
 
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellValueChanged(e)
             If Quiet OrElse Binding_ OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
-            RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(Table_.Columns.Of(Columns(e.ColumnIndex))))
+            If IsCurrentCellInEditMode Then
+                Updated_ = Columns(e.ColumnIndex)
+            Else
+                RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(Table_.Columns.Of(Columns(e.ColumnIndex))))
+            End If
+        End Sub
+
+        ''' <summary>CellUpdated comes once the edit is over, so its handler may rebind the grid.</summary>
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            Dim col = Updated_
+            Updated_ = Nothing
+            If col IsNot Nothing Then RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(Table_.Columns.Of(col)))
         End Sub
 
         ''' <summary>Enter commits the cell and goes to the form's KeyDown; it does not move down a row.</summary>
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
-            If keyData = Keys.Enter AndAlso IsCurrentCellInEditMode Then
-                EndEdit()
+            If keyData = Keys.Enter Then
+                If IsCurrentCellInEditMode Then EndEdit()
                 OnKeyDown(New KeyEventArgs(keyData))
                 Return True
             End If
@@ -392,6 +399,15 @@ Namespace Janus.Windows.GridEX
             If e.KeyData = Keys.Enter Then Return True
             Return MyBase.ProcessDataGridViewKey(e)
         End Function
+
+        ''' <summary>A column with a value list shows the text of the item its value names.</summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            MyBase.OnCellFormatting(e)
+            If e.ColumnIndex < 0 OrElse e.RowIndex < 0 OrElse e.Value Is Nothing OrElse IsDBNull(e.Value) Then Exit Sub
+            Dim c = Table_.Columns.Of(Columns(e.ColumnIndex))
+            Dim item = If(c Is Nothing, Nothing, c.ValueList.FirstOrDefault(Function(i) CStr(i.Value) = CStr(e.Value)))
+            If item IsNot Nothing Then e.Value = item.Text : e.FormattingApplied = True
+        End Sub
 
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             e.ThrowException = False
