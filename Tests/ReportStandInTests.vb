@@ -7,7 +7,7 @@ Public Class ReportStandInTests
     ''' </summary>
     <Fact>
     Public Sub SavedLayoutLoadsBackOverRegisteredData()
-        Dim Saved As New FastReport.Report With {.Layout = "[فاکتور.DocNo]"}
+        Dim Saved As New FastReport.Report With {.Layout = "[فاکتور.DocNo]" & vbCrLf & "  [اقلام فاکتور.Quantity]"}
         Saved.RegisterData(New DataTable, "فاکتور")
         Saved.RegisterData(New DataTable, "اقلام فاکتور")
         Dim MS As New IO.MemoryStream
@@ -18,7 +18,7 @@ Public Class ReportStandInTests
         Loaded.RegisterData(Goods.DefaultView, "کالا")
         Loaded.Load(New IO.MemoryStream(MS.ToArray))
 
-        Assert.Equal("[فاکتور.DocNo]", Loaded.Layout)
+        Assert.Equal(Saved.Layout, Loaded.Layout)
         Assert.Equal({"کالا", "فاکتور", "اقلام فاکتور"}, Loaded.DataSourceNames)
         Assert.Same(Goods.DefaultView, Loaded.GetDataSource("کالا"))
         Assert.Null(Loaded.GetDataSource("فاکتور"))

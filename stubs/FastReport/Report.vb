@@ -44,7 +44,10 @@ Namespace FastReport
         ''' <summary>Writes the definition and the names of the data sources it uses.</summary>
         Public Sub Save(ByVal Stream As IO.Stream)
             Dim X = <Report><%= From N In DataSourceNames Select <DataSource Name=<%= N %>/> %><Layout><%= Layout %></Layout></Report>
-            X.Save(Stream)
+            ' Line breaks are written as entities so the definition reads back unchanged.
+            Using W = Xml.XmlWriter.Create(Stream, New Xml.XmlWriterSettings With {.NewLineHandling = Xml.NewLineHandling.Entitize, .CloseOutput = False})
+                X.Save(W)
+            End Using
         End Sub
 
         Public Sub Save(ByVal FileName As String)
@@ -53,10 +56,14 @@ Namespace FastReport
             End Using
         End Sub
 
-        ''' <summary>Replaces the definition. Data already registered stays; the definition's other source names are added without data.</summary>
+        ''' <summary>
+        ''' Replaces the definition (an empty stream is an empty definition). Data already registered
+        ''' stays; the definition's other source names are added without data.
+        ''' </summary>
         Public Sub Load(ByVal Stream As IO.Stream)
-            Dim X = XElement.Load(Stream)
-            Layout = X.<Layout>.Value
+            Dim Text As String = New IO.StreamReader(Stream).ReadToEnd
+            Dim X = If(Text.Trim = "", <Report/>, XElement.Parse(Text, LoadOptions.PreserveWhitespace))
+            Layout = If(X.<Layout>.Value, "")
             For Each D In X.<DataSource>
                 If Not Sources_.Contains(D.@Name) Then Sources_.Add(D.@Name, Nothing)
             Next
