@@ -149,10 +149,10 @@ CREATE TABLE Fix_ChequePayStatus (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_ChequePayStatus VALUES (1, N'پاس نشده'), (2, N'پاس شده'), (3, N'برگشتی');
 CREATE TABLE Fix_DocHType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_DocHType VALUES (1, N'فاکتور خرید'), (2, N'فاکتور فروش'), (3, N'برگشت از خرید'), (4, N'برگشت از فروش'),
-  (5, N'چک دریافتی'), (6, N'چک پرداختی'), (7, N'سند ساده'), (8, N'مانده اول دوره شخص'), (9, N'تسویه فاکتور');
+  (5, N'تغییر وضعیت چک دریافتی'), (6, N'چک پرداختی'), (7, N'سند ساده'), (8, N'مانده اول دوره شخص'), (9, N'دریافت چک');
 CREATE TABLE Fix_Acc1 (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_Acc1 VALUES (1, N'صندوق'), (2, N'بانک'), (3, N'اسناد دریافتنی'), (4, N'اسناد پرداختنی'), (5, N'اشخاص'),
-  (6, N'خرید'), (7, N'فروش'), (8, N'برگشت از خرید'), (9, N'برگشت از فروش'), (10, N'هزینه ها');
+  (6, N'خرید'), (7, N'فروش'), (8, N'برگشت از خرید'), (9, N'برگشت از فروش'), (10, N'هزینه ها'), (11, N'افتتاحیه');
 CREATE TABLE Fix_Acc2Type (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_Acc2Type VALUES (1, N'اشخاص'), (2, N'صندوق'), (3, N'حساب بانکی'), (4, N'انواع هزینه');
 -- Debtor_ / Creditor_Fix_Acc2Type_ID: what AccID_Debtor and AccID_Creditor of a simple document name.
