@@ -298,12 +298,13 @@ Namespace DevComponents.DotNetBar.Controls
     Public Class CheckBoxX
         Inherits CheckBox
         Public Property CheckBoxStyle As eCheckBoxStyle
+        ''' <summary>The box's value as a flag: "Y" when checked, "N" when not.</summary>
         Public Property CheckValue As Object
             Get
-                Return Checked
+                Return If(Checked, "Y", "N")
             End Get
             Set(value As Object)
-                Checked = CBool(value)
+                Checked = "Y".Equals(value) OrElse True.Equals(value)
             End Set
         End Property
         Protected Overrides Sub OnCheckedChanged(e As EventArgs)
