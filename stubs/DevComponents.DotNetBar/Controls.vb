@@ -126,7 +126,6 @@ Namespace DevComponents.DotNetBar
         Private _color As Color = Color.Empty
         Public Property SelectedColorImageRectangle As Rectangle
         Public Property TextAlignment As eButtonTextAlignment
-        Public Event SelectedColorChanged As EventHandler
         Public Property SelectedColor As Color
             Get
                 Return _color
@@ -138,10 +137,7 @@ Namespace DevComponents.DotNetBar
         End Property
         Protected Overrides Sub OnClick(e As EventArgs)
             Using d As New ColorDialog() With {.Color = _color}
-                If d.ShowDialog(FindForm()) = DialogResult.OK Then
-                    SelectedColor = d.Color
-                    RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
-                End If
+                If d.ShowDialog(FindForm()) = DialogResult.OK Then SelectedColor = d.Color
             End Using
             MyBase.OnClick(e)
         End Sub
@@ -236,7 +232,6 @@ Namespace DevComponents.DotNetBar
         Public Property SelectedTabFont As Font
         Public Property Style As eTabStripStyle
         Public Property TabLayoutType As eTabLayoutType
-        Public Event SelectedTabChanged As EventHandler
 
         Public Property SelectedTabIndex As Integer
             Get
@@ -248,13 +243,7 @@ Namespace DevComponents.DotNetBar
                     Tabs(i).Button.Checked = i = value
                     If Tabs(i).AttachedControl IsNot Nothing Then Tabs(i).AttachedControl.Visible = i = value
                 Next
-                RaiseEvent SelectedTabChanged(Me, EventArgs.Empty)
             End Set
-        End Property
-        Public ReadOnly Property SelectedTab As TabItem
-            Get
-                Return If(_selected >= 0 AndAlso _selected < Tabs.Count, Tabs(_selected), Nothing)
-            End Get
         End Property
 
         Public Class TabsCollection
@@ -349,7 +338,6 @@ Namespace DevComponents.Editors
         Public Property Text As String = ""
         Public Property Image As Image
         Public Property TextAlignment As StringAlignment
-        Public Property Tag As Object
         Public Overrides Function ToString() As String
             Return Text
         End Function

@@ -9,7 +9,7 @@ Imports System.Windows.Forms
 Namespace DevComponents.DotNetBar
 
     ''' <summary>A control or popup that shows a tree of items and is told when the tree changes or an item is clicked.</summary>
-    Public Interface IItemHost
+    Friend Interface IItemHost
         Sub RebuildItems()
         Sub OnItemClick(item As BaseItem)
     End Interface
@@ -79,7 +79,6 @@ Namespace DevComponents.DotNetBar
         Public ReadOnly Property SubItems As SubItemsCollection
         <Browsable(False)> Public Property Parent As BaseItem
         Public Property Name As String = ""
-        Public Property Tag As Object
         Public Property BeginGroup As Boolean
         Public Property CanCustomize As Boolean = True
         Public Property GlobalItem As Boolean = True
@@ -167,7 +166,7 @@ Namespace DevComponents.DotNetBar
         End Function
 
         ''' <summary>The host that shows the tree this item is in, if any.</summary>
-        Protected Function FindHost() As IItemHost
+        Friend Function FindHost() As IItemHost
             Dim i = Me
             While i.Parent IsNot Nothing
                 i = i.Parent
@@ -311,16 +310,13 @@ Namespace DevComponents.DotNetBar
     Public Class CheckBoxItem
         Inherits BaseItem
         Private _checked As Boolean
-        Public Event CheckedChanged As EventHandler
         Public Property Checked As Boolean
             Get
                 Return _checked
             End Get
             Set(value As Boolean)
-                If value = _checked Then Return
                 _checked = value
                 Sync()
-                RaiseEvent CheckedChanged(Me, EventArgs.Empty)
             End Set
         End Property
         Protected Overrides Sub Sync()
@@ -545,13 +541,9 @@ Namespace DevComponents.DotNetBar
     Public Class ColorPickerDropDown
         Inherits ButtonItem
         Public Property SelectedColor As Color = Color.Empty
-        Public Event SelectedColorChanged As EventHandler
         Protected Overrides Sub OnClick(e As EventArgs)
             Using d As New ColorDialog() With {.Color = SelectedColor}
-                If d.ShowDialog() = DialogResult.OK Then
-                    SelectedColor = d.Color
-                    RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
-                End If
+                If d.ShowDialog() = DialogResult.OK Then SelectedColor = d.Color
             End Using
             MyBase.OnClick(e)
         End Sub
