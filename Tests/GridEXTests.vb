@@ -99,4 +99,17 @@ Public Class GridEXTests
         Assert.Equal(25D, g.GetRow(1).Cells("Price").Value)
         g.FindForm().Dispose()
     End Sub
+
+    <Fact>
+    Public Sub ValueListColumnShowsTheTextOfItsValue()
+        Dim t As New DataTable
+        t.Columns.Add("Condition", GetType(String))
+        t.Rows.Add("Contain")
+        Dim g = Shown(t, New GridEXLayout With {.LayoutString = "<GridEXLayoutData><RootTable><Column Key=""Condition"" DataMember=""Condition"">" &
+            "<ValueItem Value=""Equel"" Text=""Equal"" /><ValueItem Value=""Contain"" Text=""Contains"" /></Column></RootTable></GridEXLayoutData>"})
+        g.CurrentTable.Columns("Condition").ValueList.Item(1).Text = "Has"
+        Assert.Equal("Has", g.Rows(0).Cells(0).FormattedValue)
+        Assert.Equal("Contain", g.GetRow(0).Cells("Condition").Value)
+        g.FindForm().Dispose()
+    End Sub
 End Class
