@@ -124,22 +124,12 @@ Namespace Janus.Windows.GridEX
             End Set
         End Property
 
-        Private AlternatingColors_ As Boolean
-        Public Property AlternatingColors As Boolean
-            Get
-                Return AlternatingColors_
-            End Get
-            Set(value As Boolean)
-                AlternatingColors_ = value
-                AlternatingRowsDefaultCellStyle.BackColor = If(value, AlternatingRowFormatStyle.BackColor, Color.Empty)
-            End Set
-        End Property
-
         Public ReadOnly Property AlternatingRowFormatStyle As New GridEXFormatStyle With {.BackColor = Color.FromArgb(238, 242, 250)}
         Public ReadOnly Property SelectedFormatStyle As New GridEXFormatStyle
         Public ReadOnly Property TableHeaderFormatStyle As New GridEXFormatStyle
         Public ReadOnly Property TotalRowFormatStyle As New GridEXFormatStyle
         Public Property AllowRemoveColumns As InheritableBoolean
+        Public Property AlternatingColors As Boolean
         Public Property BoundMode As BoundMode
         Public Property BuiltInTextsData As String
         Public Property CellToolTip As CellToolTip
@@ -400,9 +390,10 @@ Namespace Janus.Windows.GridEX
             Return MyBase.ProcessDataGridViewKey(e)
         End Function
 
-        ''' <summary>A column with a value list shows the text of the item its value names.</summary>
+        ''' <summary>Alternate rows take their colour; a column with a value list shows the text of the item its value names.</summary>
         Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
             MyBase.OnCellFormatting(e)
+            If AlternatingColors AndAlso e.RowIndex Mod 2 = 1 AndAlso Not AlternatingRowFormatStyle.BackColor.IsEmpty Then e.CellStyle.BackColor = AlternatingRowFormatStyle.BackColor
             If e.ColumnIndex < 0 OrElse e.RowIndex < 0 OrElse e.Value Is Nothing OrElse IsDBNull(e.Value) Then Exit Sub
             Dim c = Table_.Columns.Of(Columns(e.ColumnIndex))
             Dim item = If(c Is Nothing, Nothing, c.ValueList.FirstOrDefault(Function(i) CStr(i.Value) = CStr(e.Value)))
