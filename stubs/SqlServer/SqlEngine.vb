@@ -79,10 +79,10 @@ Public Class SqlSession
 
     Public Shared Function OpenFile(ByVal file As String) As SqliteConnection
         SqlFunctions.Register()
-        Dim c As New SqliteConnection("Data Source=" & file & ";Default Timeout=30")
+        Dim c As New SqliteConnection("Data Source=" & file & ";Default Timeout=10")
         c.Open()
         Using cmd = c.CreateCommand()
-            cmd.CommandText = "PRAGMA foreign_keys = ON; PRAGMA busy_timeout = 30000"
+            cmd.CommandText = "PRAGMA foreign_keys = ON; PRAGMA busy_timeout = 10000"
             cmd.ExecuteNonQuery()
         End Using
         Return c
@@ -204,8 +204,11 @@ Public Class SqlSession
             Case "BEGIN", "COMMIT", "ROLLBACK"
                 Transaction(If(first = "COMMIT", "COMMIT", If(first = "BEGIN", "BEGIN", "ROLLBACK")))
                 Return
-            Case "PRINT", "GO"
+            Case "PRINT", "GO", "CHECKPOINT"
                 Return
+            Case "ALTER"
+                ' ALTER DATABASE (single-user and other options) has nothing to do here
+                If second = "DATABASE" Then Return
             Case "EXEC", "EXECUTE"
                 Dim args = TSql.SplitTop(toks.GetRange(2, toks.Count - 2), ",").Select(Function(a) Scalar(TSql.Translate(a, "SELECT"))).ToList()
                 results.AddRange(CallProcedure(toks(1).Name, args))
@@ -216,16 +219,29 @@ Public Class SqlSession
                 BackupRestore(first = "BACKUP", toks(2).Name, LocalPath(target))
                 Return
         End Select
-        Dim r = Query(TSql.Translate(toks, Nothing))
-        r.Command = If(first = "INSERT", &HC3, If(first = "UPDATE", &HC5, If(first = "DELETE", &HC4, If(r.Columns IsNot Nothing, &HC1, 0))))
-        If r.Columns Is Nothing AndAlso r.Command = 0 Then Return
-        If r.Columns IsNot Nothing AndAlso r.Columns.Count > 0 AndAlso r.Columns(0).Name.StartsWith("@") Then
-            ' SELECT @v = expr, ...: the variables take the last row's values
-            For Each row In r.Rows
-                For i = 0 To r.Columns.Count - 1 : Vars_(r.Columns(i).Name) = row(i) : Next
+        If first = "SELECT" AndAlso toks.Count > 2 AndAlso toks(1).Kind = "V"c AndAlso toks(2).Text = "=" Then
+            ' SELECT @a = x, @b = y FROM ...: the variables take the last row's values
+            Dim depth = 0, fromAt = toks.Count
+            For i = 1 To toks.Count - 1
+                If toks(i).Text = "(" Then depth += 1
+                If toks(i).Text = ")" Then depth -= 1
+                If depth = 0 AndAlso toks(i).Upper = "FROM" Then fromAt = i : Exit For
+            Next
+            Dim items = TSql.SplitTop(toks.GetRange(1, fromAt - 1), ",")
+            Dim sel As New List(Of TSqlToken) From {toks(0)}
+            For Each item In items
+                If sel.Count > 1 Then sel.Add(New TSqlToken("P"c, ","))
+                sel.AddRange(item.Skip(2))
+            Next
+            sel.AddRange(toks.Skip(fromAt))
+            For Each row In Query(TSql.Translate(sel, Nothing)).Rows
+                For i = 0 To items.Count - 1 : Vars_(items(i)(0).Text) = row(i) : Next
             Next
             Return
         End If
+        Dim r = Query(TSql.Translate(toks, Nothing))
+        r.Command = If(first = "INSERT", &HC3, If(first = "UPDATE", &HC5, If(first = "DELETE", &HC4, If(r.Columns IsNot Nothing, &HC1, 0))))
+        If r.Columns Is Nothing AndAlso r.Command = 0 Then Return
         results.Add(r)
     End Sub
 
@@ -252,13 +268,20 @@ Public Class SqlSession
                 res.Columns = New List(Of SqlColumn)
                 Dim decl(r.FieldCount - 1) As String
                 For i = 0 To r.FieldCount - 1
-                    res.Columns.Add(New SqlColumn With {.Name = r.GetName(i)})
+                    ' an expression without a name has none, as in SQL Server
+                    Dim name = r.GetName(i)
+                    If name = "" OrElse Char.IsDigit(name(0)) OrElse name.Any(Function(ch) Not Char.IsLetterOrDigit(ch) AndAlso "_#@$".IndexOf(ch) < 0) Then name = ""
+                    res.Columns.Add(New SqlColumn With {.Name = name})
                     decl(i) = r.GetDataTypeName(i)
                 Next
                 While r.Read()
                     Dim row(r.FieldCount - 1) As Object
                     For i = 0 To r.FieldCount - 1
-                        row(i) = If(r.IsDBNull(i), Nothing, r.GetValue(i))
+                        Try
+                            row(i) = If(r.IsDBNull(i), Nothing, r.GetValue(i))
+                        Catch ex As FormatException
+                            row(i) = r.GetString(i)
+                        End Try
                     Next
                     res.Rows.Add(row)
                 End While
@@ -319,7 +342,12 @@ Public Class SqlSession
                 End If
         End Select
         For Each row In res.Rows
-            If row(i) IsNot Nothing Then row(i) = ConvertValue(c, row(i))
+            ' a value SQL Server could not have held in the column's type reads as NULL
+            Try
+                If row(i) IsNot Nothing Then row(i) = ConvertValue(c, row(i))
+            Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                row(i) = Nothing
+            End Try
         Next
         If c.Type = &HE7 Then c.Size = res.Rows.Select(Function(row) If(row(i) Is Nothing, 0, CStr(row(i)).Length)).DefaultIfEmpty(0).Max()
         If c.Type = &HA5 Then c.Size = res.Rows.Select(Function(row) If(row(i) Is Nothing, 0, CType(row(i), Byte()).Length)).DefaultIfEmpty(0).Max()
@@ -413,23 +441,23 @@ Public Class SqlSession
         If file Is Nothing Then Throw NoDatabase(dbName)
         If backup Then
             If IO.File.Exists(disk) Then IO.File.Delete(disk)
-            Using cmd = Cn_.CreateCommand()
-                ' A consistent copy of this session's own database; another one is copied as a file
-                If Database.Equals(dbName, StringComparison.OrdinalIgnoreCase) Then
-                    cmd.CommandText = "VACUUM INTO @f"
-                    cmd.Parameters.AddWithValue("@f", disk)
-                    cmd.ExecuteNonQuery()
-                Else
-                    IO.File.Copy(file, disk, True)
-                End If
+            ' A consistent copy even while sessions have the file open
+            Using cn = OpenFile(file), cmd = cn.CreateCommand()
+                cmd.CommandText = "VACUUM INTO @f"
+                cmd.Parameters.AddWithValue("@f", disk)
+                cmd.ExecuteNonQuery()
             End Using
         Else
             If Not IO.File.Exists(disk) Then Throw New SqlError(3201, "Cannot open backup device '" & disk & "'. Operating system error 2(The system cannot find the file specified.).")
             If Database.Equals(dbName, StringComparison.OrdinalIgnoreCase) Then
                 Throw New SqlError(3101, "Exclusive access could not be obtained because the database is in use.")
             End If
-            SqliteConnection.ClearAllPools()
-            IO.File.Copy(disk, file, True)
+            ' Written over in place, so that other sessions' open connections read the restored data
+            Dim data = IO.File.ReadAllBytes(disk)
+            Using fs As New FileStream(file, FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
+                fs.SetLength(0)
+                fs.Write(data, 0, data.Length)
+            End Using
         End If
     End Sub
 #End Region

@@ -399,6 +399,8 @@ Public Module TSql
                     k = CloseOf(d, k + 1)
                 ElseIf u = "ON" AndAlso k + 1 < d.Count AndAlso d(k + 1).Name.ToUpperInvariant() = "PRIMARY" Then
                     k += 1
+                ElseIf col.Count = 1 AndAlso x.Kind = "Q"c Then
+                    col.Add(W(x.Name))
                 Else
                     col.Add(x)
                 End If

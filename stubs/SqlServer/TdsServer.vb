@@ -234,6 +234,7 @@ Public Class TdsSession
                 If Not inProc Then w.Done(&HFD, 2 Or 1, 0, 0)
                 Continue For
             End If
+            If res.NewDatabase IsNot Nothing Then w.EnvChange(1, res.NewDatabase, "") : Continue For
             If res.Columns IsNot Nothing Then w.ResultSet(res)
             w.Done(doneTok, If(res.Command = 0, 0, &H10) Or 1, res.Command, res.Count)
         Next
