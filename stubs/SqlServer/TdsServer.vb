@@ -17,6 +17,7 @@ Public Class TdsServer
     ''' <summary>Starts listening (port 0 picks a free one); clients are served on background threads.</summary>
     Public Sub New(ByVal port As Integer)
         Listener_ = New TcpListener(IPAddress.Loopback, port)
+        Listener_.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         Listener_.Start()
         Dim t As New Thread(AddressOf AcceptLoop) With {.IsBackground = True}
         t.Start()
