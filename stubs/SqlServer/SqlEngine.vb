@@ -42,8 +42,11 @@ Public Class SqlSession
     Private InTran_ As Boolean
     Private Vars_ As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
+    Private LoginDatabase_ As String
+
     Public Sub New(ByVal database As String)
         Open(database)
+        LoginDatabase_ = Database
     End Sub
 
     ''' <summary>A session on a database file that is not attached (for making it from a script).</summary>
@@ -110,7 +113,7 @@ Public Class SqlSession
 
     ''' <summary>A pooled connection taken again: a fresh session (temp tables, transaction and variables go).</summary>
     Public Sub Reset()
-        Open(Database)
+        Open(If(LoginDatabase_, Database))
         Vars_.Clear()
     End Sub
 
@@ -172,7 +175,7 @@ Public Class SqlSession
     Private Sub RunList(ByVal list As List(Of TSqlStatement), ByVal results As List(Of SqlResult))
         For Each s In list
             If s.Condition IsNot Nothing Then
-                Dim r = Query(TSql.Condition(s.Condition))
+                Dim r = Query(TSql.Condition(s.Condition, AddressOf IsStringVar))
                 RunList(If(Convert.ToInt64(r.Rows(0)(0)) <> 0, s.Body, s.ElseBody), results)
             ElseIf s.Body IsNot Nothing Then
                 RunList(s.Body, results)
@@ -192,13 +195,13 @@ Public Class SqlSession
                 Return
             Case "SET"
                 If toks(1).Kind = "V"c Then
-                    Vars_(toks(1).Text) = Scalar(TSql.Translate(toks.GetRange(3, toks.Count - 3), "SELECT"))
+                    Vars_(toks(1).Text) = Scalar(TSql.Translate(toks.GetRange(3, toks.Count - 3), "SELECT", AddressOf IsStringVar))
                 End If
                 Return
             Case "DECLARE"
                 For Each d In TSql.SplitTop(toks.GetRange(1, toks.Count - 1), ",")
                     Dim eq = d.FindIndex(Function(t) t.Text = "=")
-                    Vars_(d(0).Text) = If(eq < 0, Nothing, Scalar(TSql.Translate(d.GetRange(eq + 1, d.Count - eq - 1), "SELECT")))
+                    Vars_(d(0).Text) = If(eq < 0, Nothing, Scalar(TSql.Translate(d.GetRange(eq + 1, d.Count - eq - 1), "SELECT", AddressOf IsStringVar)))
                 Next
                 Return
             Case "BEGIN", "COMMIT", "ROLLBACK"
@@ -234,16 +237,20 @@ Public Class SqlSession
                 sel.AddRange(item.Skip(2))
             Next
             sel.AddRange(toks.Skip(fromAt))
-            For Each row In Query(TSql.Translate(sel, Nothing)).Rows
+            For Each row In Query(TSql.Translate(sel, Nothing, AddressOf IsStringVar)).Rows
                 For i = 0 To items.Count - 1 : Vars_(items(i)(0).Text) = row(i) : Next
             Next
             Return
         End If
-        Dim r = Query(TSql.Translate(toks, Nothing))
+        Dim r = Query(TSql.Translate(toks, Nothing, AddressOf IsStringVar))
         r.Command = If(first = "INSERT", &HC3, If(first = "UPDATE", &HC5, If(first = "DELETE", &HC4, If(r.Columns IsNot Nothing, &HC1, 0))))
         If r.Columns Is Nothing AndAlso r.Command = 0 Then Return
         results.Add(r)
     End Sub
+
+    Private Function IsStringVar(ByVal name As String) As Boolean
+        Return Vars_.ContainsKey(name) AndAlso TypeOf Vars_(name) Is String
+    End Function
 
     Private Function Scalar(ByVal sqlite As String) As Object
         Dim r = Query(sqlite)

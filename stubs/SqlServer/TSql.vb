@@ -198,12 +198,12 @@ Public Module TSql
 #End Region
 
 #Region " Translation "
-    Public Function Condition(ByVal toks As List(Of TSqlToken)) As String
-        Return "SELECT CASE WHEN " & Translate(toks, Nothing) & " THEN 1 ELSE 0 END"
+    Public Function Condition(ByVal toks As List(Of TSqlToken), Optional ByVal isStringVar As Func(Of String, Boolean) = Nothing) As String
+        Return "SELECT CASE WHEN " & Translate(toks, Nothing, isStringVar) & " THEN 1 ELSE 0 END"
     End Function
 
     ''' <summary>One T-SQL statement (or expression, after a prefix such as SELECT) as SQLite.</summary>
-    Public Function Translate(ByVal toks As List(Of TSqlToken), ByVal prefix As String) As String
+    Public Function Translate(ByVal toks As List(Of TSqlToken), ByVal prefix As String, Optional ByVal isStringVar As Func(Of String, Boolean) = Nothing) As String
         Dim t = Rewrite(toks)
         If prefix IsNot Nothing Then t.Insert(0, W(prefix))
         Top(t)
@@ -218,7 +218,7 @@ Public Module TSql
                     ' DROP TABLE #x is allowed even if the table lives in the temp schema
             End Select
         End If
-        Concat(t)
+        Concat(t, isStringVar)
         Return Join(t)
     End Function
 
@@ -406,7 +406,7 @@ Public Module TSql
                 End If
                 k += 1
             End While
-            If Not isTableConstraint AndAlso col.Count > 1 AndAlso {"NVARCHAR", "VARCHAR", "NCHAR", "CHAR", "NTEXT", "TEXT"}.Contains(col(1).Upper) Then
+            If Not isTableConstraint AndAlso col.Count > 1 AndAlso {"NVARCHAR", "VARCHAR", "NCHAR", "CHAR", "NTEXT", "TEXT", "UNIQUEIDENTIFIER"}.Contains(col(1).Upper) Then
                 col.InsertRange(2 + If(col.Count > 2 AndAlso col(2).Text = "(", CloseOf(col, 2) - 1, 0), {W("COLLATE"), W("NOCASE")})
             End If
             If out.Count > 0 Then out.Add(P(","))
@@ -423,10 +423,13 @@ Public Module TSql
         Return cols.Count = 1 AndAlso cols(0).Name.Equals(column, StringComparison.OrdinalIgnoreCase)
     End Function
 
+    Private ReadOnly StringFns As New HashSet(Of String) From {"TSQL_LEFT", "TSQL_RIGHT", "SUBSTR", "UPPER", "LOWER", "REPLACE", "LTRIM", "RTRIM", "TRIM", "TSQL_SPACE", "TSQL_REPLICATE", "TSQL_STR", "TSQL_NEWID"}
+
     ''' <summary>a + b is string concatenation when a string stands beside the + in its chain.</summary>
-    Private Sub Concat(ByVal t As List(Of TSqlToken))
+    Private Sub Concat(ByVal t As List(Of TSqlToken), ByVal isStringVar As Func(Of String, Boolean))
         Dim isStr = Function(k As Integer) k >= 0 AndAlso k < t.Count AndAlso (t(k).Kind = "S"c OrElse
-            (t(k).Upper = "TSQL_CONVERT" AndAlso t(k + 2).Text.Contains("CHAR")))
+            (t(k).Kind = "V"c AndAlso isStringVar IsNot Nothing AndAlso isStringVar(t(k).Text)) OrElse
+            (t(k).Upper = "TSQL_CONVERT" AndAlso t(k + 2).Text.Contains("CHAR")) OrElse StringFns.Contains(t(k).Upper))
         For i = 0 To t.Count - 1
             If t(i).Text <> "+" Then Continue For
             ' the operands: the atom to the left and to the right of each + of the chain
