@@ -222,7 +222,7 @@ Namespace Enums
         Works_Mehvar
     End Enum
 
-    ''' <summary>How a FrmNew... form is opened: to add a row, to edit one or only to show one.</summary>
+    ''' <summary>How a FrmNew... form is opened: to add a row, to edit one or only to show one (FrmReportSaleInvoiceProfit opens an invoice for viewing as 2).</summary>
     Public Enum FrmNewEditModes
         None = -1
         Insert = 0
