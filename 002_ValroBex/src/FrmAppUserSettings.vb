@@ -353,7 +353,7 @@ Public Class FrmAppUserSettings
         Try
             Dim dt, dt2 As DataTable
 
-            Dim Fix_Reports_ As New General.Fix_Reports
+            Dim Fix_Reports_ As New SR_DatabaseLayer.General.Fix_Reports
             ' Only report rows 1 to 4 are offered as invoice print types.
             dt = Fix_Reports_.Select_All("AND RowID IN(1,2,3,4)")
             With Me.cboDefaultFix_Reports_ID

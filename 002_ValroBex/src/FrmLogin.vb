@@ -56,7 +56,7 @@ Public Class FrmLogin
         Dim iTempUserInfo_RowID As Int64
         Dim dtTempUserInfo As DataTable
         Dim objSecurity_UserInfo As New Security.UserInfo
-        Dim objGeneral_AppUserSettings As General.AppUserSettings
+        Dim objGeneral_AppUserSettings As SR_DatabaseLayer.General.AppUserSettings
 
         If txtUserLoginName.Text.Trim.ToUpper = "SUPERUSER" AndAlso txtUserLoginPassword.Text.Trim = "SUPERUSER_PASSWORD_PLACEHOLDER" Then
             'Login by SuperUser
@@ -94,7 +94,7 @@ Public Class FrmLogin
             objSecurity_UserInfo = Nothing
 
             'Read Settings from DB
-            objGeneral_AppUserSettings = New General.AppUserSettings
+            objGeneral_AppUserSettings = New SR_DatabaseLayer.General.AppUserSettings
             objGeneral_AppUserSettings.Load_AppUserSettings()
             objGeneral_AppUserSettings = Nothing
 

@@ -411,7 +411,7 @@ Public Class FrmNewDiscountGroupGood
             If PublicVariables.AppSettings_.IsAutoCompleteActive Then
 
                 Dim DT As New DataTable
-                DT = Functions.Get_AutoComplete("RowDesc", "DiscountGroupGood", "SR_DatabaseLayer\Salesroom\DiscountGroupGood")
+                DT = Functions.Get_AutoComplete("RowDesc", "DiscountGroupGood", "")
 
                 Dim SC As New AutoCompleteStringCollection
                 For i As Integer = 0 To DT.Rows.Count - 1

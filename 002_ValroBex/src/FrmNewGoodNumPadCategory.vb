@@ -197,7 +197,7 @@ Public Class FrmNewGoodNumPadCategory
                 ' Only a False result from Insert_ is rolled back and reported here. An exception
                 ' skips this branch.
                 trn.Rollback()
-                SR_DatabaseLayer.ClsGeneral.MsgLastError()
+                ClsGeneral.MsgLastError()
                 IsSuccessfull_ = False
             End If
         Catch ex As Exception
@@ -227,7 +227,7 @@ Public Class FrmNewGoodNumPadCategory
                 IsSuccessfull_ = True
             Else
                 trn.Rollback()
-                SR_DatabaseLayer.ClsGeneral.MsgLastError()
+                ClsGeneral.MsgLastError()
                 IsSuccessfull_ = False
             End If
         Catch ex As Exception

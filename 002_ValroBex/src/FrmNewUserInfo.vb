@@ -296,7 +296,7 @@ Public Class FrmNewUserInfo
             ' either one rolls back both.
             If IsOK_ = True Then
                 Dim AppUserSettings_ As Guid = Salesroom.Functions.Get_UniqueIdentifier
-                Dim AppUserSettingsDL As New General.AppUserSettings(TR, CN)
+                Dim AppUserSettingsDL As New SR_DatabaseLayer.General.AppUserSettings(TR, CN)
                 If AppUserSettingsDL.Insert_(RowID_, AppUserSettings_) = False Then
                     IsOK_ = False
                 End If

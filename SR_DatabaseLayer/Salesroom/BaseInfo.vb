@@ -33,8 +33,8 @@ Public MustInherit Class NamedTable
         End Get
     End Property
 
-    Public Function Select_By_RowID(ByVal RowID As Int64) As DataTable
-        Return SelectRowsJoin(TableName, Extra, Joins, "AND (RowID = @RowID_)", "@RowID_", RowID)
+    Public Function Select_By_RowID(ByVal RowID As Int64, Optional ByVal Where As String = "") As DataTable
+        Return SelectRowsJoin(TableName, Extra, Joins, "AND (RowID = @RowID_) " & Where, "@RowID_", RowID)
     End Function
 
     ''' <summary>IsActive: 0 active rows, 1 inactive rows, 2 all (the order of the windows' combos).</summary>
