@@ -96,6 +96,7 @@ Namespace Enums
         Lifely_POS
         Light
         Lite
+        LordeNia
         ManategSystems
         MeliPayamak
         MellaZa
@@ -215,12 +216,13 @@ Namespace Enums
         WelmeviaRestaurant
         WelmeviaShop
         WelmeviaTakhfifAfzar
+        Welneren
         WHR
         WorkShopSalesRoom
         Works_Mehvar
     End Enum
 
-    ''' <summary>How a FrmNew... form is opened: to add a row, to edit one or only to show one.</summary>
+    ''' <summary>How a FrmNew... form is opened: to add a row, to edit one or only to show one (FrmReportSaleInvoiceProfit opens an invoice for viewing as 2).</summary>
     Public Enum FrmNewEditModes
         None = -1
         Insert = 0
@@ -276,17 +278,21 @@ Namespace Enums
         ShowMode = View
     End Enum
 
-    ''' <summary>Which rows a list shows: every row, or only the active ones (IsActive = 1).</summary>
+    ''' <summary>
+    ''' Which rows a list shows. The values are the indexes of the lists' IsActive combos (active,
+    ''' inactive, all), which the forms pass as they are.
+    ''' </summary>
     Public Enum IsActive
-        All = 0
-        Both = All
-        NotView = All
-        Active = 1
+        Active = 0
         ActiveOnly = Active
         ActiveItems = Active
         Yes = Active
         [True] = Active
         Verified = Active
+        InActive = 1
+        All = 2
+        Both = All
+        NotView = All
     End Enum
 
     ''' <summary>The build kind (PublicVariables.EXE_).</summary>
@@ -325,8 +331,9 @@ Namespace Enums
     End Enum
 
     ''' <summary>
-    ''' Fix_WhDocType2: the kind of a warehouse document. 1 to 20 bring goods in, 21 and up take
-    ''' them out (purchase 1, sales return 2, sale 21, purchase return 22, wastage 23).
+    ''' Fix_WhDocType2: the kind of a warehouse document. FrmUpdateRecordStatusType names purchase 1,
+    ''' sales return 2, sale 21, purchase return 22 and wastage 23; a production document's receipt is
+    ''' 3 and its issue 24 (FrmSelectManufactureDocH); the transfer and stock-count pairs follow.
     ''' </summary>
     Public Enum Fix_WhDocType2
         None = 0
@@ -637,8 +644,10 @@ Namespace Enums
     Public Enum AppFormsViewModes
         SinglePage = 0
         ShowFormOnTabPage = 0
+        ShowMaxmized = 0
         MDI = 1
         ShowFormNormal = 1
+        Restored = 1
         ShowFormAsMDIChild = 2
     End Enum
 
@@ -652,9 +661,11 @@ Namespace Enums
         Dialog = 0
         Normal = 0
         Default_ViewMode = 0
+        MDI_Children = 0
         Forms = 1
         MDI = 1
         SmallSize_ViewMode = 1
+        Tabbed_MDI_Children = 1
     End Enum
 
     Public Enum FormViewMode
