@@ -13,12 +13,13 @@ Namespace General
         End Sub
 
         ''' <summary>Copies the columns of a row into the fields of the same names of a settings structure.</summary>
-        Friend Shared Function Fill(ByVal Settings As Object, ByVal Dt As DataTable) As Object
+        Friend Shared Function Fill(Of T As Structure)(ByVal Settings As T, ByVal Dt As DataTable) As T
+            Dim Box As ValueType = Settings ' typed, so that SetValue writes this boxed copy and not a copy of it
             If Dt.Rows.Count = 0 Then Return Settings
-            For Each F As Reflection.FieldInfo In Settings.GetType().GetFields()
-                If Dt.Columns.Contains(F.Name) AndAlso Not IsDBNull(Dt.Rows(0)(F.Name)) Then F.SetValue(Settings, Convert.ChangeType(Dt.Rows(0)(F.Name), F.FieldType))
+            For Each F As Reflection.FieldInfo In GetType(T).GetFields()
+                If Dt.Columns.Contains(F.Name) AndAlso Not IsDBNull(Dt.Rows(0)(F.Name)) Then F.SetValue(Box, Convert.ChangeType(Dt.Rows(0)(F.Name), F.FieldType))
             Next
-            Return Settings
+            Return DirectCast(Box, T)
         End Function
 
         Public Function Select_By_RowID() As DataTable
@@ -27,7 +28,7 @@ Namespace General
 
         ''' <summary>Reads the settings into PublicVariables.AppSettings_.</summary>
         Public Sub Load_AppSettings()
-            PublicVariables.AppSettings_ = CType(Fill(PublicVariables.AppSettings_, Select_By_RowID()), PublicVariables.AppSettingsRow)
+            PublicVariables.AppSettings_ = Fill(PublicVariables.AppSettings_, Select_By_RowID())
         End Sub
 
         Public Function Update_(ByVal InvoiceHeader As String, ByVal InvoiceFooter As String, ByVal DefaultDiscountPercent As Decimal, ByVal DefaultTaxPercent As Decimal,
@@ -77,7 +78,7 @@ Namespace General
         ''' <summary>Reads the program's settings and those of the logged-in user into PublicVariables.</summary>
         Public Sub Load_AppUserSettings()
             Call New AppSettings(Tr, Cn).Load_AppSettings()
-            PublicVariables.AppUserSettings_ = CType(AppSettings.Fill(PublicVariables.AppUserSettings_, Select_By_RowID(PublicVariables.CurrentUserInfo_.RowID)), PublicVariables.AppUserSettingsRow)
+            PublicVariables.AppUserSettings_ = AppSettings.Fill(PublicVariables.AppUserSettings_, Select_By_RowID(PublicVariables.CurrentUserInfo_.RowID))
         End Sub
 
         Public Function Update_(ByVal UserInfo_ID As Int64, ByVal PrintCount As Integer, ByVal InvoicePrintPreview As Boolean,
