@@ -64,10 +64,6 @@ Namespace Salesroom
             End Try
         End Function
 
-        Public Function Get_Fix_ChequeRecStatus_ID(ByVal RowID As Long) As Integer
-            Return CInt(Number("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecH WHERE RowID = @ID", -1, "@ID", RowID))
-        End Function
-
         Public Function Select_By_RowID(ByVal RowID As Long) As DataTable
             Return SelectRowsJoin("ChequeRecH", Names, Joins, " AND RowID = @ID", "@ID", RowID)
         End Function

@@ -66,4 +66,11 @@ Public MustInherit Class DocObject
              "DELETE FROM " & TableName & " WHERE " & Column & " = @V", "@T", Fix_PublishTables_ID, "@V", Value)
     End Sub
 
+    ''' <summary>SQL for the name (Column "RowName") or code ("RowCode") of a second-level account: a person (1), coffer (2), bank account (3) or expense type (4).</summary>
+    Friend Shared Function Acc2(ByVal Column As String, ByVal TypeExpr As String, ByVal IDExpr As String) As String
+        Dim Code As String = If(Column = "RowCode", "CAST(RowID AS NVARCHAR(20))", Column)
+        Return "(CASE " & TypeExpr & " WHEN 1 THEN (SELECT " & Column & " FROM Person WHERE RowID = " & IDExpr & ") WHEN 2 THEN (SELECT " & Code & " FROM Coffer WHERE RowID = " & IDExpr &
+               ") WHEN 3 THEN (SELECT " & Column & " FROM BankAccount WHERE RowID = " & IDExpr & ") WHEN 4 THEN (SELECT " & Code & " FROM ExpenseType WHERE RowID = " & IDExpr & ") END)"
+    End Function
+
 End Class
