@@ -335,22 +335,22 @@ CREATE TABLE Fix_WhDocType1 (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_WhDocType1 VALUES (1, N'ورود به انبار'), (2, N'خروج از انبار');
 -- IsInvoice: the types that are invoices with a person (purchase, sale and their returns).
 CREATE TABLE Fix_WhDocType2 (RowID INT PRIMARY KEY, RowName NVARCHAR(100), Fix_WhDocType1_ID INT, IsInvoice BIT);
-INSERT INTO Fix_WhDocType2 VALUES (1, N'فاکتور خرید', 1, 1), (2, N'فاکتور فروش', 2, 1), (3, N'برگشت از خرید', 2, 1),
-  (4, N'برگشت از فروش', 1, 1), (5, N'ضایعات', 1, 0), (6, N'رسید تولید', 1, 0), (7, N'حواله مصرف تولید', 2, 0),
-  (8, N'رسید انتقال بین انبارها', 1, 0), (9, N'حواله انتقال بین انبارها', 2, 0), (10, N'رسید انبارگردانی', 1, 0),
-  (11, N'حواله انبارگردانی', 2, 0);
+INSERT INTO Fix_WhDocType2 VALUES (1, N'فاکتور خرید', 1, 1), (2, N'برگشت از فروش', 1, 1), (3, N'رسید تولید', 1, 0),
+  (4, N'رسید انتقال بین انبارها', 1, 0), (5, N'رسید انبارگردانی', 1, 0), (21, N'فاکتور فروش', 2, 1), (22, N'برگشت از خرید', 2, 1),
+  (23, N'ضایعات', 1, 0), (24, N'حواله مصرف تولید', 2, 0), (25, N'حواله انتقال بین انبارها', 2, 0), (26, N'حواله انبارگردانی', 2, 0);
 CREATE TABLE Fix_PercentOrPrice (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_PercentOrPrice VALUES (1, N'درصد'), (2, N'مبلغ');
 CREATE TABLE Fix_WhDocHTempType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_WhDocHTempType VALUES (1, N'موقت'), (2, N'لغو شده'), (3, N'بازیابی شده');
 CREATE TABLE Fix_ChequeRecStatus (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
-INSERT INTO Fix_ChequeRecStatus VALUES (1, N'در جریان'), (2, N'وصول نقدی به صندوق'), (3, N'واگذار شده به بانک'), (4, N'وصول شده در بانک'),
-  (5, N'برگشتی'), (6, N'خرج شده به شخص'), (7, N'خرج شده به هزینه');
+INSERT INTO Fix_ChequeRecStatus VALUES (1, N'در جریان'), (2, N'وصول شده'), (3, N'واگذار شده به بانک'), (4, N'خرج شده'),
+  (5, N'برگشتی'), (6, N'خرج شده بابت هزینه'), (7, N'تبدیل شده');
 CREATE TABLE Fix_ChequePayStatus (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
-INSERT INTO Fix_ChequePayStatus VALUES (1, N'پاس نشده'), (2, N'پاس شده'), (3, N'برگشتی');
+INSERT INTO Fix_ChequePayStatus VALUES (1, N'پاس نشده'), (2, N'پاس شده');
 CREATE TABLE Fix_DocHType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_DocHType VALUES (1, N'فاکتور خرید'), (2, N'فاکتور فروش'), (3, N'برگشت از خرید'), (4, N'برگشت از فروش'),
-  (5, N'تغییر وضعیت چک دریافتی'), (6, N'چک پرداختی'), (7, N'سند ساده'), (8, N'مانده اول دوره شخص'), (9, N'دریافت چک');
+  (5, N'تغییر وضعیت چک دریافتی'), (6, N'چک پرداختی'), (7, N'سند ساده'), (8, N'وصول چک دریافتی'),
+  (9, N'مانده اول دوره شخص'), (10, N'دریافت چک'), (11, N'تبدیل چک دریافتی');
 CREATE TABLE Fix_Acc1 (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_Acc1 VALUES (1, N'صندوق'), (2, N'بانک'), (3, N'اسناد دریافتنی'), (4, N'اسناد پرداختنی'), (5, N'اشخاص'),
   (6, N'خرید'), (7, N'فروش'), (8, N'برگشت از خرید'), (9, N'برگشت از فروش'), (10, N'هزینه ها'), (11, N'افتتاحیه');

@@ -88,14 +88,15 @@ Namespace Accounting
         End Sub
 
         ''' <summary>
-        ''' A purchase (1), sale (2), purchase return (3) or sale return (4): the person against the
-        ''' invoice's account by PayablePrice, and the amounts settled in cash and by card reader.
+        ''' A purchase (1), sale return (2), sale (21) or purchase return (22): the person against the
+        ''' invoice's account by PayablePrice, and the amounts settled in cash and by card reader. The
+        ''' document's type is 1 for a purchase, 2 a sale, 3 a purchase return, 4 a sale return.
         ''' </summary>
         Public Function Invoice(ByVal WhDocH_ID As Long) As Boolean
             Try
                 Dim H As DataRow = Table("SELECT * FROM WhDocH WHERE RowID = @ID", "@ID", WhDocH_ID).Rows(0)
-                Dim T As Integer = CInt(H("Fix_WhDocType2_ID"))
-                If T < 1 OrElse T > 4 Then Return True
+                Dim T As Integer = Array.IndexOf(New Integer() {0, 1, 21, 22, 2}, CInt(H("Fix_WhDocType2_ID")))
+                If T < 1 Then Return True
                 Dim Desc As String = "فاکتور شماره " & H("DocNo").ToString()
                 Dim D As Long = NewDoc(T, WhDocH_ID, H("FDate"), Desc)
                 Dim Person As Object = H("Person_ID"), Paid As Boolean = (T = 1 OrElse T = 4)
@@ -124,14 +125,18 @@ Namespace Accounting
             Try
                 Dim H As DataRow = Table("SELECT * FROM ChequeRecH WHERE RowID = @ID", "@ID", ChequeRecH_ID).Rows(0)
                 Dim Desc As String = "دریافت چک شماره " & H("PageSerial").ToString()
-                Pair(NewDoc(9, ChequeRecH_ID, H("FDate1"), Desc), 3, 0, Nothing, 5, 1, H("Person_ID"), CDec(H("ChequePrice")), Desc)
+                Pair(NewDoc(10, ChequeRecH_ID, H("FDate1"), Desc), 3, 0, Nothing, 5, 1, H("Person_ID"), CDec(H("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequeRec_1")
             End Try
         End Function
 
-        ''' <summary>A change of status of a cheque received: the account that takes it (Kind: 1 coffer, 2 bank account, 3 person of the line, 4 person who gave it) against cheques received.</summary>
+        ''' <summary>
+        ''' A change of status of a cheque received: the account that takes it (Kind: 1 coffer, 2 bank
+        ''' account, 3 person of the line, 4 person who gave it) against cheques received. Cashing is
+        ''' document type 8, the other changes 5.
+        ''' </summary>
         Private Function ChequeRec(ByVal ChequeRecD_ID As Long, ByVal Kind As Integer) As Boolean
             Try
                 Dim R As DataRow = Table("SELECT D.*, H.Person_ID AS H_Person_ID, H.ChequePrice, H.PageSerial FROM ChequeRecD D INNER JOIN ChequeRecH H ON H.RowID = D.ChequeRecH_ID WHERE D.RowID = @ID",
@@ -139,7 +144,7 @@ Namespace Accounting
                 Dim Desc As String = "تغییر وضعیت چک شماره " & R("PageSerial").ToString()
                 Dim Type As Integer = CInt(Choose(Kind, 2, 3, 1, 1))
                 Dim ID As Object = R(CStr(Choose(Kind, "Coffer_ID", "BankAccount_ID", "Person_ID", "H_Person_ID")))
-                Pair(NewDoc(5, ChequeRecD_ID, R("FDate"), Desc), Acc1(Type), Type, ID, 3, 0, Nothing, CDec(R("ChequePrice")), Desc)
+                Pair(NewDoc(If(Kind <= 2, 8, 5), ChequeRecD_ID, R("FDate"), Desc), Acc1(Type), Type, ID, 3, 0, Nothing, CDec(R("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequeRec")
@@ -221,7 +226,7 @@ Namespace Accounting
             Try
                 Dim R As DataRow = Table("SELECT * FROM Person WHERE RowID = @ID", "@ID", Person_ID).Rows(0)
                 Dim FDate As Object = If(IsDBNull(R("FDate")) OrElse R("FDate").ToString() = "", FDateNow(), R("FDate"))
-                Dim D As Long = NewDoc(8, Person_ID, FDate, "مانده اول دوره " & R("RowName").ToString())
+                Dim D As Long = NewDoc(9, Person_ID, FDate, "مانده اول دوره " & R("RowName").ToString())
                 Select Case CInt(If(IsDBNull(R("Fix_PersonRemainderType_ID")), 3, R("Fix_PersonRemainderType_ID")))
                     Case 1 : Pair(D, 5, 1, Person_ID, 11, 0, Nothing, CDec(R("RemainderTot")), "")
                     Case 2 : Pair(D, 11, 0, Nothing, 5, 1, Person_ID, CDec(R("RemainderTot")), "")
