@@ -17,6 +17,7 @@ Public Class TdsServer
     ''' <summary>Starts listening (port 0 picks a free one); clients are served on background threads.</summary>
     Public Sub New(ByVal port As Integer)
         Listener_ = New TcpListener(IPAddress.Loopback, port)
+        Listener_.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         Listener_.Start()
         Dim t As New Thread(AddressOf AcceptLoop) With {.IsBackground = True}
         t.Start()
@@ -234,6 +235,7 @@ Public Class TdsSession
                 If Not inProc Then w.Done(&HFD, 2 Or 1, 0, 0)
                 Continue For
             End If
+            If res.NewDatabase IsNot Nothing Then w.EnvChange(1, res.NewDatabase, "") : Continue For
             If res.Columns IsNot Nothing Then w.ResultSet(res)
             w.Done(doneTok, If(res.Command = 0, 0, &H10) Or 1, res.Command, res.Count)
         Next
