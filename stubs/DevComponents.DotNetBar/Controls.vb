@@ -68,6 +68,7 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             SubItems = New SubItemsCollection(Me)
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             TextImageRelation = TextImageRelation.ImageBeforeText
         End Sub
         Public ReadOnly Property SubItems As SubItemsCollection
@@ -227,6 +228,7 @@ Namespace DevComponents.DotNetBar
         Private _selected As Integer = -1
 
         Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             Controls.Add(_strip)
         End Sub
         Public ReadOnly Property Tabs As New TabsCollection(Me)
@@ -296,12 +298,13 @@ Namespace DevComponents.DotNetBar.Controls
     Public Class CheckBoxX
         Inherits CheckBox
         Public Property CheckBoxStyle As eCheckBoxStyle
+        ''' <summary>The box's value as a flag: "Y" when checked, "N" when not.</summary>
         Public Property CheckValue As Object
             Get
-                Return Checked
+                Return If(Checked, "Y", "N")
             End Get
             Set(value As Object)
-                Checked = CBool(value)
+                Checked = "Y".Equals(value) OrElse True.Equals(value)
             End Set
         End Property
         Protected Overrides Sub OnCheckedChanged(e As EventArgs)
