@@ -323,9 +323,9 @@ Namespace Janus.Windows.GridEX
 
         Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellContentClick(e)
-            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
-                RaiseEvent ColumnButtonClick(Me, New ColumnActionEventArgs(Table_.Columns.Of(Columns(e.ColumnIndex))))
-            End If
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
+            Dim c = Table_.Columns.Of(Columns(e.ColumnIndex))
+            If c IsNot Nothing AndAlso c.ButtonStyle = ButtonStyle.ButtonCell Then RaiseEvent ColumnButtonClick(Me, New ColumnActionEventArgs(c))
         End Sub
 
         Private Editor_ As Control

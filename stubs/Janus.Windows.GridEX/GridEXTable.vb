@@ -39,7 +39,7 @@ Namespace Janus.Windows.GridEX
                     If Not t.Columns.Contains(c.DataMember) Then Grid.Columns.Remove(c.Col) : Columns.List.Remove(c)
                 Next
                 For Each dc As DataColumn In t.Columns
-                    If Columns(dc.ColumnName) Is Nothing Then Columns.Add(dc.ColumnName, dc.Caption, dc.ColumnName, dc.DataType, Nothing)
+                    If Columns(dc.ColumnName) Is Nothing Then Columns.Add(dc.ColumnName, dc.Caption, dc.ColumnName, dc.DataType, Nothing, False)
                 Next
             End If
             For Each c In Columns.List
@@ -52,7 +52,7 @@ Namespace Janus.Windows.GridEX
                 New XAttribute("Key", c.Key), New XAttribute("Caption", c.Caption), New XAttribute("DataMember", c.DataMember),
                 New XAttribute("DataType", If(c.DataType Is Nothing, "", c.DataType.FullName)), New XAttribute("Visible", c.Visible),
                 New XAttribute("Width", c.Width), New XAttribute("Position", c.Col.DisplayIndex), New XAttribute("FormatString", c.FormatString),
-                New XAttribute("EditType", c.EditType), New XAttribute("ShowInFieldChooser", c.ShowInFieldChooser),
+                New XAttribute("EditType", c.EditType), New XAttribute("ButtonStyle", c.ButtonStyle), New XAttribute("ShowInFieldChooser", c.ShowInFieldChooser),
                 c.ValueList.Select(Function(i) New XElement("ValueItem", New XAttribute("Value", i.Value), New XAttribute("Text", i.Text))))))).ToString()
         End Function
 
@@ -62,7 +62,7 @@ Namespace Janus.Windows.GridEX
             For Each x In cols
                 Dim a = Function(n As String) If(x.Attribute(n) Is Nothing, "", x.Attribute(n).Value)
                 Dim items = x.Elements("ValueItem").Select(Function(i) New GridEXValueListItem(i.Attribute("Value").Value, i.Attribute("Text").Value)).ToList()
-                Dim c = Columns.Add(a("Key"), a("Caption"), a("DataMember"), If(a("DataType") = "", Nothing, Type.GetType(a("DataType"))), items)
+                Dim c = Columns.Add(a("Key"), a("Caption"), a("DataMember"), If(a("DataType") = "", Nothing, Type.GetType(a("DataType"))), items, a("ButtonStyle") = "ButtonCell")
                 If a("Visible") <> "" Then c.Visible = CBool(a("Visible"))
                 If a("Width") <> "" Then c.Width = CInt(a("Width"))
                 If a("EditType") <> "" Then c.EditType = [Enum].Parse(GetType(EditType), a("EditType"))
@@ -102,9 +102,12 @@ Namespace Janus.Windows.GridEX
             Return List.FirstOrDefault(Function(c) c.Col Is col)
         End Function
 
-        Friend Function Add(ByVal key As String, ByVal caption As String, ByVal dataMember As String, ByVal type As Type, ByVal items As List(Of GridEXValueListItem)) As GridEXColumn
+        ''' <summary>Adds a column: a drop-down when it has a value list, a button when it has a button, a check box for Boolean data.</summary>
+        Friend Function Add(ByVal key As String, ByVal caption As String, ByVal dataMember As String, ByVal type As Type, ByVal items As List(Of GridEXValueListItem), ByVal button As Boolean) As GridEXColumn
             Dim col As DataGridViewColumn
-            If items IsNot Nothing AndAlso items.Count > 0 Then
+            If button Then
+                col = New DataGridViewButtonColumn
+            ElseIf items IsNot Nothing AndAlso items.Count > 0 Then
                 col = New DataGridViewComboBoxColumn With {.DisplayMember = "Text", .ValueMember = "Value", .DisplayStyle = DataGridViewComboBoxDisplayStyle.ComboBox}
             ElseIf type Is GetType(Boolean) Then
                 col = New DataGridViewCheckBoxColumn
@@ -116,7 +119,7 @@ Namespace Janus.Windows.GridEX
             col.DataPropertyName = dataMember
             col.SortMode = If(Table.Grid.AutomaticSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
             Table.Grid.Columns.Add(col)
-            Dim c As New GridEXColumn(Table, col) With {.DataType = type}
+            Dim c As New GridEXColumn(Table, col) With {.DataType = type, .ButtonStyle = If(button, ButtonStyle.ButtonCell, ButtonStyle.NoButton)}
             If items IsNot Nothing Then c.ValueList.AddRange(items) : c.ValueList.Refresh()
             List.Add(c)
             Return c
