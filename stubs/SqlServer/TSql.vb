@@ -322,7 +322,7 @@ Public Module TSql
                 Dim len = 3
                 If t(i + 2).Text = "(" Then
                     Dim close = CloseOf(t, i + 2)
-                    n = t.GetRange(i + 2, close - i - 1) : len = close - i
+                    n = t.GetRange(i + 2, close - i - 1) : len = close - i + 1
                 Else
                     n = New List(Of TSqlToken) From {t(i + 2)}
                 End If
@@ -492,6 +492,8 @@ Public Module TSql
             Return New SqlError(207, "Invalid column name '" & after(":") & "'.")
         ElseIf m.Contains("already exists") Then
             Return New SqlError(2714, "There is already an object named '" & m.Split(" "c)(1) & "' in the database.")
+        ElseIf m.Contains("database is locked") OrElse m.Contains("database table is locked") Then
+            Return New SqlError(1222, "Lock request time out period exceeded.")
         ElseIf m.Contains("syntax error") Then
             Return New SqlError(102, "Incorrect syntax: " & m, 15)
         End If
