@@ -213,7 +213,9 @@ Public Class SqlSession
                 ' ALTER DATABASE (single-user and other options) has nothing to do here
                 If second = "DATABASE" Then Return
             Case "EXEC", "EXECUTE"
-                Dim args = TSql.SplitTop(toks.GetRange(2, toks.Count - 2), ",").Select(Function(a) Scalar(TSql.Translate(a, "SELECT"))).ToList()
+                ' arguments by position or as @name = value, in the procedure's order
+                Dim args = TSql.SplitTop(toks.GetRange(2, toks.Count - 2), ",").Select(
+                    Function(a) Scalar(TSql.Translate(If(a.Count > 2 AndAlso a(0).Kind = "V"c AndAlso a(1).Text = "=", a.Skip(2).ToList(), a), "SELECT"))).ToList()
                 results.AddRange(CallProcedure(toks(1).Name, args))
                 Return
             Case "BACKUP", "RESTORE"
@@ -342,7 +344,9 @@ Public Class SqlSession
                     c.Type = &H6D : c.Size = 8
                 ElseIf values.Count > 0 AndAlso values.All(Function(v) TypeOf v Is Byte()) Then
                     c.Type = &HA5
-                ElseIf values.Count > 0 AndAlso values.All(Function(v) TypeOf v Is DateTime) Then
+                ElseIf values.Count > 0 AndAlso values.All(Function(v) TypeOf v Is DateTime OrElse
+                        (TypeOf v Is String AndAlso Text.RegularExpressions.Regex.IsMatch(CStr(v), "^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$"))) Then
+                    ' dates computed by the query (GETDATE, DATEADD, MAX of a date) in the stored form
                     c.Type = &H6F : c.Size = 8
                 Else
                     c.Type = &HE7
