@@ -120,20 +120,6 @@ Public Module SqlFunctions
         End Function
     End Class
 
-    <SqliteFunction(Name:="tsql_datename", Arguments:=2, FuncType:=FunctionType.Scalar)>
-    Public Class FnDateName
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(ByVal args() As Object) As Object
-            If Nul(args(1)) Then Return Nothing
-            Dim d = ToDate(args(1))
-            Select Case Part(args(0))
-                Case "month" : Return d.ToString("MMMM", Inv)
-                Case "weekday" : Return d.DayOfWeek.ToString()
-                Case Else : Return Convert.ToString(New FnDatePart().Invoke(args), Inv)
-            End Select
-        End Function
-    End Class
-
     ''' <summary>CONVERT(type, value, style) and CAST(value AS type).</summary>
     <SqliteFunction(Name:="tsql_convert", Arguments:=3, FuncType:=FunctionType.Scalar)>
     Public Class FnConvert
@@ -214,47 +200,4 @@ Public Module SqlFunctions
         End Function
     End Class
 
-    <SqliteFunction(Name:="tsql_ceiling", Arguments:=1, FuncType:=FunctionType.Scalar)>
-    Public Class FnCeiling
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(ByVal args() As Object) As Object
-            Return If(Nul(args(0)), Nothing, CObj(Math.Ceiling(Convert.ToDouble(args(0), Inv))))
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="tsql_floor", Arguments:=1, FuncType:=FunctionType.Scalar)>
-    Public Class FnFloor
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(ByVal args() As Object) As Object
-            Return If(Nul(args(0)), Nothing, CObj(Math.Floor(Convert.ToDouble(args(0), Inv))))
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="tsql_replicate", Arguments:=2, FuncType:=FunctionType.Scalar)>
-    Public Class FnReplicate
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(ByVal args() As Object) As Object
-            If Nul(args(0)) Then Return Nothing
-            Return String.Concat(Enumerable.Repeat(Convert.ToString(args(0), Inv), Math.Max(0, Convert.ToInt32(args(1)))))
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="tsql_space", Arguments:=1, FuncType:=FunctionType.Scalar)>
-    Public Class FnSpace
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(ByVal args() As Object) As Object
-            Return New String(" "c, Math.Max(0, Convert.ToInt32(args(0))))
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="tsql_str", Arguments:=-1, FuncType:=FunctionType.Scalar)>
-    Public Class FnStr
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(ByVal args() As Object) As Object
-            If Nul(args(0)) Then Return Nothing
-            Dim len = If(args.Length > 1, Convert.ToInt32(args(1)), 10)
-            Dim dec = If(args.Length > 2, Convert.ToInt32(args(2)), 0)
-            Return Math.Round(Convert.ToDouble(args(0), Inv), dec).ToString("F" & dec, Inv).PadLeft(len)
-        End Function
-    End Class
 End Module

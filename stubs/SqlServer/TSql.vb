@@ -235,9 +235,8 @@ Public Module TSql
     Private ReadOnly Hints As New HashSet(Of String) From {"NOLOCK", "ROWLOCK", "UPDLOCK", "HOLDLOCK", "READPAST", "TABLOCK", "TABLOCKX", "READUNCOMMITTED", "NOWAIT"}
     Private ReadOnly Renamed As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
         {"ISNULL", "IFNULL"}, {"LEN", "LENGTH"}, {"SUBSTRING", "SUBSTR"}, {"GETDATE", "tsql_getdate"}, {"NEWID", "tsql_newid"},
-        {"SCOPE_IDENTITY", "last_insert_rowid"}, {"CHARINDEX", "tsql_charindex"}, {"RIGHT", "tsql_right"}, {"LEFT", "tsql_left"},
-        {"CEILING", "tsql_ceiling"}, {"FLOOR", "tsql_floor"}, {"SPACE", "tsql_space"}, {"REPLICATE", "tsql_replicate"}, {"STR", "tsql_str"}}
-    Private ReadOnly DateFns As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"DATEADD", "DATEDIFF", "DATEPART", "DATENAME"}
+        {"SCOPE_IDENTITY", "last_insert_rowid"}, {"CHARINDEX", "tsql_charindex"}, {"RIGHT", "tsql_right"}, {"LEFT", "tsql_left"}}
+    Private ReadOnly DateFns As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"DATEADD", "DATEDIFF", "DATEPART"}
 
     ''' <summary>Names, functions, literals and hints, token by token (function arguments recursively).</summary>
     Private Function Rewrite(ByVal toks As List(Of TSqlToken)) As List(Of TSqlToken)
@@ -423,7 +422,7 @@ Public Module TSql
         Return cols.Count = 1 AndAlso cols(0).Name.Equals(column, StringComparison.OrdinalIgnoreCase)
     End Function
 
-    Private ReadOnly StringFns As New HashSet(Of String) From {"TSQL_LEFT", "TSQL_RIGHT", "SUBSTR", "UPPER", "LOWER", "REPLACE", "LTRIM", "RTRIM", "TRIM", "TSQL_SPACE", "TSQL_REPLICATE", "TSQL_STR", "TSQL_NEWID"}
+    Private ReadOnly StringFns As New HashSet(Of String) From {"TSQL_LEFT", "TSQL_RIGHT", "SUBSTR", "UPPER", "LOWER", "REPLACE", "LTRIM", "RTRIM", "TRIM", "TSQL_NEWID"}
 
     ''' <summary>a + b is string concatenation when a string stands beside the + in its chain.</summary>
     Private Sub Concat(ByVal t As List(Of TSqlToken), ByVal isStringVar As Func(Of String, Boolean))
