@@ -41,7 +41,6 @@ Public Class SqlSession
     Private Cn_ As SqliteConnection
     Private InTran_ As Boolean
     Private Vars_ As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
-
     Private LoginDatabase_ As String
 
     Public Sub New(ByVal database As String)
@@ -111,10 +110,9 @@ Public Class SqlSession
         InTran_ = False
     End Sub
 
-    ''' <summary>A pooled connection taken again: a fresh session (temp tables, transaction and variables go).</summary>
+    ''' <summary>A pooled connection taken again: a fresh session (temp tables and transaction go).</summary>
     Public Sub Reset()
         Open(If(LoginDatabase_, Database))
-        Vars_.Clear()
     End Sub
 
     ''' <summary>Runs a T-SQL script (GO lines split its batches) into a new database file.</summary>
@@ -157,6 +155,8 @@ Public Class SqlSession
     ''' <summary>Runs a batch; stops at the first error, which is the last result.</summary>
     Public Function Execute(ByVal sql As String, ByVal pars As Dictionary(Of String, Object)) As List(Of SqlResult)
         Dim results As New List(Of SqlResult)
+        ' variables live for one batch, as in SQL Server
+        Vars_.Clear()
         If pars IsNot Nothing Then
             For Each kv In pars : Vars_(kv.Key) = kv.Value : Next
         End If
