@@ -68,6 +68,7 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             SubItems = New SubItemsCollection(Me)
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             TextImageRelation = TextImageRelation.ImageBeforeText
         End Sub
         Public ReadOnly Property SubItems As SubItemsCollection
@@ -125,7 +126,6 @@ Namespace DevComponents.DotNetBar
         Private _color As Color = Color.Empty
         Public Property SelectedColorImageRectangle As Rectangle
         Public Property TextAlignment As eButtonTextAlignment
-        Public Event SelectedColorChanged As EventHandler
         Public Property SelectedColor As Color
             Get
                 Return _color
@@ -137,10 +137,7 @@ Namespace DevComponents.DotNetBar
         End Property
         Protected Overrides Sub OnClick(e As EventArgs)
             Using d As New ColorDialog() With {.Color = _color}
-                If d.ShowDialog(FindForm()) = DialogResult.OK Then
-                    SelectedColor = d.Color
-                    RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
-                End If
+                If d.ShowDialog(FindForm()) = DialogResult.OK Then SelectedColor = d.Color
             End Using
             MyBase.OnClick(e)
         End Sub
@@ -227,6 +224,7 @@ Namespace DevComponents.DotNetBar
         Private _selected As Integer = -1
 
         Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             Controls.Add(_strip)
         End Sub
         Public ReadOnly Property Tabs As New TabsCollection(Me)
@@ -234,7 +232,6 @@ Namespace DevComponents.DotNetBar
         Public Property SelectedTabFont As Font
         Public Property Style As eTabStripStyle
         Public Property TabLayoutType As eTabLayoutType
-        Public Event SelectedTabChanged As EventHandler
 
         Public Property SelectedTabIndex As Integer
             Get
@@ -246,13 +243,7 @@ Namespace DevComponents.DotNetBar
                     Tabs(i).Button.Checked = i = value
                     If Tabs(i).AttachedControl IsNot Nothing Then Tabs(i).AttachedControl.Visible = i = value
                 Next
-                RaiseEvent SelectedTabChanged(Me, EventArgs.Empty)
             End Set
-        End Property
-        Public ReadOnly Property SelectedTab As TabItem
-            Get
-                Return If(_selected >= 0 AndAlso _selected < Tabs.Count, Tabs(_selected), Nothing)
-            End Get
         End Property
 
         Public Class TabsCollection
@@ -296,12 +287,13 @@ Namespace DevComponents.DotNetBar.Controls
     Public Class CheckBoxX
         Inherits CheckBox
         Public Property CheckBoxStyle As eCheckBoxStyle
+        ''' <summary>The box's value as a flag: "Y" when checked, "N" when not.</summary>
         Public Property CheckValue As Object
             Get
-                Return Checked
+                Return If(Checked, "Y", "N")
             End Get
             Set(value As Object)
-                Checked = CBool(value)
+                Checked = "Y".Equals(value) OrElse True.Equals(value)
             End Set
         End Property
         Protected Overrides Sub OnCheckedChanged(e As EventArgs)
@@ -346,7 +338,6 @@ Namespace DevComponents.Editors
         Public Property Text As String = ""
         Public Property Image As Image
         Public Property TextAlignment As StringAlignment
-        Public Property Tag As Object
         Public Overrides Function ToString() As String
             Return Text
         End Function
