@@ -235,9 +235,8 @@ Public Module TSql
     Private ReadOnly Hints As New HashSet(Of String) From {"NOLOCK", "ROWLOCK", "UPDLOCK", "HOLDLOCK", "READPAST", "TABLOCK", "TABLOCKX", "READUNCOMMITTED", "NOWAIT"}
     Private ReadOnly Renamed As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
         {"ISNULL", "IFNULL"}, {"LEN", "LENGTH"}, {"SUBSTRING", "SUBSTR"}, {"GETDATE", "tsql_getdate"}, {"NEWID", "tsql_newid"},
-        {"SCOPE_IDENTITY", "last_insert_rowid"}, {"CHARINDEX", "tsql_charindex"}, {"RIGHT", "tsql_right"}, {"LEFT", "tsql_left"},
-        {"CEILING", "tsql_ceiling"}, {"FLOOR", "tsql_floor"}, {"SPACE", "tsql_space"}, {"REPLICATE", "tsql_replicate"}, {"STR", "tsql_str"}}
-    Private ReadOnly DateFns As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"DATEADD", "DATEDIFF", "DATEPART", "DATENAME"}
+        {"SCOPE_IDENTITY", "last_insert_rowid"}, {"CHARINDEX", "tsql_charindex"}, {"RIGHT", "tsql_right"}, {"LEFT", "tsql_left"}}
+    Private ReadOnly DateFns As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"DATEADD", "DATEDIFF", "DATEPART"}
 
     ''' <summary>Names, functions, literals and hints, token by token (function arguments recursively).</summary>
     Private Function Rewrite(ByVal toks As List(Of TSqlToken)) As List(Of TSqlToken)
@@ -322,7 +321,7 @@ Public Module TSql
                 Dim len = 3
                 If t(i + 2).Text = "(" Then
                     Dim close = CloseOf(t, i + 2)
-                    n = t.GetRange(i + 2, close - i - 1) : len = close - i
+                    n = t.GetRange(i + 2, close - i - 1) : len = close - i + 1
                 Else
                     n = New List(Of TSqlToken) From {t(i + 2)}
                 End If
@@ -423,7 +422,7 @@ Public Module TSql
         Return cols.Count = 1 AndAlso cols(0).Name.Equals(column, StringComparison.OrdinalIgnoreCase)
     End Function
 
-    Private ReadOnly StringFns As New HashSet(Of String) From {"TSQL_LEFT", "TSQL_RIGHT", "SUBSTR", "UPPER", "LOWER", "REPLACE", "LTRIM", "RTRIM", "TRIM", "TSQL_SPACE", "TSQL_REPLICATE", "TSQL_STR", "TSQL_NEWID"}
+    Private ReadOnly StringFns As New HashSet(Of String) From {"TSQL_LEFT", "TSQL_RIGHT", "SUBSTR", "UPPER", "LOWER", "REPLACE", "LTRIM", "RTRIM", "TRIM", "TSQL_NEWID"}
 
     ''' <summary>a + b is string concatenation when a string stands beside the + in its chain.</summary>
     Private Sub Concat(ByVal t As List(Of TSqlToken), ByVal isStringVar As Func(Of String, Boolean))
@@ -492,6 +491,8 @@ Public Module TSql
             Return New SqlError(207, "Invalid column name '" & after(":") & "'.")
         ElseIf m.Contains("already exists") Then
             Return New SqlError(2714, "There is already an object named '" & m.Split(" "c)(1) & "' in the database.")
+        ElseIf m.Contains("database is locked") OrElse m.Contains("database table is locked") Then
+            Return New SqlError(1222, "Lock request time out period exceeded.")
         ElseIf m.Contains("syntax error") Then
             Return New SqlError(102, "Incorrect syntax: " & m, 15)
         End If
