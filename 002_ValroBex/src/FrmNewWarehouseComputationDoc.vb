@@ -1075,7 +1075,7 @@ Public Class FrmNewWarehouseComputationDoc
         ' Barcode lookup order: the good's own barcode, then the good coding systems, then the
         ' measure-unit coding systems. Only the last one also fixes the measure unit. Otherwise
         ' the good's default unit is used.
-        Dim Good_ID_ As Int64 = obj.Get_RowID(Enums.IsActive.ActiveOnly, Fix_GoodType.Product, KalaBarCode_)
+        Dim Good_ID_ As Int64 = obj.Get_RowID(Enums.IsActive.ActiveOnly, Enums.Fix_GoodType.Product, KalaBarCode_)
         Dim MeasureUnit_ID_ As Int64 = -1
         If Good_ID_ = -1 Then
             Dim obj_Good_CodingSystems As New GoodCodingSystems

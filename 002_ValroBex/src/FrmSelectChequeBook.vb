@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Imports SR_DatabaseLayer.Salesroom.SelectOrAdd
+Imports ValroBex.ClsGeneral
 Imports SR_Common.Enums
 Imports SR_Common
 Imports AmirLibrary

@@ -201,14 +201,14 @@ Public Class FrmTransferFromMelvetiaVer_1_0_3_9
                     Dim RowCode As String = AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("BarCode"), "")
                     Dim RowName As String = AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("KName"), "")
 
-                    If .IsUnique_RowCode(RowCode, Fix_GoodType.non_material) = False Then
+                    If .IsUnique_RowCode(RowCode, Enums.Fix_GoodType.non_material) = False Then
                         RowCode = RowCode + i.ToString
                     End If
-                    If .IsUnique_RowName(RowName, Fix_GoodType.non_material) = False Then
+                    If .IsUnique_RowName(RowName, Enums.Fix_GoodType.non_material) = False Then
                         RowName = RowName + i.ToString
                     End If
 
-                    If .Insert_(, GoodTy, GoodTy, Fix_GoodType.non_material, RowCode, RowName, _
+                    If .Insert_(, GoodTy, GoodTy, Enums.Fix_GoodType.non_material, RowCode, RowName, _
                                        "", "", 0, AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("FeeForosh"), 0), AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), UID, , , 0, 0, AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("AccID"), "")) = False Then
 
                         GoTo Line2
@@ -450,14 +450,14 @@ Public Class FrmTransferFromMelvetiaVer_1_0_3_9
                                     Dim RowCode As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Acc3R.Rows(0)("BarCode"), "")
                                     Dim RowName As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Acc3R.Rows(0)("KName"), "")
 
-                                    If .IsUnique_RowCode(RowCode, Fix_GoodType.non_material) = False Then
+                                    If .IsUnique_RowCode(RowCode, Enums.Fix_GoodType.non_material) = False Then
                                         RowCode = RowCode + i.ToString
                                     End If
-                                    If .IsUnique_RowName(RowName, Fix_GoodType.non_material) = False Then
+                                    If .IsUnique_RowName(RowName, Enums.Fix_GoodType.non_material) = False Then
                                         RowName = RowName + i.ToString
                                     End If
 
-                                    If .Insert_(, GoodTy, GoodTy, Fix_GoodType.non_material, RowCode, RowName, _
+                                    If .Insert_(, GoodTy, GoodTy, Enums.Fix_GoodType.non_material, RowCode, RowName, _
                                                    "", "", 0, AmirLibrary.AmirValidation.Validating.GetNumericValue(Acc3R.Rows(0)("FeeForosh"), 0), AmirLibrary.AmirValidation.Validating.GetStringValue(Acc3R.Rows(0)("Des"), ""), UID, , , 0, 0, AmirLibrary.AmirValidation.Validating.GetStringValue(InvoiceDet.Rows(j)("KalaAccID"), "")) = False Then
 
                                         GoTo Line2
@@ -835,17 +835,17 @@ Line1:
                     ' Uniqueness of code and name is checked only among non_material goods, and
                     ' the loop index is appended on a clash. BarCode "555" at i = 12 becomes
                     ' "55512".
-                    If .IsUnique_RowCode(RowCode, Fix_GoodType.non_material) = False Then
+                    If .IsUnique_RowCode(RowCode, Enums.Fix_GoodType.non_material) = False Then
                         RowCode = RowCode + i.ToString
                     End If
-                    If .IsUnique_RowName(RowName, Fix_GoodType.non_material) = False Then
+                    If .IsUnique_RowName(RowName, Enums.Fix_GoodType.non_material) = False Then
                         RowName = RowName + i.ToString
                     End If
 
                     ' FeeForosh becomes the price, with a fallback of 0 when KALA has no match.
                     ' UID is a new GUID per good. The last argument is the legacy AccID that
                     ' invoice lines are matched by.
-                    If .Insert_(, GoodTy, GoodTy, Fix_GoodType.non_material, RowCode, RowName, _
+                    If .Insert_(, GoodTy, GoodTy, Enums.Fix_GoodType.non_material, RowCode, RowName, _
                                        "", "", 0, AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("FeeForosh"), 0), AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), UID, , , 0, 0, AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("AccID"), "")) = False Then
 
                         ' This jump skips Commit, so no good from this step is committed.
@@ -1420,19 +1420,19 @@ Line2:
                                     Dim RowCode As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Acc3R.Rows(0)("BarCode"), "")
                                     Dim RowName As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Acc3R.Rows(0)("KName"), "")
 
-                                    If .IsUnique_RowCode(RowCode, Fix_GoodType.non_material) = False Then
+                                    If .IsUnique_RowCode(RowCode, Enums.Fix_GoodType.non_material) = False Then
                                         ' The uniqueness suffix is the invoice index i, not the
                                         ' line index j.
                                         RowCode = RowCode + i.ToString
                                     End If
-                                    If .IsUnique_RowName(RowName, Fix_GoodType.non_material) = False Then
+                                    If .IsUnique_RowName(RowName, Enums.Fix_GoodType.non_material) = False Then
                                         RowName = RowName + i.ToString
                                     End If
 
                                     ' The last argument is the legacy KalaAccID. It is stored as
                                     ' the convert row id so the lookup just below, and lookups for
                                     ' later invoices, find this good.
-                                    If .Insert_(, GoodTy, GoodTy, Fix_GoodType.non_material, RowCode, RowName, _
+                                    If .Insert_(, GoodTy, GoodTy, Enums.Fix_GoodType.non_material, RowCode, RowName, _
                                                    "", "", 0, AmirLibrary.AmirValidation.Validating.GetNumericValue(Acc3R.Rows(0)("FeeForosh"), 0), AmirLibrary.AmirValidation.Validating.GetStringValue(Acc3R.Rows(0)("Des"), ""), UID, , , 0, 0, AmirLibrary.AmirValidation.Validating.GetStringValue(InvoiceDet.Rows(j)("KalaAccID"), "")) = False Then
 
                                         GoTo Line2

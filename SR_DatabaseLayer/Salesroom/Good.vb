@@ -39,10 +39,11 @@ Namespace Salesroom
             Return "(Fix_GoodType_ID <> 2)"
         End Function
 
-        Public Function Insert_(ByVal GoodCategory_ID As Int64, ByVal Main_MeasureUnit_ID As Int64, ByVal Default_MeasureUnit_ID As Int64, ByVal Fix_GoodType_ID As Integer,
-                                ByVal RowCode As String, ByVal RowName As String, ByVal RowNameEN As String, ByVal RowNameAlias As String, ByVal PurchasePrice As Decimal,
-                                ByVal SalePrice As Decimal, ByVal RowDesc As String, ByVal UniqueIdentifierValue As Guid, ByVal DiscountGroupGood_ID As Int64,
-                                ByVal TaxGroupGood_ID As Int64, ByVal OrderPoint As Decimal, ByVal DiscountPrice As Decimal, ByVal ConvertRowID As String) As Boolean
+        Public Function Insert_(Optional ByVal GoodCategory_ID As Int64 = -1, Optional ByVal Main_MeasureUnit_ID As Int64 = -1, Optional ByVal Default_MeasureUnit_ID As Int64 = -1,
+                                Optional ByVal Fix_GoodType_ID As Integer = 1, Optional ByVal RowCode As String = "", Optional ByVal RowName As String = "", Optional ByVal RowNameEN As String = "",
+                                Optional ByVal RowNameAlias As String = "", Optional ByVal PurchasePrice As Decimal = 0, Optional ByVal SalePrice As Decimal = 0, Optional ByVal RowDesc As String = "",
+                                Optional ByVal UniqueIdentifierValue As Guid = Nothing, Optional ByVal DiscountGroupGood_ID As Int64 = -1, Optional ByVal TaxGroupGood_ID As Int64 = -1,
+                                Optional ByVal OrderPoint As Decimal = 0, Optional ByVal DiscountPrice As Decimal = 0, Optional ByVal ConvertRowID As String = "") As Boolean
             Return Ins("GoodCategory_ID", GoodCategory_ID, "Main_MeasureUnit_ID", Main_MeasureUnit_ID, "Default_MeasureUnit_ID", Default_MeasureUnit_ID,
                        "Fix_GoodType_ID", Fix_GoodType_ID, "RowCode", RowCode, "RowName", RowName, "RowNameEN", RowNameEN, "RowNameAlias", RowNameAlias,
                        "PurchasePrice", PurchasePrice, "SalePrice", SalePrice, "RowDesc", RowDesc, "UniqueIdentifierValue", UniqueIdentifierValue,
@@ -77,11 +78,11 @@ Namespace Salesroom
             Return SelectRowsJoin("Good", Extra & ", (SELECT ISNULL(SUM(Stock), 0) FROM GoodWarehouse WHERE Good_ID = T.RowID AND (@Warehouse_ID = -1 OR Warehouse_ID = @Warehouse_ID)) AS Stock", Joins, W & Where, "@Warehouse_ID", Warehouse_ID)
         End Function
 
-        Public Overloads Function IsUnique_RowCode(ByVal RowCode As String, ByVal Fix_GoodType_ID As Integer, ByVal RowID As Int64) As Boolean
+        Public Shadows Function IsUnique_RowCode(ByVal RowCode As String, ByVal Fix_GoodType_ID As Integer, Optional ByVal RowID As Int64 = -1) As Boolean
             Return CInt(Scalar("SELECT COUNT(*) FROM Good WHERE RowCode = @RowCode AND RowID <> @RowID AND " & GoodTypeCondition(Fix_GoodType_ID), "@RowCode", RowCode, "@RowID", RowID)) = 0
         End Function
 
-        Public Overloads Function IsUnique_RowName(ByVal RowName As String, ByVal Fix_GoodType_ID As Integer, ByVal RowID As Int64) As Boolean
+        Public Shadows Function IsUnique_RowName(ByVal RowName As String, ByVal Fix_GoodType_ID As Integer, Optional ByVal RowID As Int64 = -1) As Boolean
             Return CInt(Scalar("SELECT COUNT(*) FROM Good WHERE RowName = @RowName AND RowID <> @RowID AND " & GoodTypeCondition(Fix_GoodType_ID), "@RowName", RowName, "@RowID", RowID)) = 0
         End Function
 

@@ -24,10 +24,11 @@ Namespace Salesroom
             End Get
         End Property
 
-        Public Function Insert_(ByVal Fix_PersonType_ID As Integer, ByVal PersonCategory_ID As Int64, ByVal Fix_PersonRemainderType_ID As Integer, ByVal RowCode As String, ByVal RowName As String,
-                                ByVal PhoneNumber As String, ByVal MobileNumber As String, ByVal FaxNumber As String, ByVal EconomicCode As String, ByVal NationalCode As String,
-                                ByVal Postalcode As String, ByVal RegistrationCode As String, ByVal Email As String, ByVal Adress As String, ByVal FDate As String,
-                                ByVal RemainderTot As Decimal, ByVal RowDesc As String, ByVal DiscountGroupPerson_ID As Int64, ByVal ConvertRowID As String) As Boolean
+        Public Function Insert_(ByVal Fix_PersonType_ID As Integer, Optional ByVal PersonCategory_ID As Int64 = -1, Optional ByVal Fix_PersonRemainderType_ID As Integer = 1,
+                                Optional ByVal RowCode As String = "", Optional ByVal RowName As String = "", Optional ByVal PhoneNumber As String = "", Optional ByVal MobileNumber As String = "",
+                                Optional ByVal FaxNumber As String = "", Optional ByVal EconomicCode As String = "", Optional ByVal NationalCode As String = "", Optional ByVal Postalcode As String = "",
+                                Optional ByVal RegistrationCode As String = "", Optional ByVal Email As String = "", Optional ByVal Adress As String = "", Optional ByVal FDate As String = "",
+                                Optional ByVal RemainderTot As Decimal = 0, Optional ByVal RowDesc As String = "", Optional ByVal DiscountGroupPerson_ID As Int64 = -1, Optional ByVal ConvertRowID As String = "") As Boolean
             Return Ins("Fix_PersonType_ID", Fix_PersonType_ID, "PersonCategory_ID", PersonCategory_ID, "Fix_PersonRemainderType_ID", Fix_PersonRemainderType_ID,
                        "RowCode", RowCode, "RowName", RowName, "PhoneNumber", PhoneNumber, "MobileNumber", MobileNumber, "FaxNumber", FaxNumber,
                        "EconomicCode", EconomicCode, "NationalCode", NationalCode, "Postalcode", Postalcode, "RegistrationCode", RegistrationCode,
