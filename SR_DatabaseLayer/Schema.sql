@@ -338,6 +338,8 @@ CREATE TABLE Fix_WhDocType2 (RowID INT PRIMARY KEY, RowName NVARCHAR(100), Fix_W
 INSERT INTO Fix_WhDocType2 VALUES (1, N'فاکتور خرید', 1, 1), (2, N'برگشت از فروش', 1, 1), (3, N'رسید تولید', 1, 0),
   (4, N'رسید انتقال بین انبارها', 1, 0), (5, N'رسید انبارگردانی', 1, 0), (21, N'فاکتور فروش', 2, 1), (22, N'برگشت از خرید', 2, 1),
   (23, N'ضایعات', 1, 0), (24, N'حواله مصرف تولید', 2, 0), (25, N'حواله انتقال بین انبارها', 2, 0), (26, N'حواله انبارگردانی', 2, 0);
+CREATE TABLE Fix_DiscountType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
+INSERT INTO Fix_DiscountType VALUES (0, N'بدون تخفیف'), (1, N'درصد'), (2, N'مبلغ');
 CREATE TABLE Fix_PercentOrPrice (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_PercentOrPrice VALUES (1, N'درصد'), (2, N'مبلغ');
 CREATE TABLE Fix_WhDocHTempType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
