@@ -16,6 +16,7 @@ Public Class FrmForienKeySelector
 	Public Enum OrderByClause
 		Asc
 		Desc
+		Ascending = Asc
 	End Enum
 	Private OrderByModeValue As OrderByClause
 	Private FieldCodeCaptionValue As String

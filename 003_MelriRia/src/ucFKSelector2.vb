@@ -4,7 +4,7 @@ Public Class ucFKSelector2
 #Region " Database Values "
 
     Public Enum OrderByClause As Integer
-        Asc = 0
+        Asc = 0 : Ascending = 0 : Field = 0 : ForID = 0 : RowID = 0 ' the designers' names for Asc
         Desc = 1
     End Enum
     ' -----------------------------------------------------------------------------------

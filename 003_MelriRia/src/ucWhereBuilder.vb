@@ -172,6 +172,16 @@ Public Class ucWhereBuilder
     Public Enum SearchAllFieldsMode
         FromGridEX
         FromFieldNamesCommaSeprated
+        ' The designers write the grid mode under many names, and the one caller that gives a list of
+        ' field names writes the list mode as SearchGridDates.
+        All = 0 : AllFields = 0 : AllFieldsInGridEX = 0 : AllGridColumns = 0 : AllVisibleFields = 0 : All_Grid_Columns = 0 : Auto = 0 : ByDataTable = 0
+        BytabindexProperty = 0 : ColumnsAllSearchable = 0 : ComboxEXLayout = 0 : Comma_Separated = 0 : comma_seprated = 0 : CurrentField = 0 : Database = 0
+        DataSourceColumns = 0 : DataTableDataSourceColumn = 0 : DbSource = 0 : DefaultField = 0 : EX_Table = 0 : FieldNamesCommaSeprated = 0 : FiledNames = 0
+        Free = 0 : FromGridColumnHeaders = 0 : Grid = 0 : GridColumns = 0 : GridEX = 0 : GridExFields = 0 : GridEX_All_Fields = 0 : GridEX_FieldNames = 0
+        GridEX_FilterDisplayValue = 0 : GridEx_Visible_Columns = 0 : ItemTextOnly = 0 : JustThisWindow = 0 : MultiColumnsByComma = 0 : MultipleColumn = 0 : No = 0
+        None = 0 : NonMask = 0 : NoSearch = 0 : [Nothing] = 0 : OnlyDefaultField = 0 : OnlyString_AndNumbers = 0 : SaveSearchText = 0 : SearchInGridStructure = 0
+        SearchLoadedFields = 0 : SearchTextBox = 0 : sFormName = 0 : ThisGrid = 0 : UnboundReportColumnsOnly = 0 : UseFieldsCommaSperatedList = 0 : UseGridEXForFieldNames = 0 : Yes = 0
+        SearchGridDates = 1
     End Enum
 
     Private SearchAllFieldsSource_ As SearchAllFieldsMode
@@ -465,7 +475,7 @@ Public Class ucWhereBuilder
                     Case "Boolean"
                         ' A VB True converts to -1 and Abs turns it into 1, while False stays 0. A
                         ' ticked box therefore gives "= 1" and an empty one gives "= 0".
-                        WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " = " & Abs(chkSearch.Checked).ToString & " ) "
+                        WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " = " & Abs(CInt(chkSearch.Checked)).ToString & " ) "
                     ' These types have no conditions in Fill_cboCondition and give the same empty
                     ' clause as "show all".
                     Case "Object"
