@@ -26,7 +26,7 @@ Partial Class FrmTestSelectPerson
         Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
         Me.PanelBackGround = New DevComponents.DotNetBar.PanelEx
         Me.TextBox1 = New System.Windows.Forms.TextBox
-        Me.ucWhere3 = New MelriRia.ucWhereBuilder3
+        Me.ucWhere3 = New MelriRia.ucWhereBuilder
         Me.GridEX1 = New Janus.Windows.GridEX.GridEX
         Me.ucWhere2 = New MelriRia.ucWhereBuilder2
         Me.lblProgressStatus = New DevComponents.DotNetBar.LabelX
@@ -317,7 +317,7 @@ Partial Class FrmTestSelectPerson
     Friend WithEvents ProgressBarItem1 As DevComponents.DotNetBar.ProgressBarItem
     Friend WithEvents btnSelectAll As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents lblProgressStatus As DevComponents.DotNetBar.LabelX
-    Friend WithEvents ucWhere3 As MelriRia.ucWhereBuilder3
+    Friend WithEvents ucWhere3 As MelriRia.ucWhereBuilder
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents PropertyGrid1 As System.Windows.Forms.PropertyGrid
 End Class
