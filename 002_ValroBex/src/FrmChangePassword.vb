@@ -445,11 +445,11 @@ Public Class FrmChangePassword
         ' the designer images before the form is shown.
         Try
             Select Case ProductName_
-                Case ProductName.WelmeviaTakhfifAfzar
+                Case Enums.ProductName.WelmeviaTakhfifAfzar
 
-                Case ProductName.AmlakSalar
+                Case Enums.ProductName.AmlakSalar
 
-                Case ProductName.Melvetia
+                Case Enums.ProductName.Melvetia
                     btnSaveAndClose.Image = My.Resources.MelvetiaSkin_Save1
                     btnExit.Image = My.Resources.MelvetiaSkin_Exit3
 

@@ -314,9 +314,9 @@ Public Class FrmNewChequeRecD_2
     Public Sub LoadProductSettings()
         Try
             Select Case ProductName_
-                Case ProductName.Accounting
-                Case ProductName.Restaurant
-                Case ProductName.Melvetia
+                Case Enums.ProductName.Accounting
+                Case Enums.ProductName.Restaurant
+                Case Enums.ProductName.Melvetia
                     btnSaveAndClose.Image = My.Resources.MelvetiaSkin_Save1
                     btnExit.Image = My.Resources.MelvetiaSkin_Exit3
             End Select

@@ -382,7 +382,7 @@ Partial Public Class FrmNewWhDoc
                 ' below see empty text and stop. Needing at least 3 characters for a two-character
                 ' suffix leaves at least one character for the number. For example, "2500++" sets
                 ' the unit price of the current row to 2500.
-                If txtSearchBarcode.Text.Trim.Length >= 3 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Right(txtSearchBarcode.Text.Trim, 2) = "++" Then
+                If txtSearchBarcode.Text.Trim.Length >= 3 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 2) = "++" Then
                     Dim UnitPrice As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 2), -1)
 
                     If UnitPrice > -1 Then
@@ -398,7 +398,7 @@ Partial Public Class FrmNewWhDoc
                 ' sets the current row's quantity to 3. Text is cleared only when the update
                 ' succeeds. Otherwise it stays and reaches the later checks and the barcode
                 ' lookup.
-                If txtSearchBarcode.Text.Trim.Length >= 2 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Right(txtSearchBarcode.Text.Trim, 1) = "+" Then
+                If txtSearchBarcode.Text.Trim.Length >= 2 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 1) = "+" Then
                     Dim Quantity As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 1), -1)
 
                     If Quantity > -1 Then
@@ -414,7 +414,7 @@ Partial Public Class FrmNewWhDoc
 
                 ' For example, "10//" sets the current row's discount amount to 10. Checked before
                 ' the single "/" suffix below so that "//" is not read as a percent.
-                If txtSearchBarcode.Text.Trim.Length >= 3 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Right(txtSearchBarcode.Text.Trim, 2) = "//" Then
+                If txtSearchBarcode.Text.Trim.Length >= 3 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 2) = "//" Then
                     Dim DiscountPrice As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 2), -1)
 
                     If DiscountPrice > -1 Then
@@ -428,7 +428,7 @@ Partial Public Class FrmNewWhDoc
 
 
                 ' For example, "5/" sets the current row's discount percent to 5.
-                If txtSearchBarcode.Text.Trim.Length >= 2 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Right(txtSearchBarcode.Text.Trim, 1) = "/" Then
+                If txtSearchBarcode.Text.Trim.Length >= 2 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 1) = "/" Then
                     Dim DiscountPercent As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 1), -1)
 
 

@@ -313,8 +313,8 @@ Partial Public Class FrmReportOrderPoint
     Public Sub LoadProductSettings()
         Try
             Select Case ProductName_
-                Case ProductName.SalesroomFendebex : UcGridToolBar1.Set_ActiveSkin()
-                Case ProductName.SalesroomFendebexPro : UcGridToolBar1.Set_ActiveSkin()
+                Case Enums.ProductName.SalesroomFendebex : UcGridToolBar1.Set_ActiveSkin()
+                Case Enums.ProductName.SalesroomFendebexPro : UcGridToolBar1.Set_ActiveSkin()
                 Case Else
             End Select
         Catch ex As Exception

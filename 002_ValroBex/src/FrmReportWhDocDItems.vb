@@ -462,11 +462,11 @@ Public Class FrmReportWhDocDItems
             Select Case PublicVariables.ProductName_
 
                 ' Only these two products apply the toolbar skin. Others keep the designer look.
-                Case Is = ProductName.Fendebex
+                Case Is = Enums.ProductName.Fendebex
 
                     UcGridToolBar1.Set_ActiveSkin()
 
-                Case Is = ProductName.DCStore
+                Case Is = Enums.ProductName.DCStore
 
                     UcGridToolBar1.Set_ActiveSkin()
 

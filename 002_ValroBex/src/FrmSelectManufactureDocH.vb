@@ -579,9 +579,9 @@ Public Class FrmSelectManufactureDocH
     Public Sub LoadProductSettings()
         Try
             Select Case SR_Common.PublicVariables.ProductName_
-                Case ProductName.SalesroomPro
+                Case Enums.ProductName.SalesroomPro
                     UcGridToolBar1.Set_ActiveSkin()
-                Case ProductName.SalesroomStd
+                Case Enums.ProductName.SalesroomStd
                     UcGridToolBar1.Set_ActiveSkin()
             End Select
         Catch ex As Exception
