@@ -57,11 +57,12 @@ Namespace FastReport
         End Sub
 
         ''' <summary>
-        ''' Replaces the definition (an empty stream is an empty definition). Data already registered
-        ''' stays; the definition's other source names are added without data.
+        ''' Replaces the definition (no stream or an empty one, as for a layout never designed, is an
+        ''' empty definition). Data already registered stays; the definition's other source names are
+        ''' added without data.
         ''' </summary>
         Public Sub Load(ByVal Stream As IO.Stream)
-            Dim Text As String = New IO.StreamReader(Stream).ReadToEnd
+            Dim Text As String = If(Stream Is Nothing, "", New IO.StreamReader(Stream).ReadToEnd)
             Dim X = If(Text.Trim = "", <Report/>, XElement.Parse(Text, LoadOptions.PreserveWhitespace))
             Layout = If(X.<Layout>.Value, "")
             For Each D In X.<DataSource>
