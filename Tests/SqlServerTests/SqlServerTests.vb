@@ -55,9 +55,9 @@ Public Class SqlServerTests
     Public Sub ParametersKeepTheirTypes()
         Using cn As New SqlConnection(TestServer.NewDatabase())
             cn.Open()
-            Exec(cn, "CREATE TABLE Item (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Name NVARCHAR(50), Price MONEY, Qty INT, Made DATETIME, Ok BIT, Note NVARCHAR(MAX))")
+            Exec(cn, "CREATE TABLE TstItem (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Name NVARCHAR(50), Price MONEY, Qty INT, Made DATETIME, Ok BIT, Note NVARCHAR(MAX))")
             Dim made = New DateTime(2024, 3, 20, 10, 30, 15)
-            Using cmd As New SqlCommand("INSERT INTO Item (Name, Price, Qty, Made, Ok, Note) VALUES (@Name, @Price, @Qty, @Made, @Ok, @Note); SELECT SCOPE_IDENTITY()", cn)
+            Using cmd As New SqlCommand("INSERT INTO TstItem (Name, Price, Qty, Made, Ok, Note) VALUES (@Name, @Price, @Qty, @Made, @Ok, @Note); SELECT SCOPE_IDENTITY()", cn)
                 cmd.Parameters.AddWithValue("@Name", "چای")
                 cmd.Parameters.AddWithValue("@Price", 1234567.89D)
                 cmd.Parameters.AddWithValue("@Qty", 7)
@@ -66,7 +66,7 @@ Public Class SqlServerTests
                 cmd.Parameters.AddWithValue("@Note", DBNull.Value)
                 Assert.Equal(1L, CLng(cmd.ExecuteScalar()))
             End Using
-            Using cmd As New SqlCommand("SELECT Name, Price, Qty, Made, Ok, Note FROM Item WHERE RowID = @ID AND Name LIKE N'%' + @Part + N'%'", cn)
+            Using cmd As New SqlCommand("SELECT Name, Price, Qty, Made, Ok, Note FROM TstItem WHERE RowID = @ID AND Name LIKE N'%' + @Part + N'%'", cn)
                 cmd.Parameters.AddWithValue("@ID", 1L)
                 cmd.Parameters.AddWithValue("@Part", "ا")
                 Using r = cmd.ExecuteReader()
@@ -87,16 +87,16 @@ Public Class SqlServerTests
     Public Sub TransactionRollsBack()
         Using cn As New SqlConnection(TestServer.NewDatabase())
             cn.Open()
-            Exec(cn, "CREATE TABLE Doc (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, No INT)")
+            Exec(cn, "CREATE TABLE TstDoc (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, No INT)")
             Dim tr = cn.BeginTransaction()
-            Exec(cn, "INSERT INTO Doc (No) VALUES (1)", tr)
+            Exec(cn, "INSERT INTO TstDoc (No) VALUES (1)", tr)
             tr.Rollback()
             tr = cn.BeginTransaction()
-            Using cmd As New SqlCommand("INSERT INTO Doc (No) VALUES (2); INSERT INTO Doc (No) SELECT No + 1 FROM Doc", cn, tr)
+            Using cmd As New SqlCommand("INSERT INTO TstDoc (No) VALUES (2); INSERT INTO TstDoc (No) SELECT No + 1 FROM TstDoc", cn, tr)
                 Assert.Equal(2, cmd.ExecuteNonQuery())
             End Using
             tr.Commit()
-            Assert.Equal("2,3", String.Join(",", Query(cn, "SELECT No FROM Doc ORDER BY No").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
+            Assert.Equal("2,3", String.Join(",", Query(cn, "SELECT No FROM TstDoc ORDER BY No").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
         End Using
     End Sub
 
@@ -105,11 +105,11 @@ Public Class SqlServerTests
     Public Sub ErrorsCarryNumbers()
         Using cn As New SqlConnection(TestServer.NewDatabase())
             cn.Open()
-            Exec(cn, "CREATE TABLE Unit (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Name NVARCHAR(20) UNIQUE)" & vbLf &
-                     "CREATE TABLE Good (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Unit_ID BIGINT REFERENCES Unit (RowID))" & vbLf &
-                     "INSERT INTO Unit (Name) VALUES (N'kg')")
-            Assert.Equal(2627, Assert.Throws(Of SqlException)(Sub() Exec(cn, "INSERT INTO Unit (Name) VALUES (N'KG')")).Number)
-            Assert.Equal(547, Assert.Throws(Of SqlException)(Sub() Exec(cn, "INSERT INTO Good (Unit_ID) VALUES (99)")).Number)
+            Exec(cn, "CREATE TABLE TstUnit (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Name NVARCHAR(20) UNIQUE)" & vbLf &
+                     "CREATE TABLE TstGood (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Unit_ID BIGINT REFERENCES TstUnit (RowID))" & vbLf &
+                     "INSERT INTO TstUnit (Name) VALUES (N'kg')")
+            Assert.Equal(2627, Assert.Throws(Of SqlException)(Sub() Exec(cn, "INSERT INTO TstUnit (Name) VALUES (N'KG')")).Number)
+            Assert.Equal(547, Assert.Throws(Of SqlException)(Sub() Exec(cn, "INSERT INTO TstGood (Unit_ID) VALUES (99)")).Number)
             Dim ex = Assert.Throws(Of SqlException)(Sub() Query(cn, "SELECT * FROM NoSuchTable"))
             Assert.Equal(208, ex.Number)
             Assert.Contains("NoSuchTable", ex.Message)
@@ -139,16 +139,16 @@ Public Class SqlServerTests
         Dim cs = TestServer.NewDatabase()
         Using cn As New SqlConnection(cs)
             cn.Open()
-            Exec(cn, "CREATE TABLE dbo.Person (RowID BIGINT IDENTITY(1,1) NOT NULL, FName NVARCHAR(50), LName NVARCHAR(50), Born DATETIME, CONSTRAINT PK_Person PRIMARY KEY CLUSTERED (RowID)) ON [PRIMARY]")
-            Exec(cn, "INSERT INTO Person (FName, LName, Born) VALUES (N'Ali', N'Rezaei', '2000-01-31')" & vbLf &
-                     "INSERT Person (FName, LName, Born) VALUES (N'Sara', N'Ahmadi', '1990-12-01')")
-            Exec(cn, "IF NOT EXISTS (SELECT * FROM Person WHERE FName = N'Reza') INSERT INTO Person (FName) VALUES (N'Reza') ELSE DELETE FROM Person")
-            Dim dt = Query(cn, "SELECT TOP 2 FName + N' ' + ISNULL(LName, N'-') AS Full, CONVERT(NVARCHAR(10), Born, 111) AS D, DATEDIFF(day, Born, '2000-02-01') AS Days FROM Person ORDER BY RowID")
+            Exec(cn, "CREATE TABLE dbo.TstPerson (RowID BIGINT IDENTITY(1,1) NOT NULL, FName NVARCHAR(50), LName NVARCHAR(50), Born DATETIME, CONSTRAINT PK_Person PRIMARY KEY CLUSTERED (RowID)) ON [PRIMARY]")
+            Exec(cn, "INSERT INTO TstPerson (FName, LName, Born) VALUES (N'Ali', N'Rezaei', '2000-01-31')" & vbLf &
+                     "INSERT TstPerson (FName, LName, Born) VALUES (N'Sara', N'Ahmadi', '1990-12-01')")
+            Exec(cn, "IF NOT EXISTS (SELECT * FROM TstPerson WHERE FName = N'Reza') INSERT INTO TstPerson (FName) VALUES (N'Reza') ELSE DELETE FROM TstPerson")
+            Dim dt = Query(cn, "SELECT TOP 2 FName + N' ' + ISNULL(LName, N'-') AS Full, CONVERT(NVARCHAR(10), Born, 111) AS D, DATEDIFF(day, Born, '2000-02-01') AS Days FROM TstPerson ORDER BY RowID")
             Assert.Equal(2, dt.Rows.Count)
             Assert.Equal("Ali Rezaei", dt.Rows(0)("Full"))
             Assert.Equal("2000/01/31", dt.Rows(0)("D"))
             Assert.Equal(1, dt.Rows(0)("Days"))
-            Exec(cn, "SELECT RowID, FName INTO #P FROM Person WHERE LName IS NULL")
+            Exec(cn, "SELECT RowID, FName INTO #P FROM TstPerson WHERE LName IS NULL")
             Using cmd As New SqlCommand("SELECT COUNT(*) FROM #P; SELECT FName FROM #P", cn), r = cmd.ExecuteReader()
                 Assert.True(r.Read()) : Assert.Equal(1, r.GetInt32(0))
                 Assert.True(r.NextResult()) : Assert.True(r.Read()) : Assert.Equal("Reza", r.GetString(0))
@@ -161,7 +161,7 @@ Public Class SqlServerTests
             End Using
             Using copy As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & bak), cmd = copy.CreateCommand()
                 copy.Open()
-                cmd.CommandText = "SELECT COUNT(*) FROM Person"
+                cmd.CommandText = "SELECT COUNT(*) FROM TstPerson"
                 Assert.Equal(3L, cmd.ExecuteScalar())
             End Using
         End Using
