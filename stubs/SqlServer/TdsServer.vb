@@ -62,15 +62,22 @@ Public Class TdsSession
                 If data Is Nothing Then Exit Do
                 If (status And &H18) <> 0 AndAlso Db_ IsNot Nothing Then Db_.Reset()
                 Dim w As New TdsWriter
-                Select Case type
-                    Case &H12 : Prelogin(w)
-                    Case &H10 : Login(data, w)
-                    Case &H1 : Batch(data, w)
-                    Case &H3 : Rpc(data, w)
-                    Case &HE : TranRequest(data, w)
-                    Case &H6 : w.Done(&HFD, &H20, 0, 0)
-                    Case Else : Exit Do
-                End Select
+                Try
+                    Select Case type
+                        Case &H12 : Prelogin(w)
+                        Case &H10 : Login(data, w)
+                        Case &H1 : Batch(data, w)
+                        Case &H3 : Rpc(data, w)
+                        Case &HE : TranRequest(data, w)
+                        Case &H6 : w.Done(&HFD, &H20, 0, 0)
+                        Case Else : Exit Do
+                    End Select
+                Catch ex As Exception When Not TypeOf ex Is IOException
+                    ' a request this stand-in cannot read still gets an answer
+                    w = New TdsWriter
+                    w.ErrorToken(If(TryCast(ex, SqlError), New SqlError(50000, ex.Message)))
+                    w.Done(&HFD, 2, 0, 0)
+                End Try
                 Send(w)
             Loop
         Catch ex As IOException
