@@ -133,7 +133,7 @@ Public Class SqlServerTests
         End Using
     End Sub
 
-    ''' <summary>T-SQL the code sends: TOP, IF EXISTS, SELECT INTO, CONVERT styles, DATEDIFF, + on strings, several result sets, BACKUP.</summary>
+    ''' <summary>T-SQL the code sends: TOP, IF EXISTS, SELECT INTO, CONVERT styles, DATEDIFF, + on strings, several result sets, BACKUP and RESTORE.</summary>
     <Fact>
     Public Sub TSqlIsTranslated()
         Dim cs = TestServer.NewDatabase()
@@ -164,6 +164,13 @@ Public Class SqlServerTests
                 cmd.CommandText = "SELECT COUNT(*) FROM TstPerson"
                 Assert.Equal(3L, cmd.ExecuteScalar())
             End Using
+            Exec(cn, "DELETE FROM TstPerson")
+            Using master As New SqlConnection(TestServer.MasterConnectionString), cmd As New SqlCommand("RESTORE DATABASE " & db & " FROM DISK = @BackUpPath WITH REPLACE", master)
+                master.Open()
+                cmd.Parameters.AddWithValue("@BackUpPath", bak)
+                cmd.ExecuteNonQuery()
+            End Using
+            Assert.Equal(3, Query(cn, "SELECT COUNT(*) FROM TstPerson").Rows(0)(0))
         End Using
     End Sub
 End Class
