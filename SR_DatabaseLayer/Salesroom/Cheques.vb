@@ -174,9 +174,9 @@ Namespace Salesroom
             MyBase.New(Tr, Cn)
         End Sub
 
-        Private Const Names As String = ", BP.PageSerial, CB.RowName AS ChequeBook_ID_N, CB.RowID AS ChequeBook_ID, BA.RowID AS BankAccount_ID, BA.RowCode AS BankAccount_ID_C, BA.RowName AS BankAccount_ID_N," &
+        Friend Const Names As String = ", BP.PageSerial, CB.RowName AS ChequeBook_ID_N, CB.RowID AS ChequeBook_ID, BA.RowID AS BankAccount_ID, BA.RowCode AS BankAccount_ID_C, BA.RowName AS BankAccount_ID_N," &
             " P.RowCode AS Person_ID_C, P.RowName AS Person_ID_N, FS.RowName AS Fix_ChequePayStatus_ID_N, FR.RowName AS Fix_RecordStatusType_ID_N"
-        Private Const Joins As String = " LEFT JOIN ChequeBookPage BP ON BP.RowID = T.ChequeBookPage_ID LEFT JOIN ChequeBook CB ON CB.RowID = BP.ChequeBook_ID" &
+        Friend Const Joins As String = " LEFT JOIN ChequeBookPage BP ON BP.RowID = T.ChequeBookPage_ID LEFT JOIN ChequeBook CB ON CB.RowID = BP.ChequeBook_ID" &
             " LEFT JOIN BankAccount BA ON BA.RowID = CB.BankAccount_ID LEFT JOIN Person P ON P.RowID = T.Person_ID" &
             " LEFT JOIN Fix_ChequePayStatus FS ON FS.RowID = T.Fix_ChequePayStatus_ID LEFT JOIN Fix_RecordStatusType FR ON FR.RowID = T.Fix_RecordStatusType_ID"
 
