@@ -214,8 +214,6 @@ Public Module TSql
                 Case "INSERT" : If t.Count > 1 AndAlso t(1).Upper <> "INTO" Then t.Insert(1, W("INTO"))
                 Case "DELETE" : If t.Count > 1 AndAlso t(1).Upper <> "FROM" Then t.Insert(1, W("FROM"))
                 Case "TRUNCATE" : t.RemoveRange(0, 2) : t.InsertRange(0, {W("DELETE"), W("FROM")})
-                Case "DROP"
-                    ' DROP TABLE #x is allowed even if the table lives in the temp schema
             End Select
         End If
         Concat(t, isStringVar)
@@ -232,13 +230,12 @@ Public Module TSql
         Return New TSqlToken("S"c, "'" & v.Replace("'", "''") & "'")
     End Function
 
-    Private ReadOnly Hints As New HashSet(Of String) From {"NOLOCK", "ROWLOCK", "UPDLOCK", "HOLDLOCK", "READPAST", "TABLOCK", "TABLOCKX", "READUNCOMMITTED", "NOWAIT"}
     Private ReadOnly Renamed As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
         {"ISNULL", "IFNULL"}, {"LEN", "LENGTH"}, {"SUBSTRING", "SUBSTR"}, {"GETDATE", "tsql_getdate"}, {"NEWID", "tsql_newid"},
         {"SCOPE_IDENTITY", "last_insert_rowid"}, {"CHARINDEX", "tsql_charindex"}, {"RIGHT", "tsql_right"}, {"LEFT", "tsql_left"}}
     Private ReadOnly DateFns As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"DATEADD", "DATEDIFF", "DATEPART"}
 
-    ''' <summary>Names, functions, literals and hints, token by token (function arguments recursively).</summary>
+    ''' <summary>Names, functions and literals, token by token (function arguments recursively).</summary>
     Private Function Rewrite(ByVal toks As List(Of TSqlToken)) As List(Of TSqlToken)
         Dim o As New List(Of TSqlToken)
         Dim i = 0
@@ -252,9 +249,6 @@ Public Module TSql
                 ' dbo.T, db.dbo.T and db..T name T in the current database
                 i += If(toks(i + 2).Text = ".", 3, If(t.Name.Equals("dbo", StringComparison.OrdinalIgnoreCase), 2, 4))
                 Continue While
-            End If
-            If u = "WITH" AndAlso nx.Text = "(" AndAlso i + 2 < toks.Count AndAlso Hints.Contains(toks(i + 2).Upper) Then
-                i = CloseOf(toks, i + 1) + 1 : Continue While
             End If
             If t.Kind = "S"c AndAlso t.Text.StartsWith("N", StringComparison.OrdinalIgnoreCase) Then
                 o.Add(New TSqlToken("S"c, t.Text.Substring(1))) : i += 1 : Continue While
