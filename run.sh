@@ -9,6 +9,8 @@ export MONO_IOMAP=all
 ROOT=$PWD
 
 build() { dotnet build Build.sln -nologo -v q -clp:ErrorsOnly; }
+# starts the SQL Server stand-in on 127.0.0.1:1433 unless something already answers there (it keeps running)
+server() { (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null || { (cd "$ROOT/bin/SqlServer" && nohup mono SqlServer.exe 1433 >/dev/null 2>&1 &); sleep 1; }; }
 
 case "${1:-}" in
   test)
@@ -26,9 +28,15 @@ case "${1:-}" in
     ;;
   attach)
     build
+    db="$ROOT/bin/AttachDB/Database"
+    mkdir -p "$db"
+    [ -f "$db/FendebexPOSDB.mdf" ] || mono "$ROOT/bin/SqlServer/SqlServer.exe" --make-db "$ROOT/SR_DatabaseLayer/Schema.sql" "$db/FendebexPOSDB.mdf"
+    [ -f "$db/FendebexPOSDB_log.LDF" ] || : > "$db/FendebexPOSDB_log.LDF"
+    server
     cd "$ROOT/bin/AttachDB" && mono AttachDB.exe
     ;;
   valrobex)
+    server
     cd "$ROOT/bin/ValroBex" && mono ValroBex.exe
     ;;
   *) sed -n 2,6p "$0"; exit 1 ;;
