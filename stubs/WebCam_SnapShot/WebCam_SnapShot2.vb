@@ -8,7 +8,7 @@ Namespace WebCam_SnapShot
         Public Event OnSave_Click As EventHandler
 
         Private ReadOnly Picture_ As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.StretchImage}
-        Private ReadOnly Save_ As New Button With {.Dock = DockStyle.Bottom, .Text = "ذخیره تصویر", .Height = 28}
+        Private ReadOnly Save_ As New Button With {.Dock = DockStyle.Bottom, .Text = "ذخیره تصویر", .Height = 28, .BackColor = SystemColors.Control}
         Private Image_ As Image
 
         Public Sub New()
