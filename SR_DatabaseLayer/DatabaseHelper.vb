@@ -121,7 +121,22 @@ Public MustInherit Class DBObject
     Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
         Me.Tr = Tr
         Me.Cn = Cn
+        LastTransaction_ = Tr
     End Sub
+
+    <ThreadStatic> Private Shared LastTransaction_ As SqlTransaction
+
+    ''' <summary>
+    ''' The transaction a form opened last on this thread while it is still open, else Nothing. A
+    ''' form looks a row it has just inserted up again (Functions.Get_RowID_By_UniqueIdentifierValue)
+    ''' before it commits; the lookup reads inside that transaction so that it sees the row.
+    ''' </summary>
+    Public Shared ReadOnly Property OpenTransaction() As SqlTransaction
+        Get
+            If LastTransaction_ IsNot Nothing AndAlso LastTransaction_.Connection Is Nothing Then LastTransaction_ = Nothing
+            Return LastTransaction_
+        End Get
+    End Property
 
     Protected Function Table(ByVal Sql As String, ByVal ParamArray Params() As Object) As DataTable
         Return GetDataTable(Tr, Cn, Sql, Params)

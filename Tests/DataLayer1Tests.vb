@@ -69,14 +69,18 @@ Public Class DataLayer1Tests
     <Fact>
     Public Sub UserMayUseWhatHisRolesHold()
         Dim UserGuid = Functions.Get_UniqueIdentifier(), RoleGuid = Functions.Get_UniqueIdentifier()
-        Assert.True(InTransaction(Function(Tr, Cn) New Security.UserInfo(Tr, Cn).Insert_("فروشنده", "seller", "1234", "", False, UserGuid) AndAlso
-                                               New Security.Roles(Tr, Cn).Insert_("فروش", "", RoleGuid)))
+        ' As FrmNewUserInfo saves: the new user is looked up by his Guid before the commit, and his settings row added.
+        Assert.True(InTransaction(Function(Tr, Cn)
+                                      If Not New Security.UserInfo(Tr, Cn).Insert_("فروشنده", "seller", "1234", "", False, UserGuid) Then Return False
+                                      Dim NewID = Functions.Get_RowID_By_UniqueIdentifierValue("UserInfo", UserGuid.ToString())
+                                      Return NewID > 1 AndAlso New General.AppUserSettings(Tr, Cn).Insert_(NewID, Guid.NewGuid()) AndAlso New Security.Roles(Tr, Cn).Insert_("فروش", "", RoleGuid)
+                                  End Function))
         Dim UserID = Functions.Get_RowID_By_UniqueIdentifierValue("UserInfo", UserGuid.ToString())
         Dim RoleID = Functions.Get_RowID_By_UniqueIdentifierValue("Roles", RoleGuid.ToString())
-        Assert.True(New General.AppUserSettings().Insert_(UserID, Guid.NewGuid()))
         Assert.False(New Security.UserInfo().IsUnique_UserLoginName("seller", -1))
         Assert.True(New Security.UserInfo().IsUnique_UserLoginName("seller", UserID))
         Assert.Equal(1, New General.AppUserSettings().Select_By_RowID(UserID).Rows.Count)
+        Assert.Equal(1L, CLng(Value(New General.AppUserSettings().Select_By_RowID(UserID), "PrintCount")))
 
         DatabaseHelper.ExecuteCommand(Nothing, Nothing, "INSERT INTO UserInfoRoles (UserInfo_ID, Roles_ID) VALUES (@U, @R); INSERT INTO RolesFix_AppObject (Roles_ID, Fix_AppObject_ID) VALUES (@R, 1009)",
                                       "@U", UserID, "@R", RoleID)

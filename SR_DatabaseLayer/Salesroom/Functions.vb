@@ -56,9 +56,10 @@ Namespace Salesroom
             Return Guid.NewGuid()
         End Function
 
-        ''' <summary>The RowID of the row inserted with this unique identifier, -1 when none.</summary>
+        ''' <summary>The RowID of the row inserted with this unique identifier, -1 when none; read inside the form's open transaction, if any.</summary>
         Public Function Get_RowID_By_UniqueIdentifierValue(ByVal TableName As String, ByVal UniqueIdentifierValue As String) As Int64
-            Dim V As Object = ExecuteScalar(Nothing, Nothing, "SELECT RowID FROM " & TableName & " WHERE UniqueIdentifierValue = @V", "@V", UniqueIdentifierValue)
+            Dim Tr As SqlClient.SqlTransaction = DBObject.OpenTransaction
+            Dim V As Object = ExecuteScalar(Tr, If(Tr Is Nothing, Nothing, Tr.Connection), "SELECT RowID FROM " & TableName & " WHERE UniqueIdentifierValue = @V", "@V", UniqueIdentifierValue)
             Return If(V Is Nothing, -1, CLng(V))
         End Function
 
