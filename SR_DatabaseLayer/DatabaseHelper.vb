@@ -152,14 +152,14 @@ Public MustInherit Class DBObject
 
     ''' <summary>
     ''' Inserts a row with the given name / value pairs and the common columns; returns the new
-    ''' RowID.
+    ''' RowID. A row given no unique identifier (or an empty one) gets a new one.
     ''' </summary>
     Protected Function InsertRow(ByVal TableName As String, ByVal ParamArray NameValues() As Object) As Int64
         Dim Names As String = "", Values As String = "", P As New List(Of Object)
         For i As Integer = 0 To NameValues.Length - 2 Step 2
             Names &= NameValues(i) & ", "
             Values &= "@" & NameValues(i) & ", "
-            P.Add("@" & NameValues(i)) : P.Add(NameValues(i + 1))
+            P.Add("@" & NameValues(i)) : P.Add(If(Guid.Empty.Equals(NameValues(i + 1)), Guid.NewGuid(), NameValues(i + 1)))
         Next
         If Not P.Contains("@UniqueIdentifierValue") Then
             Names &= "UniqueIdentifierValue, " : Values &= "@UniqueIdentifierValue, "
