@@ -443,7 +443,7 @@ Namespace Salesroom
             Return Upd(RowID, "RowDesc", RowDesc)
         End Function
 
-        Public Overloads Function Select_All(ByVal GoodNumPadCategory_ID As Int64, ByVal Where As String) As DataTable
+        Public Shadows Function Select_All(ByVal GoodNumPadCategory_ID As Int64, ByVal Where As String) As DataTable
             Return SelectRowsJoin(TableName, Extra, Joins, "AND (GoodNumPadCategory_ID = @C_) " & Where, "@C_", GoodNumPadCategory_ID)
         End Function
 
