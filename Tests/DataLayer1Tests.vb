@@ -96,6 +96,7 @@ Public Class DataLayer1Tests
         Assert.Equal("شیفت صبح", Value(New Security.UserInfo().Select_By_RowID(UserID), "RowDesc"))
         Assert.True(New Security.Roles().Delete_(RoleID))
         Assert.True(New Security.UserInfo().Delete_(UserID))
+        Assert.Equal(0, New General.AppUserSettings().Select_By_RowID(UserID).Rows.Count)
         Assert.Equal(0, New Security.UserInfo().Select_All(All, "AND (RowID = " & UserID & ")").Rows.Count)
     End Sub
 
@@ -199,6 +200,9 @@ Public Class DataLayer1Tests
         Assert.True(Codes.Delete_By_Good_ID(Sugar))
         Assert.Equal(-1L, Codes.Get_Good_ID(Active, "626111"))
         Assert.True(G.Delete_(Sweet))
+        Assert.True(G.Delete_(Sugar))                                                ' its units and their codes go with it
+        Assert.Equal(-1L, New GoodMeasureUnitCodingSystems().Get_MeasureUnit_ID(All, "111-10"))
+        Assert.Equal(0, Units.Select_All(Sugar, All, "").Rows.Count)
     End Sub
 
     ''' <summary>V5: the category tree: children of a parent (-1 the top level), their count and the next code under a parent.</summary>
@@ -237,7 +241,8 @@ Public Class DataLayer1Tests
         Dim Usable = Pages.Select_UsablePages(BookID, -1, "")
         Assert.Equal(1, Usable.Rows.Count)
         Assert.Equal(5003L, CLng(Value(Usable, "PageSerial")))
-        Assert.True(Pages.Delete_(BookID))
+        DatabaseHelper.ExecuteCommand(Nothing, Nothing, "DELETE FROM ChequePayH")
+        Assert.True(Book.Delete_(BookID))                                            ' its pages go with it
         Assert.Equal(0, Pages.Select_All(BookID, "").Rows.Count)
     End Sub
 

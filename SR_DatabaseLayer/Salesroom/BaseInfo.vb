@@ -42,8 +42,18 @@ Public MustInherit Class NamedTable
         Return SelectRowsJoin(TableName, Extra, Joins, "AND " & IsActiveCondition(IsActive) & " " & Where)
     End Function
 
+    ''' <summary>The rows that belong to a row and go with it: "Table WHERE condition on @RowID".</summary>
+    Protected Overridable ReadOnly Property Owned() As String()
+        Get
+            Return New String() {}
+        End Get
+    End Property
+
     Public Function Delete_(ByVal RowID As Int64) As Boolean
         Try
+            For Each O As String In Owned
+                Exec("DELETE FROM " & O, "@RowID", RowID)
+            Next
             Return DeleteRow(TableName, RowID)
         Catch ex As Exception
             Return Fail(TableName & ".Delete_")
@@ -204,6 +214,12 @@ Namespace Salesroom
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
             MyBase.New(Tr, Cn)
         End Sub
+
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"GoodNumPad WHERE GoodNumPadCategory_ID = @RowID"}
+            End Get
+        End Property
     End Class
 
     Public Class ExpenseType

@@ -11,6 +11,12 @@ Namespace Salesroom
             MyBase.New(Tr, Cn)
         End Sub
 
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"ChequeBookPage WHERE ChequeBook_ID = @RowID"}
+            End Get
+        End Property
+
         Protected Overrides ReadOnly Property Extra() As String
             Get
                 Return ", B.RowCode AS BankAccount_ID_C, B.RowName AS BankAccount_ID_N"

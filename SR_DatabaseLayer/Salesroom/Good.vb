@@ -16,6 +16,12 @@ Namespace Salesroom
             MyBase.New(Tr, Cn)
         End Sub
 
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"GoodMeasureUnitCodingSystems WHERE GoodMeasureUnit_ID IN (SELECT RowID FROM GoodMeasureUnit WHERE Good_ID = @RowID)", "GoodMeasureUnit WHERE Good_ID = @RowID", "GoodCodingSystems WHERE Good_ID = @RowID", "GoodNumPad WHERE Good_ID = @RowID", "ProductionFormula WHERE Product_Good_ID = @RowID"}
+            End Get
+        End Property
+
         Protected Overrides ReadOnly Property Extra() As String
             Get
                 Return ", GC.RowCode AS GoodCategory_ID_C, GC.RowName AS GoodCategory_ID_N, MM.RowName AS Main_MeasureUnit_ID_N, DM.RowName AS Default_MeasureUnit_ID_N, " &
@@ -197,6 +203,12 @@ Namespace Salesroom
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
             MyBase.New(Tr, Cn)
         End Sub
+
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"GoodMeasureUnitCodingSystems WHERE GoodMeasureUnit_ID = @RowID"}
+            End Get
+        End Property
 
         Protected Overrides ReadOnly Property Extra() As String
             Get

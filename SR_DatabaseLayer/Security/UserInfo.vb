@@ -11,6 +11,12 @@ Namespace Security
             MyBase.New(Tr, Cn)
         End Sub
 
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"AppUserSettings WHERE UserInfo_ID = @RowID", "UserInfoRoles WHERE UserInfo_ID = @RowID"}
+            End Get
+        End Property
+
         Friend Shared Function PasswordHash(ByVal Password As String) As String
             Using H As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
                 Return BitConverter.ToString(H.ComputeHash(Text.Encoding.UTF8.GetBytes(Password))).Replace("-", "").ToLower()
@@ -50,6 +56,12 @@ Namespace Security
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
             MyBase.New(Tr, Cn)
         End Sub
+
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"UserInfoRoles WHERE Roles_ID = @RowID", "RolesFix_AppObject WHERE Roles_ID = @RowID"}
+            End Get
+        End Property
 
         Public Overloads Function Insert_(ByVal RowName As String, ByVal RowDesc As String, ByVal UniqueIdentifierValue As Guid) As Boolean
             Return Ins("RowName", RowName, "RowDesc", RowDesc, "UniqueIdentifierValue", UniqueIdentifierValue)
