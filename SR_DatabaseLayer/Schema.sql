@@ -147,7 +147,7 @@ CREATE TABLE Fix_AppObject (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 CREATE TABLE Fix_PersonType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_PersonType VALUES (1, N'مشتری و تامین کننده'), (2, N'مشتری'), (3, N'تامین کننده'), (4, N'مشتری متفرقه'), (5, N'شریک'), (6, N'کارمند');
 CREATE TABLE Fix_PersonRemainderType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
-INSERT INTO Fix_PersonRemainderType VALUES (1, N'بدهکار'), (2, N'بستانکار'), (3, N'بی حساب');
+INSERT INTO Fix_PersonRemainderType VALUES (1, N'بدهکار'), (2, N'بستانکار'), (3, N'تسویه شده'), (4, N'بدون مانده');
 CREATE TABLE Fix_GoodType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_GoodType VALUES (1, N'کالا'), (2, N'خدمات');
 CREATE TABLE Fix_NumPad (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
