@@ -150,7 +150,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub btnTest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTest.Click
-        FrmTest.Show()
+        FrmTestSelectPerson.Show()
     End Sub
 
 End Class

@@ -1,0 +1,360 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmSelectChequeRecH_3
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
+        Dim GridEX2_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
+        Me.PanelBackGround = New DevComponents.DotNetBar.PanelEx
+        Me.ucWhere2 = New MelriRia.ucWhereBuilder2
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX
+        Me.lblProgressStatus = New DevComponents.DotNetBar.LabelX
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
+        Me.GridEX2 = New Janus.Windows.GridEX.GridEX
+        Me.UcFarsiDate2 = New MelriRia.ucFarsiDate
+        Me.lblFDate2 = New DevComponents.DotNetBar.LabelX
+        Me.lblFDate1 = New DevComponents.DotNetBar.LabelX
+        Me.UcFarsiDate1 = New MelriRia.ucFarsiDate
+        Me.Bar1 = New DevComponents.DotNetBar.Bar
+        Me.btnSelectAll = New DevComponents.DotNetBar.ButtonItem
+        Me.btnPrint = New DevComponents.DotNetBar.ButtonItem
+        Me.ProgressBarItem1 = New DevComponents.DotNetBar.ProgressBarItem
+        Me.ucWhere1 = New MelriRia.ucWhereBuilder
+        Me.UcGridToolBar1 = New MelriRia.ucGridToolBar
+        Me.PanelBackGround.SuspendLayout()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        CType(Me.GridEX2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PanelBackGround
+        '
+        Me.PanelBackGround.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackGround.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackGround.Controls.Add(Me.ucWhere2)
+        Me.PanelBackGround.Controls.Add(Me.lblProgressStatus)
+        Me.PanelBackGround.Controls.Add(Me.SplitContainer1)
+        Me.PanelBackGround.Controls.Add(Me.UcFarsiDate2)
+        Me.PanelBackGround.Controls.Add(Me.lblFDate2)
+        Me.PanelBackGround.Controls.Add(Me.lblFDate1)
+        Me.PanelBackGround.Controls.Add(Me.UcFarsiDate1)
+        Me.PanelBackGround.Controls.Add(Me.Bar1)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere1)
+        Me.PanelBackGround.Controls.Add(Me.UcGridToolBar1)
+        Me.PanelBackGround.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackGround.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackGround.Name = "PanelBackGround"
+        Me.PanelBackGround.Size = New System.Drawing.Size(784, 564)
+        Me.PanelBackGround.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackGround.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackGround.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackGround.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackGround.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackGround.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackGround.Style.GradientAngle = 90
+        Me.PanelBackGround.TabIndex = 0
+        '
+        'ucWhere2
+        '
+        Me.ucWhere2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere2.CurrentLanguage = MelriRia.Enums.Language.Persian
+        Me.ucWhere2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere2.GridEX_Source = Me.GridEX1
+        Me.ucWhere2.Location = New System.Drawing.Point(111, 93)
+        Me.ucWhere2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere2.Name = "ucWhere2"
+        Me.ucWhere2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere2.Size = New System.Drawing.Size(669, 229)
+        Me.ucWhere2.TabIndex = 6
+        Me.ucWhere2.Visible = False
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX1.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.CellToolTip = Janus.Windows.GridEX.CellToolTip.[True]
+        Me.GridEX1.DesignTimeLayout = GridEX1_DesignTimeLayout
+        Me.GridEX1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.GridEX1.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.GroupMode = Janus.Windows.GridEX.GroupMode.Disabled
+        Me.GridEX1.GroupTotals = Janus.Windows.GridEX.GroupTotals.ExpandedGroup
+        Me.GridEX1.HideSelection = Janus.Windows.GridEX.HideSelection.Highlight
+        Me.GridEX1.Location = New System.Drawing.Point(0, 0)
+        Me.GridEX1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.CurrentRow
+        Me.GridEX1.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX1.Size = New System.Drawing.Size(773, 297)
+        Me.GridEX1.TabIndex = 0
+        Me.GridEX1.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.MoveBetweenCells
+        Me.GridEX1.TotalRow = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.TotalRowFormatStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.GridEX1.TotalRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.[True]
+        Me.GridEX1.TotalRowPosition = Janus.Windows.GridEX.TotalRowPosition.TopCurrentGroup
+        Me.GridEX1.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2007
+        '
+        'lblProgressStatus
+        '
+        Me.lblProgressStatus.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblProgressStatus.ForeColor = System.Drawing.Color.Maroon
+        Me.lblProgressStatus.Location = New System.Drawing.Point(3, 95)
+        Me.lblProgressStatus.Name = "lblProgressStatus"
+        Me.lblProgressStatus.Size = New System.Drawing.Size(251, 21)
+        Me.lblProgressStatus.TabIndex = 1
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.SplitContainer1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.SplitContainer1.Location = New System.Drawing.Point(3, 122)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.Controls.Add(Me.GridEX1)
+        Me.SplitContainer1.Panel1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.GridEX2)
+        Me.SplitContainer1.Panel2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.SplitContainer1.Size = New System.Drawing.Size(777, 439)
+        Me.SplitContainer1.SplitterDistance = 301
+        Me.SplitContainer1.TabIndex = 33
+        '
+        'GridEX2
+        '
+        Me.GridEX2.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX2.CellToolTip = Janus.Windows.GridEX.CellToolTip.[True]
+        Me.GridEX2.DesignTimeLayout = GridEX2_DesignTimeLayout
+        Me.GridEX2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GridEX2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.GridEX2.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX2.GroupByBoxVisible = False
+        Me.GridEX2.GroupMode = Janus.Windows.GridEX.GroupMode.Disabled
+        Me.GridEX2.GroupTotals = Janus.Windows.GridEX.GroupTotals.ExpandedGroup
+        Me.GridEX2.HideSelection = Janus.Windows.GridEX.HideSelection.Highlight
+        Me.GridEX2.Location = New System.Drawing.Point(0, 0)
+        Me.GridEX2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX2.Name = "GridEX2"
+        Me.GridEX2.RecordNavigator = True
+        Me.GridEX2.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.CurrentRow
+        Me.GridEX2.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX2.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX2.Size = New System.Drawing.Size(773, 130)
+        Me.GridEX2.TabIndex = 0
+        Me.GridEX2.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.MoveBetweenCells
+        Me.GridEX2.TotalRowFormatStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.GridEX2.TotalRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.[True]
+        Me.GridEX2.TotalRowPosition = Janus.Windows.GridEX.TotalRowPosition.TopCurrentGroup
+        Me.GridEX2.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2007
+        '
+        'UcFarsiDate2
+        '
+        Me.UcFarsiDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate2.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate2.ButtonEnabled = True
+        Me.UcFarsiDate2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate2.Location = New System.Drawing.Point(493, 69)
+        Me.UcFarsiDate2.LostFocusAfterSelect = False
+        Me.UcFarsiDate2.Name = "UcFarsiDate2"
+        Me.UcFarsiDate2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate2.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate2.TabIndex = 5
+        Me.UcFarsiDate2.Value = "    /  /"
+        '
+        'lblFDate2
+        '
+        Me.lblFDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate2.Location = New System.Drawing.Point(591, 69)
+        Me.lblFDate2.Name = "lblFDate2"
+        Me.lblFDate2.Size = New System.Drawing.Size(44, 21)
+        Me.lblFDate2.TabIndex = 4
+        Me.lblFDate2.Text = "تا تاریخ"
+        '
+        'lblFDate1
+        '
+        Me.lblFDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate1.Location = New System.Drawing.Point(739, 69)
+        Me.lblFDate1.Name = "lblFDate1"
+        Me.lblFDate1.Size = New System.Drawing.Size(41, 21)
+        Me.lblFDate1.TabIndex = 2
+        Me.lblFDate1.Text = "از تاریخ"
+        '
+        'UcFarsiDate1
+        '
+        Me.UcFarsiDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate1.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate1.ButtonEnabled = True
+        Me.UcFarsiDate1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate1.Location = New System.Drawing.Point(641, 69)
+        Me.UcFarsiDate1.LostFocusAfterSelect = False
+        Me.UcFarsiDate1.Name = "UcFarsiDate1"
+        Me.UcFarsiDate1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate1.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate1.TabIndex = 3
+        Me.UcFarsiDate1.Value = "    /  /"
+        '
+        'Bar1
+        '
+        Me.Bar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Bar1.DockSide = DevComponents.DotNetBar.eDockSide.Document
+        Me.Bar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Bar1.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btnSelectAll, Me.btnPrint, Me.ProgressBarItem1})
+        Me.Bar1.Location = New System.Drawing.Point(0, 33)
+        Me.Bar1.Name = "Bar1"
+        Me.Bar1.Size = New System.Drawing.Size(784, 33)
+        Me.Bar1.Stretch = True
+        Me.Bar1.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.Bar1.TabIndex = 27
+        Me.Bar1.TabStop = False
+        Me.Bar1.Text = "Bar1"
+        '
+        'btnSelectAll
+        '
+        Me.btnSelectAll.Image = My.Resources.Resources.GraySelectAll
+        Me.btnSelectAll.ImageListSizeSelection = DevComponents.DotNetBar.eButtonImageListSelection.NotSet
+        Me.btnSelectAll.ImagePaddingHorizontal = 8
+        Me.btnSelectAll.Name = "btnSelectAll"
+        Me.btnSelectAll.Text = "انتخاب همه رکوردها"
+        Me.btnSelectAll.Tooltip = "انتخاب همه رکوردها"
+        '
+        '
+        '
+        'btnPrint
+        '
+        Me.btnPrint.Image = My.Resources.Resources.GrayPrint
+        Me.btnPrint.ImageListSizeSelection = DevComponents.DotNetBar.eButtonImageListSelection.NotSet
+        Me.btnPrint.ImagePaddingHorizontal = 8
+        Me.btnPrint.Name = "btnPrint"
+        Me.btnPrint.Text = "چاپ فاکتور انتخاب شده"
+        Me.btnPrint.Tooltip = "چاپ فاکتور انتخاب شده"
+        Me.btnPrint.Visible = False
+        '
+        'ProgressBarItem1
+        '
+        Me.ProgressBarItem1.ChunkGradientAngle = 0.0!
+        Me.ProgressBarItem1.MenuVisibility = DevComponents.DotNetBar.eMenuVisibility.VisibleAlways
+        Me.ProgressBarItem1.Name = "ProgressBarItem1"
+        Me.ProgressBarItem1.RecentlyUsed = False
+        Me.ProgressBarItem1.Visible = False
+        Me.ProgressBarItem1.Width = 200
+        '
+        'ucWhere1
+        '
+        Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere1.BackColor = System.Drawing.Color.Transparent
+        Me.ucWhere1.btnSearch_Enabled = True
+        Me.ucWhere1.CurrentLanguage = MelriRia.Enums.Language.Persian
+        Me.ucWhere1.DefaultSearchField = ""
+        Me.ucWhere1.FieldNamesCommaSeprated = ""
+        Me.ucWhere1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere1.GridEX_Source = Me.GridEX1
+        Me.ucWhere1.Location = New System.Drawing.Point(260, 93)
+        Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere1.Name = "ucWhere1"
+        Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FieldNamesCommaSeprated
+        Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
+        Me.ucWhere1.TabIndex = 0
+        '
+        'UcGridToolBar1
+        '
+        Me.UcGridToolBar1.BackColor = System.Drawing.Color.Transparent
+        Me.UcGridToolBar1.btnChart_Visible = True
+        Me.UcGridToolBar1.btnDelete_Visible = False
+        Me.UcGridToolBar1.btnEdit_Visible = False
+        Me.UcGridToolBar1.btnExit_Visible = True
+        Me.UcGridToolBar1.btnFastReports_Visible = True
+        Me.UcGridToolBar1.btnGridSettings_Visible = True
+        Me.UcGridToolBar1.btnNew_Visible = False
+        Me.UcGridToolBar1.btnPrintGrid_Visible = True
+        Me.UcGridToolBar1.btnSaveXls_Visible = True
+        Me.UcGridToolBar1.btnSearch_Visible = True
+        Me.UcGridToolBar1.btnView_Visible = True
+        Me.UcGridToolBar1.ConnectionString = Nothing
+        Me.UcGridToolBar1.CurrentLanguage = MelriRia.Enums.Language.Persian
+        Me.UcGridToolBar1.DataTableChart = Nothing
+        Me.UcGridToolBar1.DataTableFastReport = Nothing
+        Me.UcGridToolBar1.DataTableFastReportParams = Nothing
+        Me.UcGridToolBar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.UcGridToolBar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcGridToolBar1.Grid_EX = Me.GridEX1
+        Me.UcGridToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.UcGridToolBar1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.UcGridToolBar1.Name = "UcGridToolBar1"
+        Me.UcGridToolBar1.OwenerForm = Me
+        Me.UcGridToolBar1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcGridToolBar1.Size = New System.Drawing.Size(784, 33)
+        Me.UcGridToolBar1.TabIndex = 7
+        Me.UcGridToolBar1.UniqName = Nothing
+        Me.UcGridToolBar1.UniqNameReport = Nothing
+        '
+        'FrmSelectChequeRecH_3
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(784, 564)
+        Me.Controls.Add(Me.PanelBackGround)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.KeyPreview = True
+        Me.Name = "FrmSelectChequeRecH_3"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "چکهای دریافتی برگشتی"
+        Me.PanelBackGround.ResumeLayout(False)
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        Me.SplitContainer1.ResumeLayout(False)
+        CType(Me.GridEX2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackGround As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents ucWhere1 As MelriRia.ucWhereBuilder
+    Friend WithEvents UcGridToolBar1 As MelriRia.ucGridToolBar
+    Friend WithEvents ucWhere2 As MelriRia.ucWhereBuilder2
+    Friend WithEvents Bar1 As DevComponents.DotNetBar.Bar
+    Friend WithEvents ProgressBarItem1 As DevComponents.DotNetBar.ProgressBarItem
+    Friend WithEvents btnSelectAll As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents UcFarsiDate2 As MelriRia.ucFarsiDate
+    Friend WithEvents lblFDate2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblFDate1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents UcFarsiDate1 As MelriRia.ucFarsiDate
+    Friend WithEvents btnPrint As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents GridEX2 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents lblProgressStatus As DevComponents.DotNetBar.LabelX
+End Class
