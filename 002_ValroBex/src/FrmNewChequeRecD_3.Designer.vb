@@ -1,0 +1,292 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmNewChequeRecD_3
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.PanelBackground = New DevComponents.DotNetBar.PanelEx()
+        Me.LabelX4 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX3 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfPerson = New MelriRia.ucFKSelector()
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
+        Me.txtChequePrice = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX16 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX15 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX14 = New DevComponents.DotNetBar.LabelX()
+        Me.ucFDate = New MelriRia.ucFarsiDate()
+        Me.txtPageSerial = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.btnSaveAndClose = New DevComponents.DotNetBar.ButtonX()
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX()
+        Me.txtRowDesc = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX2 = New DevComponents.DotNetBar.LabelX()
+        Me.PanelBackground.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PanelBackground
+        '
+        Me.PanelBackground.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackground.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackground.Controls.Add(Me.LabelX4)
+        Me.PanelBackground.Controls.Add(Me.LabelX3)
+        Me.PanelBackground.Controls.Add(Me.ucfPerson)
+        Me.PanelBackground.Controls.Add(Me.LabelX1)
+        Me.PanelBackground.Controls.Add(Me.txtChequePrice)
+        Me.PanelBackground.Controls.Add(Me.LabelX16)
+        Me.PanelBackground.Controls.Add(Me.LabelX15)
+        Me.PanelBackground.Controls.Add(Me.LabelX14)
+        Me.PanelBackground.Controls.Add(Me.ucFDate)
+        Me.PanelBackground.Controls.Add(Me.txtPageSerial)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndClose)
+        Me.PanelBackground.Controls.Add(Me.btnExit)
+        Me.PanelBackground.Controls.Add(Me.txtRowDesc)
+        Me.PanelBackground.Controls.Add(Me.LabelX2)
+        Me.PanelBackground.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackground.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackground.Name = "PanelBackground"
+        Me.PanelBackground.Size = New System.Drawing.Size(468, 135)
+        Me.PanelBackground.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackground.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.BarBackground
+        Me.PanelBackground.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.BarBackground2
+        Me.PanelBackground.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackground.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackground.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackground.Style.GradientAngle = 90
+        Me.PanelBackground.TabIndex = 0
+        '
+        'LabelX4
+        '
+        Me.LabelX4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX4.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX4.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX4.Location = New System.Drawing.Point(369, 57)
+        Me.LabelX4.Name = "LabelX4"
+        Me.LabelX4.Size = New System.Drawing.Size(12, 23)
+        Me.LabelX4.TabIndex = 14
+        Me.LabelX4.Text = "*"
+        Me.LabelX4.TextAlignment = System.Drawing.StringAlignment.Center
+        '
+        'LabelX3
+        '
+        Me.LabelX3.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX3.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX3.Location = New System.Drawing.Point(106, 7)
+        Me.LabelX3.Name = "LabelX3"
+        Me.LabelX3.Size = New System.Drawing.Size(12, 23)
+        Me.LabelX3.TabIndex = 13
+        Me.LabelX3.Text = "*"
+        Me.LabelX3.TextAlignment = System.Drawing.StringAlignment.Center
+        '
+        'ucfPerson
+        '
+        Me.ucfPerson.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfPerson.BackColor = System.Drawing.Color.Transparent
+        Me.ucfPerson.ButtonEnabled = True
+        Me.ucfPerson.ConnectionString = ""
+        Me.ucfPerson.CurrentLanguage = MelriRia.Enums.Language.Farsi
+        Me.ucfPerson.FieldCode = "RowCode"
+        Me.ucfPerson.FieldCodeCaption = "کد"
+        Me.ucfPerson.FieldDesc = "RowName"
+        Me.ucfPerson.FieldDescCaption = "نام"
+        Me.ucfPerson.FieldId = "RowID"
+        Me.ucfPerson.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfPerson.ID = -1.0R
+        Me.ucfPerson.Location = New System.Drawing.Point(8, 57)
+        Me.ucfPerson.LostFocusAfterSelect = True
+        Me.ucfPerson.Name = "ucfPerson"
+        Me.ucfPerson.OrderByField = "RowID"
+        Me.ucfPerson.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfPerson.ReturnCode = ""
+        Me.ucfPerson.ReturnDesc = ""
+        Me.ucfPerson.ReturnId = -1.0R
+        Me.ucfPerson.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfPerson.Size = New System.Drawing.Size(356, 21)
+        Me.ucfPerson.TabIndex = 7
+        Me.ucfPerson.TableName = "Person"
+        Me.ucfPerson.TextCode = Nothing
+        Me.ucfPerson.txtCodeEnabled = True
+        Me.ucfPerson.WhereClause = ""
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Location = New System.Drawing.Point(387, 57)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(73, 21)
+        Me.LabelX1.TabIndex = 6
+        Me.LabelX1.Text = "دریافت کننده"
+        '
+        'txtChequePrice
+        '
+        Me.txtChequePrice.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtChequePrice.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtChequePrice.Border.Class = "TextBoxBorder"
+        Me.txtChequePrice.FocusHighlightEnabled = True
+        Me.txtChequePrice.Location = New System.Drawing.Point(177, 32)
+        Me.txtChequePrice.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtChequePrice.Name = "txtChequePrice"
+        Me.txtChequePrice.ReadOnly = True
+        Me.txtChequePrice.Size = New System.Drawing.Size(187, 23)
+        Me.txtChequePrice.TabIndex = 5
+        Me.txtChequePrice.TabStop = False
+        '
+        'LabelX16
+        '
+        Me.LabelX16.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX16.Location = New System.Drawing.Point(387, 32)
+        Me.LabelX16.Name = "LabelX16"
+        Me.LabelX16.Size = New System.Drawing.Size(73, 23)
+        Me.LabelX16.TabIndex = 4
+        Me.LabelX16.Text = "مبلغ چک"
+        '
+        'LabelX15
+        '
+        Me.LabelX15.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX15.Location = New System.Drawing.Point(387, 7)
+        Me.LabelX15.Name = "LabelX15"
+        Me.LabelX15.Size = New System.Drawing.Size(73, 23)
+        Me.LabelX15.TabIndex = 0
+        Me.LabelX15.Text = "شماره چک"
+        '
+        'LabelX14
+        '
+        Me.LabelX14.Location = New System.Drawing.Point(124, 7)
+        Me.LabelX14.Name = "LabelX14"
+        Me.LabelX14.Size = New System.Drawing.Size(38, 21)
+        Me.LabelX14.TabIndex = 2
+        Me.LabelX14.Text = "تاریخ"
+        '
+        'ucFDate
+        '
+        Me.ucFDate.BackColor = System.Drawing.Color.Transparent
+        Me.ucFDate.ButtonEnabled = True
+        Me.ucFDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucFDate.Location = New System.Drawing.Point(8, 7)
+        Me.ucFDate.LostFocusAfterSelect = False
+        Me.ucFDate.Name = "ucFDate"
+        Me.ucFDate.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucFDate.Size = New System.Drawing.Size(92, 21)
+        Me.ucFDate.TabIndex = 3
+        Me.ucFDate.TabStop = False
+        Me.ucFDate.Value = "    /  /"
+        '
+        'txtPageSerial
+        '
+        Me.txtPageSerial.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtPageSerial.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtPageSerial.Border.Class = "TextBoxBorder"
+        Me.txtPageSerial.FocusHighlightEnabled = True
+        Me.txtPageSerial.Location = New System.Drawing.Point(177, 7)
+        Me.txtPageSerial.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtPageSerial.Name = "txtPageSerial"
+        Me.txtPageSerial.ReadOnly = True
+        Me.txtPageSerial.Size = New System.Drawing.Size(187, 23)
+        Me.txtPageSerial.TabIndex = 1
+        Me.txtPageSerial.TabStop = False
+        '
+        'btnSaveAndClose
+        '
+        Me.btnSaveAndClose.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndClose.ColorTable = DevComponents.DotNetBar.eButtonColor.Flat
+        Me.btnSaveAndClose.Image = My.Resources.Resources.GraySave
+        Me.btnSaveAndClose.Location = New System.Drawing.Point(263, 107)
+        Me.btnSaveAndClose.Name = "btnSaveAndClose"
+        Me.btnSaveAndClose.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndClose.TabIndex = 10
+        Me.btnSaveAndClose.Text = "ثبت و خروج"
+        Me.btnSaveAndClose.Tooltip = "F3"
+        '
+        'btnExit
+        '
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.Flat
+        Me.btnExit.Image = My.Resources.Resources.GrayArrowLeft16
+        Me.btnExit.Location = New System.Drawing.Point(160, 107)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(101, 23)
+        Me.btnExit.TabIndex = 11
+        Me.btnExit.Text = "خروج"
+        Me.btnExit.Tooltip = "Esc"
+        '
+        'txtRowDesc
+        '
+        Me.txtRowDesc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtRowDesc.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc.FocusHighlightEnabled = True
+        Me.txtRowDesc.Location = New System.Drawing.Point(8, 80)
+        Me.txtRowDesc.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc.Name = "txtRowDesc"
+        Me.txtRowDesc.Size = New System.Drawing.Size(356, 23)
+        Me.txtRowDesc.TabIndex = 9
+        '
+        'LabelX2
+        '
+        Me.LabelX2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX2.Location = New System.Drawing.Point(387, 80)
+        Me.LabelX2.Name = "LabelX2"
+        Me.LabelX2.Size = New System.Drawing.Size(73, 23)
+        Me.LabelX2.TabIndex = 8
+        Me.LabelX2.Text = "توضیحات"
+        '
+        'FrmNewChequeRecD_3
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(468, 135)
+        Me.Controls.Add(Me.PanelBackground)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.KeyPreview = True
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.Name = "FrmNewChequeRecD_3"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "خرج کردن چک دریافتی"
+        Me.PanelBackground.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtPageSerial As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX14 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucFDate As MelriRia.ucFarsiDate
+    Friend WithEvents LabelX15 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX16 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtChequePrice As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfPerson As MelriRia.ucFKSelector
+    Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
+End Class
