@@ -33,7 +33,7 @@ Public Class About
         lblUpdateInfo.Text = ""
 
         Proggram_version = My.Application.Info.Version.ToString
-        Proggram_version_Internet = GetDataFromInternet("http://vendor-site.example/files/posversion.txt")
+        Proggram_version_Internet = GetDataFromInternet(My.Settings.NewVersionUrl)
         lblLastVersionFromWeb.Text = Proggram_version_Internet
         ' A blank or whitespace-only reply counts as a failed fetch.
         If (Proggram_version_Internet.Trim = "") Then

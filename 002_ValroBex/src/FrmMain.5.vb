@@ -126,7 +126,7 @@ Partial Public Class FrmMain
             Try
                 Dim CurrentVersion As String = My.Application.Info.Version.ToString()
 
-                Dim NewVersion As String = GetDataFromInternet("http://www.vendor.example/files/latestversion.txt")
+                Dim NewVersion As String = GetDataFromInternet(My.Settings.NewVersionUrl)
                 ' An empty reply skips the check. Exit Try still falls through to the timer stop
                 ' below.
                 If NewVersion.Trim = "" Then Exit Try
@@ -147,6 +147,20 @@ Partial Public Class FrmMain
         End Try
         Timer_NewVersion.Stop()
         Timer_NewVersion.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' Five minutes after start the program begins its contact with the site: this one-shot timer
+    ''' hands over to Timer_SiteView.
+    ''' </summary>
+    Private Sub Timer_StartInternetCommunication_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer_StartInternetCommunication.Tick
+        Timer_StartInternetCommunication.Stop()
+        Timer_SiteView.Start()
+    End Sub
+
+    ''' <summary>Visits the site (My.Settings.SiteUrl) every five minutes; a failure is ignored.</summary>
+    Private Sub Timer_SiteView_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer_SiteView.Tick
+        GetDataFromInternet(My.Settings.SiteUrl)
     End Sub
 
     Private Sub btnTest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTest.Click

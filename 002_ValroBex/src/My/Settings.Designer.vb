@@ -318,6 +318,24 @@ Namespace My
                 Me("IsFormOwnerActive") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1/files/latestversion.txt")>  _
+        Public ReadOnly Property NewVersionUrl() As String
+            Get
+                Return CType(Me("NewVersionUrl"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1/")>  _
+        Public ReadOnly Property SiteUrl() As String
+            Get
+                Return CType(Me("SiteUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
