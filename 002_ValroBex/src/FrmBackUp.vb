@@ -133,7 +133,7 @@ Public Class FrmBackUp
             ' Timeout is in seconds, so a large database has time to finish.
             Cmd.CommandTimeout = 2000
             Cmd.CommandType = CommandType.Text
-            Cmd.CommandText = "BACKUP DATABASE TordeTixDB TO disk = @BackUpPath"
+            Cmd.CommandText = "BACKUP DATABASE FendebexPOSDB TO disk = @BackUpPath"
             Cmd.Parameters.AddWithValue("@BackUpPath", Me.strBackUpPath)
             Cmd.ExecuteNonQuery()
             Cmd = Nothing
