@@ -41,9 +41,11 @@ Public Class SqlSession
     Private Cn_ As SqliteConnection
     Private InTran_ As Boolean
     Private Vars_ As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+    Private LoginDatabase_ As String
 
     Public Sub New(ByVal database As String)
         Open(database)
+        LoginDatabase_ = Database
     End Sub
 
     ''' <summary>A session on a database file that is not attached (for making it from a script).</summary>
@@ -108,10 +110,9 @@ Public Class SqlSession
         InTran_ = False
     End Sub
 
-    ''' <summary>A pooled connection taken again: a fresh session (temp tables, transaction and variables go).</summary>
+    ''' <summary>A pooled connection taken again: a fresh session (temp tables and transaction go).</summary>
     Public Sub Reset()
-        Open(Database)
-        Vars_.Clear()
+        Open(If(LoginDatabase_, Database))
     End Sub
 
     ''' <summary>Runs a T-SQL script (GO lines split its batches) into a new database file.</summary>
@@ -154,6 +155,8 @@ Public Class SqlSession
     ''' <summary>Runs a batch; stops at the first error, which is the last result.</summary>
     Public Function Execute(ByVal sql As String, ByVal pars As Dictionary(Of String, Object)) As List(Of SqlResult)
         Dim results As New List(Of SqlResult)
+        ' variables live for one batch, as in SQL Server
+        Vars_.Clear()
         If pars IsNot Nothing Then
             For Each kv In pars : Vars_(kv.Key) = kv.Value : Next
         End If
@@ -172,7 +175,7 @@ Public Class SqlSession
     Private Sub RunList(ByVal list As List(Of TSqlStatement), ByVal results As List(Of SqlResult))
         For Each s In list
             If s.Condition IsNot Nothing Then
-                Dim r = Query(TSql.Condition(s.Condition))
+                Dim r = Query(TSql.Condition(s.Condition, AddressOf IsStringVar))
                 RunList(If(Convert.ToInt64(r.Rows(0)(0)) <> 0, s.Body, s.ElseBody), results)
             ElseIf s.Body IsNot Nothing Then
                 RunList(s.Body, results)
@@ -192,13 +195,13 @@ Public Class SqlSession
                 Return
             Case "SET"
                 If toks(1).Kind = "V"c Then
-                    Vars_(toks(1).Text) = Scalar(TSql.Translate(toks.GetRange(3, toks.Count - 3), "SELECT"))
+                    Vars_(toks(1).Text) = Scalar(TSql.Translate(toks.GetRange(3, toks.Count - 3), "SELECT", AddressOf IsStringVar))
                 End If
                 Return
             Case "DECLARE"
                 For Each d In TSql.SplitTop(toks.GetRange(1, toks.Count - 1), ",")
                     Dim eq = d.FindIndex(Function(t) t.Text = "=")
-                    Vars_(d(0).Text) = If(eq < 0, Nothing, Scalar(TSql.Translate(d.GetRange(eq + 1, d.Count - eq - 1), "SELECT")))
+                    Vars_(d(0).Text) = If(eq < 0, Nothing, Scalar(TSql.Translate(d.GetRange(eq + 1, d.Count - eq - 1), "SELECT", AddressOf IsStringVar)))
                 Next
                 Return
             Case "BEGIN", "COMMIT", "ROLLBACK"
@@ -210,7 +213,9 @@ Public Class SqlSession
                 ' ALTER DATABASE (single-user and other options) has nothing to do here
                 If second = "DATABASE" Then Return
             Case "EXEC", "EXECUTE"
-                Dim args = TSql.SplitTop(toks.GetRange(2, toks.Count - 2), ",").Select(Function(a) Scalar(TSql.Translate(a, "SELECT"))).ToList()
+                ' arguments by position or as @name = value, in the procedure's order
+                Dim args = TSql.SplitTop(toks.GetRange(2, toks.Count - 2), ",").Select(
+                    Function(a) Scalar(TSql.Translate(If(a.Count > 2 AndAlso a(0).Kind = "V"c AndAlso a(1).Text = "=", a.Skip(2).ToList(), a), "SELECT"))).ToList()
                 results.AddRange(CallProcedure(toks(1).Name, args))
                 Return
             Case "BACKUP", "RESTORE"
@@ -234,16 +239,20 @@ Public Class SqlSession
                 sel.AddRange(item.Skip(2))
             Next
             sel.AddRange(toks.Skip(fromAt))
-            For Each row In Query(TSql.Translate(sel, Nothing)).Rows
+            For Each row In Query(TSql.Translate(sel, Nothing, AddressOf IsStringVar)).Rows
                 For i = 0 To items.Count - 1 : Vars_(items(i)(0).Text) = row(i) : Next
             Next
             Return
         End If
-        Dim r = Query(TSql.Translate(toks, Nothing))
+        Dim r = Query(TSql.Translate(toks, Nothing, AddressOf IsStringVar))
         r.Command = If(first = "INSERT", &HC3, If(first = "UPDATE", &HC5, If(first = "DELETE", &HC4, If(r.Columns IsNot Nothing, &HC1, 0))))
         If r.Columns Is Nothing AndAlso r.Command = 0 Then Return
         results.Add(r)
     End Sub
+
+    Private Function IsStringVar(ByVal name As String) As Boolean
+        Return Vars_.ContainsKey(name) AndAlso TypeOf Vars_(name) Is String
+    End Function
 
     Private Function Scalar(ByVal sqlite As String) As Object
         Dim r = Query(sqlite)
@@ -335,7 +344,9 @@ Public Class SqlSession
                     c.Type = &H6D : c.Size = 8
                 ElseIf values.Count > 0 AndAlso values.All(Function(v) TypeOf v Is Byte()) Then
                     c.Type = &HA5
-                ElseIf values.Count > 0 AndAlso values.All(Function(v) TypeOf v Is DateTime) Then
+                ElseIf values.Count > 0 AndAlso values.All(Function(v) TypeOf v Is DateTime OrElse
+                        (TypeOf v Is String AndAlso Text.RegularExpressions.Regex.IsMatch(CStr(v), "^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$"))) Then
+                    ' dates computed by the query (GETDATE, DATEADD, MAX of a date) in the stored form
                     c.Type = &H6F : c.Size = 8
                 Else
                     c.Type = &HE7
