@@ -209,7 +209,7 @@ INSERT INTO Fix_AppObject (RowID, RowName) VALUES
   (7025, N'FrmSelectSimpleDoc DeleteRecord'), (7026, N'FrmSelectSimpleDoc DeleteRecord'), (7027, N'FrmSelectSimpleDoc DeleteRecord'), (7028, N'FrmSelectSimpleDoc DeleteRecord'), (7029, N'FrmSelectSimpleDoc DeleteRecord'), (7030, N'FrmSelectSimpleDoc DeleteRecord'),
   (7031, N'FrmSelectSimpleDoc DeleteRecord'), (7032, N'FrmSelectSimpleDoc DeleteRecord'), (7033, N'FrmSelectSimpleDoc DeleteRecord'), (7034, N'FrmSelectUserInfo DeleteRecord'), (7035, N'FrmSelectRoles DeleteRecord'), (7036, N'FrmSelectDiscountGroupPerson DeleteRecord'),
   (7037, N'FrmSelectDiscountGroupGood DeleteRecord'), (7038, N'FrmSelectTaxGroupGood DeleteRecord'), (7039, N'FrmSelectGoodNumPad DeleteRecord'), (7040, N'FrmSelectInvoiceIncrease DeleteRecord'), (7041, N'FrmSelectInvoiceDecrease DeleteRecord'), (8005, N'cboCoffer'),
-  (8009, N'FrmNewManufactureDoc SetUserAccess'), (9001, N'EditOtherUsersRecords'), (9002, N'EditFixedRecords');
+  (8009, N'FrmNewManufactureDoc SetUserAccess'), (9001, N'EditOtherUsersRecords'), (9002, N'EditFixedRecords'), (9003, N'ProductsCards_ShowStock');
 
 
 -- Part 2: documents, cheques, accounting and reports

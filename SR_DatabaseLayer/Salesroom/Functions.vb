@@ -2,6 +2,11 @@ Imports SR_Common
 
 Namespace Salesroom
 
+    ''' <summary>Access codes of actions inside a window (checked with Functions.IsAccess).</summary>
+    Public Enum Access_Actions
+        ProductsCards_ShowStock = 9003 ' the stock shown on the goods cards of an invoice
+    End Enum
+
     ''' <summary>
     ''' Functions the forms call without an object (Functions.IsAccess, or IsAccess where the file
     ''' imports Salesroom): access checks, autocomplete lists, row ids by their unique identifier,
