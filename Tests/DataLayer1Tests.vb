@@ -59,6 +59,7 @@ Public Class DataLayer1Tests
         Dim Dt = U.Select_By_RowID(1)
         Assert.Equal("admin", Value(Dt, "UserLoginName"))
         Assert.True(CBool(Value(Dt, "IsAdmin")))
+        Assert.False(Dt.Columns.Contains("UserLoginPassword"))
 
         Assert.True(InTransaction(Function(Tr, Cn) New Security.UserInfo(Tr, Cn).Update_Password(1, "s3cret")))
         Assert.Equal(-1L, U.Get_RowID("admin", "admin"))

@@ -32,6 +32,20 @@ Namespace Security
             Return Upd(RowID, "RowName", RowName, "UserLoginName", UserLoginName, "RowDesc", RowDesc, "IsAdmin", IsAdmin, "IsActive", IsActive)
         End Function
 
+        ''' <summary>The users, without their password hashes.</summary>
+        Public Shadows Function Select_All(ByVal IsActive As Integer, ByVal Where As String) As DataTable
+            Return WithoutPassword(MyBase.Select_All(IsActive, Where))
+        End Function
+
+        Public Shadows Function Select_By_RowID(ByVal RowID As Int64) As DataTable
+            Return WithoutPassword(MyBase.Select_By_RowID(RowID))
+        End Function
+
+        Private Shared Function WithoutPassword(ByVal Dt As DataTable) As DataTable
+            Dt.Columns.Remove("UserLoginPassword")
+            Return Dt
+        End Function
+
         Public Function Update_Password(ByVal RowID As Int64, ByVal UserLoginPassword As String) As Boolean
             Return Upd(RowID, "UserLoginPassword", PasswordHash(UserLoginPassword))
         End Function
