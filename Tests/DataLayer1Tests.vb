@@ -59,6 +59,7 @@ Public Class DataLayer1Tests
         Dim Dt = U.Select_By_RowID(1)
         Assert.Equal("admin", Value(Dt, "UserLoginName"))
         Assert.True(CBool(Value(Dt, "IsAdmin")))
+        Assert.False(Dt.Columns.Contains("UserLoginPassword"))
 
         Assert.True(InTransaction(Function(Tr, Cn) New Security.UserInfo(Tr, Cn).Update_Password(1, "s3cret")))
         Assert.Equal(-1L, U.Get_RowID("admin", "admin"))
@@ -69,14 +70,18 @@ Public Class DataLayer1Tests
     <Fact>
     Public Sub UserMayUseWhatHisRolesHold()
         Dim UserGuid = Functions.Get_UniqueIdentifier(), RoleGuid = Functions.Get_UniqueIdentifier()
-        Assert.True(InTransaction(Function(Tr, Cn) New Security.UserInfo(Tr, Cn).Insert_("فروشنده", "seller", "1234", "", False, UserGuid) AndAlso
-                                               New Security.Roles(Tr, Cn).Insert_("فروش", "", RoleGuid)))
+        ' As FrmNewUserInfo saves: the new user is looked up by his Guid before the commit, and his settings row added.
+        Assert.True(InTransaction(Function(Tr, Cn)
+                                      If Not New Security.UserInfo(Tr, Cn).Insert_("فروشنده", "seller", "1234", "", False, UserGuid) Then Return False
+                                      Dim NewID = Functions.Get_RowID_By_UniqueIdentifierValue("UserInfo", UserGuid.ToString())
+                                      Return NewID > 1 AndAlso New General.AppUserSettings(Tr, Cn).Insert_(NewID, Guid.NewGuid()) AndAlso New Security.Roles(Tr, Cn).Insert_("فروش", "", RoleGuid)
+                                  End Function))
         Dim UserID = Functions.Get_RowID_By_UniqueIdentifierValue("UserInfo", UserGuid.ToString())
         Dim RoleID = Functions.Get_RowID_By_UniqueIdentifierValue("Roles", RoleGuid.ToString())
-        Assert.True(New General.AppUserSettings().Insert_(UserID, Guid.NewGuid()))
         Assert.False(New Security.UserInfo().IsUnique_UserLoginName("seller", -1))
         Assert.True(New Security.UserInfo().IsUnique_UserLoginName("seller", UserID))
         Assert.Equal(1, New General.AppUserSettings().Select_By_RowID(UserID).Rows.Count)
+        Assert.Equal(1L, CLng(Value(New General.AppUserSettings().Select_By_RowID(UserID), "PrintCount")))
 
         DatabaseHelper.ExecuteCommand(Nothing, Nothing, "INSERT INTO UserInfoRoles (UserInfo_ID, Roles_ID) VALUES (@U, @R); INSERT INTO RolesFix_AppObject (Roles_ID, Fix_AppObject_ID) VALUES (@R, 1009)",
                                       "@U", UserID, "@R", RoleID)
@@ -92,6 +97,7 @@ Public Class DataLayer1Tests
         Assert.Equal("شیفت صبح", Value(New Security.UserInfo().Select_By_RowID(UserID), "RowDesc"))
         Assert.True(New Security.Roles().Delete_(RoleID))
         Assert.True(New Security.UserInfo().Delete_(UserID))
+        Assert.Equal(0, New General.AppUserSettings().Select_By_RowID(UserID).Rows.Count)
         Assert.Equal(0, New Security.UserInfo().Select_All(All, "AND (RowID = " & UserID & ")").Rows.Count)
     End Sub
 
@@ -195,6 +201,9 @@ Public Class DataLayer1Tests
         Assert.True(Codes.Delete_By_Good_ID(Sugar))
         Assert.Equal(-1L, Codes.Get_Good_ID(Active, "626111"))
         Assert.True(G.Delete_(Sweet))
+        Assert.True(G.Delete_(Sugar))                                                ' its units and their codes go with it
+        Assert.Equal(-1L, New GoodMeasureUnitCodingSystems().Get_MeasureUnit_ID(All, "111-10"))
+        Assert.Equal(0, Units.Select_All(Sugar, All, "").Rows.Count)
     End Sub
 
     ''' <summary>V5: the category tree: children of a parent (-1 the top level), their count and the next code under a parent.</summary>
@@ -233,7 +242,8 @@ Public Class DataLayer1Tests
         Dim Usable = Pages.Select_UsablePages(BookID, -1, "")
         Assert.Equal(1, Usable.Rows.Count)
         Assert.Equal(5003L, CLng(Value(Usable, "PageSerial")))
-        Assert.True(Pages.Delete_(BookID))
+        DatabaseHelper.ExecuteCommand(Nothing, Nothing, "DELETE FROM ChequePayH")
+        Assert.True(Book.Delete_(BookID))                                            ' its pages go with it
         Assert.Equal(0, Pages.Select_All(BookID, "").Rows.Count)
     End Sub
 
