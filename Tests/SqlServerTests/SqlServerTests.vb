@@ -143,7 +143,7 @@ Public Class SqlServerTests
             Exec(cn, "INSERT INTO TstPerson (FName, LName, Born) VALUES (N'Ali', N'Rezaei', '2000-01-31')" & vbLf &
                      "INSERT TstPerson (FName, LName, Born) VALUES (N'Sara', N'Ahmadi', '1990-12-01')")
             Exec(cn, "IF NOT EXISTS (SELECT * FROM TstPerson WHERE FName = N'Reza') INSERT INTO TstPerson (FName) VALUES (N'Reza') ELSE DELETE FROM TstPerson")
-            Dim dt = Query(cn, "SELECT TOP 2 FName + N' ' + ISNULL(LName, N'-') AS Full, CONVERT(NVARCHAR(10), Born, 111) AS D, DATEDIFF(day, Born, '2000-02-01') AS Days FROM TstPerson ORDER BY RowID")
+            Dim dt = Query(cn, "SELECT TOP 2 FName + N' ' + ISNULL(LName, N'-') AS Full, CONVERT(NVARCHAR(10), Born, 111) AS D, DATEDIFF(day, Born, '2000-02-01') AS Days FROM TstPerson (nolock) ORDER BY RowID")
             Assert.Equal(2, dt.Rows.Count)
             Assert.Equal("Ali Rezaei", dt.Rows(0)("Full"))
             Assert.Equal("2000/01/31", dt.Rows(0)("D"))

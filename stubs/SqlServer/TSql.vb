@@ -250,6 +250,11 @@ Public Module TSql
                 i += If(toks(i + 2).Text = ".", 3, If(t.Name.Equals("dbo", StringComparison.OrdinalIgnoreCase), 2, 4))
                 Continue While
             End If
+            If t.Text = "(" AndAlso nx.Upper = "NOLOCK" AndAlso i + 2 < toks.Count AndAlso toks(i + 2).Text = ")" Then
+                ' the table hints T (nolock) and T WITH (NOLOCK) are dropped
+                If o.Count > 0 AndAlso o(o.Count - 1).Upper = "WITH" Then o.RemoveAt(o.Count - 1)
+                i += 3 : Continue While
+            End If
             If t.Kind = "S"c AndAlso t.Text.StartsWith("N", StringComparison.OrdinalIgnoreCase) Then
                 o.Add(New TSqlToken("S"c, t.Text.Substring(1))) : i += 1 : Continue While
             End If
