@@ -39,15 +39,6 @@ Namespace AmirSQL
 
     End Module
 
-    Public Module General
-
-        ''' <summary>A new key for a row's UniqueIdentifierValue.</summary>
-        Public Function Get_UniqueIdentifier() As Guid
-            Return Guid.NewGuid
-        End Function
-
-    End Module
-
     ''' <summary>Runs SQL text the caller has built on a connection string of its own.</summary>
     Public Module SQL_Direct
 
