@@ -301,7 +301,13 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>Moves to the first row after startRow whose cell in column matches value.</summary>
         Public Function Find(ByVal column As GridEXColumn, ByVal op As ConditionOperator, ByVal value As Object,
-                             Optional ByVal startRow As Integer = -1, Optional ByVal mode As Janus.Data.SearchMode = Janus.Data.SearchMode.Default) As Boolean
+                             ByVal startRow As Integer, ByVal mode As Janus.Data.SearchMode) As Boolean
+            Return Find(column, op, value, startRow)
+        End Function
+
+        ''' <summary>Moves to the first row after startRow whose cell equals value (the direction is taken as forward).</summary>
+        Public Function Find(ByVal column As GridEXColumn, ByVal op As ConditionOperator, ByVal value As Object,
+                             Optional ByVal startRow As Integer = -1, Optional ByVal direction As Integer = 1) As Boolean
             If column Is Nothing Then Return False
             For i = Math.Max(startRow + 1, 0) To Rows.Count - 1
                 Dim v = GetRow(i).Cells(column.Key).Value
