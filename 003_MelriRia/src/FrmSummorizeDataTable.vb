@@ -27,7 +27,9 @@ Public Class FrmSummorizeDataTable
             cboGroup.Items.Add(C.Caption)
             If C.DataType IsNot GetType(String) AndAlso C.DataType IsNot GetType(Boolean) AndAlso (C.DataType.IsPrimitive OrElse C.DataType Is GetType(Decimal)) Then cboSum.Items.Add(C.Caption)
         Next
-        If cboGroup.Items.Count > 0 Then cboGroup.SelectedIndex = 0
+        ' The first column that is not summed (a name or a kind) is the first grouping.
+        cboGroup.SelectedItem = cboGroup.Items.Cast(Of Object).FirstOrDefault(Function(c) Not cboSum.Items.Contains(c))
+        If cboGroup.SelectedIndex < 0 AndAlso cboGroup.Items.Count > 0 Then cboGroup.SelectedIndex = 0
         If cboSum.Items.Count > 0 Then cboSum.SelectedIndex = 0
     End Sub
 

@@ -41,6 +41,7 @@ Public Class ucFarsiDate
     End Property
 
     Private Sub txtDate_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDate.Validating
+        Tip_.Hide(txtDate)
         If Value.Trim("/"c, " "c) = "" Then Exit Sub
         Dim Err_ As String = AmirLibrary.FarsiDate.Test_Date(Value)
         If Err_ = "" Then Exit Sub

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' An amount box: Value is the amount, shown with its thousands grouped (1,250,000) as the user
-''' types; a leading minus is kept. TextChenged is raised whenever the amount changes.
+''' types; a minus makes it negative. TextChenged is raised whenever the amount changes.
 ''' </summary>
 <System.Drawing.ToolboxBitmap(GetType(ucMoney), "ucMoney.bmp")> _
 Public Class ucMoney
@@ -54,11 +54,11 @@ Public Class ucMoney
         End Set
     End Property
 
-    ''' <summary>Keeps the digits (and a leading minus and one decimal point), regroups them and keeps the caret after the same digit.</summary>
+    ''' <summary>Keeps the digits (and one decimal point; a minus typed anywhere makes the amount negative), regroups them and keeps the caret after the same digit.</summary>
     Private Sub txtMoney_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtMoney.TextChanged
         Dim T As String = txtMoney.Text
         Dim Raw As String = New String(T.Where(Function(c) Char.IsDigit(c) OrElse c = "."c).ToArray)
-        Dim Neg As Boolean = T.TrimStart.StartsWith("-")
+        Dim Neg As Boolean = T.Contains("-")
         Dim Parts() As String = Raw.Split("."c)
         Dim Int_ As String = Parts(0).TrimStart("0"c)
         Dim S As String = If(Neg, "-", "") & If(Int_ = "", "0", Decimal.Parse(Int_).ToString("#,0", Globalization.CultureInfo.InvariantCulture)) & If(Parts.Length > 1, "." & Parts(1), "")
