@@ -158,6 +158,9 @@ CREATE TABLE Fix_Reports (RowID INT PRIMARY KEY, RowName NVARCHAR(200), RowDesc 
 INSERT INTO Fix_Reports (RowID, RowName) VALUES (1, N'چاپ فاکتور سايز A4'), (2, N'چاپ فاکتور سايز A5'), (3, N'چاپ فاکتور فيش پرينت 8 سانتيمتري'),
   (4, N'چاپ فاکتور فيش پرينت 6 سانتيمتري'), (5, N'تگ کالا'), (6, N'بارکد کالا'), (7, N'بارکدهای رزرو شده'), (8, N'چاپ بارکد برای لیبل پرینت');
 
+-- Grid layouts and report definitions the grid toolbar saves per screen (SchemaType tells which)
+CREATE TABLE GridEXSchema (SchemaName NVARCHAR(250) NOT NULL, SchemaType NVARCHAR(20) NOT NULL, SchemaValue NVARCHAR(MAX) NULL, PRIMARY KEY (SchemaName, SchemaType));
+
 -- Seed rows: the administrator (login admin, password admin; the password is kept as its SHA-256
 -- hash) with his settings, the program's settings, and the rows the program starts from.
 INSERT INTO UserInfo (RowName, UserLoginName, UserLoginPassword, IsAdmin, DefinedBySystem, RowUpdateVersion, UniqueIdentifierValue)
