@@ -74,9 +74,14 @@ Namespace Salesroom
                                   "@F1", FDate1, "@F2", FDate2, "@S", Fix_ChequeRecStatus_ID)
         End Function
 
-        ''' <summary>The cheques in a status, of any date.</summary>
+        ''' <summary>The cheques in a status, of any date, each with a Selector box for the user to tick.</summary>
         Public Function Select_All_2(ByVal Fix_ChequeRecStatus_ID As Integer, ByVal Where As String) As DataTable
-            Return SelectRowsJoin("ChequeRecH", Names, Joins, " AND Fix_ChequeRecStatus_ID = @S " & Where, "@S", Fix_ChequeRecStatus_ID)
+            Dim Dt As DataTable = SelectRowsJoin("ChequeRecH", Names, Joins, " AND Fix_ChequeRecStatus_ID = @S " & Where, "@S", Fix_ChequeRecStatus_ID)
+            Dt.Columns.Add("Selector", GetType(Boolean)).DefaultValue = False
+            For Each R As DataRow In Dt.Rows
+                R("Selector") = False
+            Next
+            Return Dt
         End Function
 
         ''' <summary>The due-cheque alarm: cheques still in hand or at the bank whose due date is at most Days away.</summary>

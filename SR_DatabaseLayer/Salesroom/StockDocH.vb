@@ -67,13 +67,13 @@ Namespace Salesroom
 
         Protected Overridable ReadOnly Property Names As String
             Get
-                Return ", W.RowName AS Warehouse_ID_N"
+                Return ", W.RowName AS Warehouse_ID_N, FR.RowName AS Fix_RecordStatusType_ID_N"
             End Get
         End Property
 
         Protected Overridable ReadOnly Property Joins As String
             Get
-                Return " LEFT JOIN Warehouse W ON W.RowID = T.Warehouse_ID"
+                Return " LEFT JOIN Warehouse W ON W.RowID = T.Warehouse_ID LEFT JOIN Fix_RecordStatusType FR ON FR.RowID = T.Fix_RecordStatusType_ID"
             End Get
         End Property
 
@@ -123,13 +123,14 @@ Namespace Salesroom
 
         Protected Overrides ReadOnly Property Names As String
             Get
-                Return ", W1.RowName AS Warehouse_ID_From_N, W2.RowName AS Warehouse_ID_To_N"
+                Return ", W1.RowName AS Warehouse_ID_From_N, W2.RowName AS Warehouse_ID_To_N, FR.RowName AS Fix_RecordStatusType_ID_N"
             End Get
         End Property
 
         Protected Overrides ReadOnly Property Joins As String
             Get
-                Return " LEFT JOIN Warehouse W1 ON W1.RowID = T.Warehouse_ID_From LEFT JOIN Warehouse W2 ON W2.RowID = T.Warehouse_ID_To"
+                Return " LEFT JOIN Warehouse W1 ON W1.RowID = T.Warehouse_ID_From LEFT JOIN Warehouse W2 ON W2.RowID = T.Warehouse_ID_To" &
+                    " LEFT JOIN Fix_RecordStatusType FR ON FR.RowID = T.Fix_RecordStatusType_ID"
             End Get
         End Property
 

@@ -16,9 +16,11 @@ Namespace Salesroom
             MyBase.New(Tr, Cn)
         End Sub
 
-        Private Const Names As String = ", P.RowCode AS Person_ID_C, P.RowName AS Person_ID_N, W.RowName AS Warehouse_ID_N, F2.RowName AS Fix_WhDocType2_ID_N, C.RowName AS Coffer_ID_N"
+        Private Const Names As String = ", P.RowCode AS Person_ID_C, P.RowName AS Person_ID_N, W.RowName AS Warehouse_ID_N, F1.RowName AS Fix_WhDocType1_ID_N, F2.RowName AS Fix_WhDocType2_ID_N," &
+            " C.RowName AS Coffer_ID_N, FD.RowName AS Fix_DiscountType_ID_N, FR.RowName AS Fix_RecordStatusType_ID_N, T.TotalDiscountPrice AS TotalDiscountPriceItems, T.TotalTaxPrice AS TotalTaxPriceItems"
         Private Const Joins As String = " LEFT JOIN Person P ON P.RowID = T.Person_ID LEFT JOIN Warehouse W ON W.RowID = T.Warehouse_ID" &
-            " LEFT JOIN Fix_WhDocType2 F2 ON F2.RowID = T.Fix_WhDocType2_ID LEFT JOIN Coffer C ON C.RowID = T.Coffer_ID"
+            " LEFT JOIN Fix_WhDocType1 F1 ON F1.RowID = T.Fix_WhDocType1_ID LEFT JOIN Fix_WhDocType2 F2 ON F2.RowID = T.Fix_WhDocType2_ID LEFT JOIN Coffer C ON C.RowID = T.Coffer_ID" &
+            " LEFT JOIN Fix_DiscountType FD ON FD.RowID = T.Fix_DiscountType_ID LEFT JOIN Fix_RecordStatusType FR ON FR.RowID = T.Fix_RecordStatusType_ID"
 
         Public Function Insert_(ByVal Fix_WhDocType1_ID As Integer, ByVal Fix_WhDocType2_ID As Integer, ByVal Warehouse_ID As Long, ByVal Fix_DiscountType_ID As Integer,
                                 ByVal Coffer_ID As Long, ByVal Person_ID As Long, ByVal DocNo As Long, ByVal FDate As String, ByVal DiscountPercent As Decimal,
