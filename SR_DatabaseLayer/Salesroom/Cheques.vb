@@ -22,7 +22,7 @@ Namespace Salesroom
 
         Public Function Insert_(ByVal BankName As String, ByVal BranchName As String, ByVal AccountNumber As String, ByVal PageSerial As Long, ByVal Person_ID As Long,
                                 ByVal FDate1 As String, ByVal FDate2 As String, ByVal ChequePrice As Decimal, ByVal Regard As String, ByVal RowDesc As String,
-                                ByVal UniqueIdentifier As String) As Boolean
+                                ByVal UniqueIdentifier As Object) As Boolean
             Try
                 InsertDoc("ChequeRecH", UniqueIdentifier, "FinancialYear_ID", FinancialYear_ID(), "BankName", BankName, "BranchName", BranchName, "AccountNumber", AccountNumber,
                           "PageSerial", PageSerial, "Person_ID", Person_ID, "FDate1", FDate1, "FDate2", FDate2, "MDate1", MDate(FDate1), "MDate2", MDate(FDate2),
@@ -108,7 +108,7 @@ Namespace Salesroom
         End Sub
 
         Public Function Insert_(ByVal ChequeRecH_ID As Long, ByVal Fix_ChequeRecStatus_ID As Integer, ByVal Person_ID As Long, ByVal BankAccount_ID As Long,
-                                ByVal Coffer_ID As Long, ByVal FDate As String, ByVal RowDesc As String, ByVal UniqueIdentifier As String) As Boolean
+                                ByVal Coffer_ID As Long, ByVal FDate As String, ByVal RowDesc As String, ByVal UniqueIdentifier As Object) As Boolean
             Try
                 InsertDoc("ChequeRecD", UniqueIdentifier, "ChequeRecH_ID", ChequeRecH_ID, "Fix_ChequeRecStatus_ID", Fix_ChequeRecStatus_ID, "Person_ID", Person_ID,
                           "BankAccount_ID", BankAccount_ID, "Coffer_ID", Coffer_ID, "FDate", FDate, "RowDesc", RowDesc)
@@ -186,7 +186,7 @@ Namespace Salesroom
             " LEFT JOIN Fix_ChequePayStatus FS ON FS.RowID = T.Fix_ChequePayStatus_ID LEFT JOIN Fix_RecordStatusType FR ON FR.RowID = T.Fix_RecordStatusType_ID"
 
         Public Function Insert_(ByVal ChequeBookPage_ID As Long, ByVal Person_ID As Long, ByVal FDate1 As String, ByVal FDate2 As String, ByVal ChequePrice As Decimal,
-                                ByVal Regard As String, ByVal RowDesc As String, ByVal UniqueIdentifier As String) As Boolean
+                                ByVal Regard As String, ByVal RowDesc As String, ByVal UniqueIdentifier As Object) As Boolean
             Try
                 InsertDoc("ChequePayH", UniqueIdentifier, "FinancialYear_ID", FinancialYear_ID(), "ChequeBookPage_ID", ChequeBookPage_ID, "Person_ID", Person_ID,
                           "FDate1", FDate1, "FDate2", FDate2, "MDate1", MDate(FDate1), "MDate2", MDate(FDate2), "ChequePrice", ChequePrice, "Regard", Regard,
@@ -259,7 +259,7 @@ Namespace Salesroom
             MyBase.New(Tr, Cn)
         End Sub
 
-        Public Function Insert_(ByVal ChequePayH_ID As Long, ByVal Fix_ChequePayStatus_ID As Integer, ByVal FDate As String, ByVal RowDesc As String, ByVal UniqueIdentifier As String) As Boolean
+        Public Function Insert_(ByVal ChequePayH_ID As Long, ByVal Fix_ChequePayStatus_ID As Integer, ByVal FDate As String, ByVal RowDesc As String, ByVal UniqueIdentifier As Object) As Boolean
             Try
                 InsertDoc("ChequePayD", UniqueIdentifier, "ChequePayH_ID", ChequePayH_ID, "Fix_ChequePayStatus_ID", Fix_ChequePayStatus_ID, "FDate", FDate, "RowDesc", RowDesc)
                 Return True

@@ -30,15 +30,16 @@ Public MustInherit Class DocObject
     End Function
 
     ''' <summary>Inserts a row with the common columns and the given unique identifier (a new one when empty); returns its RowID.</summary>
-    Protected Function InsertDoc(ByVal TableName As String, ByVal UniqueIdentifier As String, ByVal ParamArray NameValues() As Object) As Long
+    Protected Function InsertDoc(ByVal TableName As String, ByVal UniqueIdentifier As Object, ByVal ParamArray NameValues() As Object) As Long
         Dim Names As String = "", Values As String = "", P As New List(Of Object)
         For i As Integer = 0 To NameValues.Length - 2 Step 2
             Names &= NameValues(i) & ", "
             Values &= "@" & NameValues(i) & ", "
             P.Add("@" & NameValues(i)) : P.Add(NameValues(i + 1))
         Next
-        If String.IsNullOrEmpty(UniqueIdentifier) Then UniqueIdentifier = Guid.NewGuid().ToString()
-        P.AddRange(New Object() {"@UserID_", PublicVariables.CurrentUserInfo_.RowID, "@FDate_", FDateNow(), "@FTime_", FTimeNow(), "@Guid_", UniqueIdentifier})
+        Dim Uid As String = If(UniqueIdentifier Is Nothing, "", UniqueIdentifier.ToString())
+        If Uid = "" Then Uid = Guid.NewGuid().ToString()
+        P.AddRange(New Object() {"@UserID_", PublicVariables.CurrentUserInfo_.RowID, "@FDate_", FDateNow(), "@FTime_", FTimeNow(), "@Guid_", Uid})
         Return CLng(Scalar("INSERT INTO " & TableName & " (" & Names & "InsertedBy, FDateInsert, FTimeInsert, InsertServerDateTime, RowUpdateVersion, UniqueIdentifierValue, IsSend) VALUES (" &
                            Values & "@UserID_, @FDate_, @FTime_, GETDATE(), 1, @Guid_, 0); SELECT SCOPE_IDENTITY()", P.ToArray()))
     End Function

@@ -23,7 +23,7 @@ Namespace Salesroom
         Public Function Insert_(ByVal Fix_SimpleDocType_ID As Integer, ByVal DocNo As Long, ByVal FDate As String, ByVal DocPrice As Decimal, ByVal AccID_Debtor As Long,
                                 ByVal AccID_Creditor As Long, Optional ByVal Regard As String = "", Optional ByVal RowDesc As String = "", Optional ByVal UniqueIdentifier As Object = "") As Boolean
             Try
-                InsertDoc("SimpleDoc", UniqueIdentifier.ToString(), "FinancialYear_ID", FinancialYear_ID(), "Fix_SimpleDocType_ID", Fix_SimpleDocType_ID, "DocNo", DocNo, "FDate", FDate,
+                InsertDoc("SimpleDoc", UniqueIdentifier, "FinancialYear_ID", FinancialYear_ID(), "Fix_SimpleDocType_ID", Fix_SimpleDocType_ID, "DocNo", DocNo, "FDate", FDate,
                           "MDate", MDate(FDate), "DocPrice", DocPrice, "AccID_Debtor", AccID_Debtor, "AccID_Creditor", AccID_Creditor, "Regard", Regard, "RowDesc", RowDesc)
                 Return True
             Catch

@@ -27,7 +27,7 @@ Namespace Salesroom
                                 ByVal DiscountPrice As Decimal, ByVal SettlePrice As Decimal, ByVal RowDesc As String, ByVal TaxPercent As Decimal, ByVal TaxPrice As Decimal,
                                 ByVal TotalPrice As Decimal, ByVal TotalDiscountPrice As Decimal, ByVal TotalTaxPrice As Decimal, ByVal PayablePrice As Decimal,
                                 ByVal ReferenceValue As String, ByVal TotalIncreasePrice As Decimal, ByVal TotalDecreasePrice As Decimal,
-                                ByVal TotalQuantityInUnitPrice As Decimal, ByVal UniqueIdentifier As String) As Boolean
+                                ByVal TotalQuantityInUnitPrice As Decimal, ByVal UniqueIdentifier As Object) As Boolean
             Try
                 InsertDoc("WhDocH", UniqueIdentifier, "FinancialYear_ID", FinancialYear_ID(), "Fix_WhDocType1_ID", Fix_WhDocType1_ID, "Fix_WhDocType2_ID", Fix_WhDocType2_ID,
                           "Warehouse_ID", Warehouse_ID, "Fix_DiscountType_ID", Fix_DiscountType_ID, "Coffer_ID", Coffer_ID, "Person_ID", Person_ID, "DocNo", DocNo,

@@ -21,7 +21,7 @@ Namespace Temporary
                                 ByVal SettlePrice As Decimal, ByVal RowDesc As String, ByVal TaxPercent As Decimal, ByVal TaxPrice As Decimal, ByVal TotalPrice As Decimal,
                                 ByVal TotalDiscountPrice As Decimal, ByVal TotalTaxPrice As Decimal, ByVal PayablePrice As Decimal, ByVal UniqueIdentifier As Guid) As Boolean
             Try
-                InsertDoc("WhDocHTemp", UniqueIdentifier.ToString(), "Fix_WhDocHTempType_ID", 1, "Fix_WhDocType1_ID", Fix_WhDocType1_ID, "Fix_WhDocType2_ID", Fix_WhDocType2_ID,
+                InsertDoc("WhDocHTemp", UniqueIdentifier, "Fix_WhDocHTempType_ID", 1, "Fix_WhDocType1_ID", Fix_WhDocType1_ID, "Fix_WhDocType2_ID", Fix_WhDocType2_ID,
                           "Warehouse_ID", Warehouse_ID, "Fix_DiscountType_ID", Fix_DiscountType_ID, "Person_ID", Person_ID, "DocNo", DocNo, "FDate", FDate,
                           "DiscountPercent", DiscountPercent, "DiscountPrice", DiscountPrice, "SettlePrice", SettlePrice, "RowDesc", RowDesc, "TaxPercent", TaxPercent,
                           "TaxPrice", TaxPrice, "TotalPrice", TotalPrice, "TotalDiscountPrice", TotalDiscountPrice, "TotalTaxPrice", TotalTaxPrice, "PayablePrice", PayablePrice)
