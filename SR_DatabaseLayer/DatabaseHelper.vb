@@ -121,7 +121,22 @@ Public MustInherit Class DBObject
     Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
         Me.Tr = Tr
         Me.Cn = Cn
+        LastTransaction_ = Tr
     End Sub
+
+    <ThreadStatic> Private Shared LastTransaction_ As SqlTransaction
+
+    ''' <summary>
+    ''' The transaction a form opened last on this thread while it is still open, else Nothing. A
+    ''' form looks a row it has just inserted up again (Functions.Get_RowID_By_UniqueIdentifierValue)
+    ''' before it commits; the lookup reads inside that transaction so that it sees the row.
+    ''' </summary>
+    Public Shared ReadOnly Property OpenTransaction() As SqlTransaction
+        Get
+            If LastTransaction_ IsNot Nothing AndAlso LastTransaction_.Connection Is Nothing Then LastTransaction_ = Nothing
+            Return LastTransaction_
+        End Get
+    End Property
 
     Protected Function Table(ByVal Sql As String, ByVal ParamArray Params() As Object) As DataTable
         Return GetDataTable(Tr, Cn, Sql, Params)
@@ -137,14 +152,14 @@ Public MustInherit Class DBObject
 
     ''' <summary>
     ''' Inserts a row with the given name / value pairs and the common columns; returns the new
-    ''' RowID.
+    ''' RowID. A row given no unique identifier (or an empty one) gets a new one.
     ''' </summary>
     Protected Function InsertRow(ByVal TableName As String, ByVal ParamArray NameValues() As Object) As Int64
         Dim Names As String = "", Values As String = "", P As New List(Of Object)
         For i As Integer = 0 To NameValues.Length - 2 Step 2
             Names &= NameValues(i) & ", "
             Values &= "@" & NameValues(i) & ", "
-            P.Add("@" & NameValues(i)) : P.Add(NameValues(i + 1))
+            P.Add("@" & NameValues(i)) : P.Add(If(Guid.Empty.Equals(NameValues(i + 1)), Guid.NewGuid(), NameValues(i + 1)))
         Next
         If Not P.Contains("@UniqueIdentifierValue") Then
             Names &= "UniqueIdentifierValue, " : Values &= "@UniqueIdentifierValue, "

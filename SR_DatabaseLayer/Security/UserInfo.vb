@@ -11,6 +11,12 @@ Namespace Security
             MyBase.New(Tr, Cn)
         End Sub
 
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"AppUserSettings WHERE UserInfo_ID = @RowID", "UserInfoRoles WHERE UserInfo_ID = @RowID"}
+            End Get
+        End Property
+
         Friend Shared Function PasswordHash(ByVal Password As String) As String
             Using H As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
                 Return BitConverter.ToString(H.ComputeHash(Text.Encoding.UTF8.GetBytes(Password))).Replace("-", "").ToLower()
@@ -24,6 +30,20 @@ Namespace Security
 
         Public Function Update_(ByVal RowID As Int64, ByVal RowName As String, ByVal UserLoginName As String, ByVal RowDesc As String, ByVal IsAdmin As Boolean, ByVal IsActive As Boolean) As Boolean
             Return Upd(RowID, "RowName", RowName, "UserLoginName", UserLoginName, "RowDesc", RowDesc, "IsAdmin", IsAdmin, "IsActive", IsActive)
+        End Function
+
+        ''' <summary>The users, without their password hashes.</summary>
+        Public Shadows Function Select_All(ByVal IsActive As Integer, ByVal Where As String) As DataTable
+            Return WithoutPassword(MyBase.Select_All(IsActive, Where))
+        End Function
+
+        Public Shadows Function Select_By_RowID(ByVal RowID As Int64) As DataTable
+            Return WithoutPassword(MyBase.Select_By_RowID(RowID))
+        End Function
+
+        Private Shared Function WithoutPassword(ByVal Dt As DataTable) As DataTable
+            Dt.Columns.Remove("UserLoginPassword")
+            Return Dt
         End Function
 
         Public Function Update_Password(ByVal RowID As Int64, ByVal UserLoginPassword As String) As Boolean
@@ -50,6 +70,12 @@ Namespace Security
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
             MyBase.New(Tr, Cn)
         End Sub
+
+        Protected Overrides ReadOnly Property Owned() As String()
+            Get
+                Return New String() {"UserInfoRoles WHERE Roles_ID = @RowID", "RolesFix_AppObject WHERE Roles_ID = @RowID"}
+            End Get
+        End Property
 
         Public Overloads Function Insert_(ByVal RowName As String, ByVal RowDesc As String, ByVal UniqueIdentifierValue As Guid) As Boolean
             Return Ins("RowName", RowName, "RowDesc", RowDesc, "UniqueIdentifierValue", UniqueIdentifierValue)
