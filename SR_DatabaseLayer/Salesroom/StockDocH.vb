@@ -12,6 +12,10 @@ Namespace Salesroom
 
         Private ReadOnly Name As String, PublishH As Integer
 
+        Protected Sub New(ByVal Name As String, ByVal PublishH As Integer)
+            Me.Name = Name : Me.PublishH = PublishH
+        End Sub
+
         Protected Sub New(ByVal Name As String, ByVal PublishH As Integer, ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
             MyBase.New(Tr, Cn)
             Me.Name = Name : Me.PublishH = PublishH
@@ -92,7 +96,7 @@ Namespace Salesroom
         Inherits StockDocH
 
         Public Sub New()
-            MyBase.New("Manufacture", 19, Nothing, Nothing)
+            MyBase.New("Manufacture", 19)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
@@ -114,7 +118,7 @@ Namespace Salesroom
         Inherits StockDocH
 
         Public Sub New()
-            MyBase.New("Shift", 25, Nothing, Nothing)
+            MyBase.New("Shift", 25)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
@@ -149,7 +153,7 @@ Namespace Salesroom
         Inherits StockDocH
 
         Public Sub New()
-            MyBase.New("WarehouseComputation", 30, Nothing, Nothing)
+            MyBase.New("WarehouseComputation", 30)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
