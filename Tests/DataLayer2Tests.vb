@@ -103,6 +103,20 @@ Public Class DataLayer2Tests
         Assert.Equal(0D, Functions.Get_LastRemainderAcc2(Enums.Fix_Acc2Type.Coffer, Coffer, Enums.RemainderType.Debtor))
     End Sub
 
+    ''' <summary>V23: a sale return paid in cash is checked against the coffer inside its own save (FrmNewWhDoc): 2000 paid from the 1050 the sale left shows -950, and the rolled-back save leaves 1050.</summary>
+    <Fact>
+    Public Sub SaleReturnPaidBeyondTheCofferShowsNegativeInsideTheSave()
+        Using Cn = OpenConnection()
+            Dim Tr = Cn.BeginTransaction()
+            Dim H As New WhDocH(Tr, Cn)
+            Assert.True(H.Insert_(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.SaleReturn, Warehouse, 0, Coffer, Person, 1, Day2, 0, 0, 2000, "", 0, 0, 2000, 0, 0, 2000, "", 0, 0, 2000, ""))
+            Assert.True(New AutoDoc(Tr, Cn).Invoice(H.Get_RowID(1, Enums.Fix_WhDocType2.SaleReturn)))
+            Assert.Equal(-950D, Functions.Get_LastRemainderAcc2(Enums.Fix_Acc2Type.Coffer, Coffer, Enums.RemainderType.Creditor))
+            Tr.Rollback()
+        End Using
+        Assert.Equal(1050D, Functions.Get_LastRemainderAcc2(Enums.Fix_Acc2Type.Coffer, Coffer, Enums.RemainderType.Creditor))
+    End Sub
+
     ''' <summary>V32: a cheque of 500 received from the person, then cashed into the coffer (FrmNewChequeRecD_1's steps); undoing the change puts it back in hand.</summary>
     <Fact>
     Public Sub ChequeReceivedIsCashedThroughItsStatusChange()

@@ -2,11 +2,13 @@ Imports SR_Common
 
 Namespace Salesroom
 
-    ''' <summary>Stock and account remainders, each read on a connection of its own.</summary>
+    ''' <summary>Stock and account remainders.</summary>
     Partial Public Module Functions
 
+        ''' <summary>A sum, read inside the form's open transaction if any, so that a document being saved counts.</summary>
         Private Function Value(ByVal Sql As String, ByVal ParamArray Params() As Object) As Decimal
-            Dim V As Object = ExecuteScalar(Nothing, Nothing, Sql, Params)
+            Dim Tr As SqlClient.SqlTransaction = DBObject.OpenTransaction
+            Dim V As Object = ExecuteScalar(Tr, If(Tr Is Nothing, Nothing, Tr.Connection), Sql, Params)
             Return If(V Is Nothing, 0D, CDec(V))
         End Function
 
