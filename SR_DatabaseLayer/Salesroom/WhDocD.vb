@@ -60,6 +60,23 @@ Namespace Salesroom
                               " FROM WarehouseComputationDocD WHERE WarehouseComputationDocH_ID = @ID AND CalculatedInputValue > 0", "@ID", WarehouseComputationDocH_ID)
         End Function
 
+        ''' <summary>A line of an invoice brought over from the older version: its quantities in and out at a unit price, in the unit given.</summary>
+        Public Function Insert_Melvetia_Convert(ByVal WhDocH_ID As Long, ByVal Good_ID As Long, ByVal MeasureUnit_ID As Long, ByVal Fix_DiscountType_ID As Integer,
+                                                ByVal InputValue As Decimal, ByVal OutputValue As Decimal, ByVal UnitPrice As Decimal, ByVal DiscountPercent As Decimal,
+                                                ByVal DiscountPrice As Decimal, ByVal TaxPercent As Decimal, ByVal TaxPrice As Decimal, ByVal RowDesc As String) As Boolean
+            Try
+                Dim Price As Decimal = (InputValue + OutputValue) * UnitPrice
+                InsertDoc("WhDocD", "", "FinancialYear_ID", FinancialYear_ID(), "WhDocH_ID", WhDocH_ID, "Good_ID", Good_ID, "MeasureUnit_ID", MeasureUnit_ID,
+                          "Main_MeasureUnit_ID", MeasureUnit_ID, "Fix_DiscountType_ID", Fix_DiscountType_ID, "InputValue", InputValue, "CalculatedInputValue", InputValue,
+                          "OutputValue", OutputValue, "CalculatedOutputValue", OutputValue, "UnitPrice", UnitPrice, "QuantityInUnitPrice", Price,
+                          "TotalPrice", Price - DiscountPrice + TaxPrice, "DiscountPercent", DiscountPercent, "DiscountPrice", DiscountPrice, "TaxPercent", TaxPercent,
+                          "TaxPrice", TaxPrice, "RowDesc", RowDesc)
+                Return True
+            Catch
+                Return Fail("WhDocD.Insert_Melvetia_Convert")
+            End Try
+        End Function
+
         ''' <summary>Adds (Sign 1) or takes back (Sign -1) what a document's lines move to the stock of its warehouse.</summary>
         Private Function MoveStock(ByVal Where As String, ByVal WhDocH_ID As Long, ByVal Sign As Integer) As Boolean
             Const Lines As String = " FROM WhDocD D INNER JOIN WhDocH H ON H.RowID = D.WhDocH_ID WHERE D.WhDocH_ID = @ID"
