@@ -210,9 +210,9 @@ Namespace Salesroom
 
         ''' <summary>The count and sum of the invoices of a type a day (Length 10 of the date) or a month (Length 7).</summary>
         Private Function InvoiceSums(ByVal Length As Integer, ByVal FDate1 As String, ByVal FDate2 As String, ByVal Fix_WhDocType2_ID As Integer, ByVal Where As String) As DataTable
-            Return Report("SELECT SUBSTRING(H.FDate, 1, @L) AS FDate, COUNT(*) AS CountRecords, SUM(H.PayablePrice) AS PayablePrice FROM WhDocH H" &
-                          " WHERE H.FDate BETWEEN @F1 AND @F2 AND " & Invoices & " GROUP BY SUBSTRING(H.FDate, 1, @L)", Where & " ORDER BY FDate",
-                          "@L", Length, "@F1", FDate1, "@F2", FDate2, "@T", Fix_WhDocType2_ID)
+            Return Report("SELECT SUBSTRING(H.FDate, 1, " & Length & ") AS FDate, COUNT(*) AS CountRecords, SUM(H.PayablePrice) AS PayablePrice FROM WhDocH H" &
+                          " WHERE H.FDate BETWEEN @F1 AND @F2 AND " & Invoices & " GROUP BY SUBSTRING(H.FDate, 1, " & Length & ")", Where & " ORDER BY FDate",
+                          "@F1", FDate1, "@F2", FDate2, "@T", Fix_WhDocType2_ID)
         End Function
 
         Public Function WhDocH_DailySum(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Fix_WhDocType2_ID As Integer, ByVal Where As String) As DataTable
@@ -237,9 +237,9 @@ Namespace Salesroom
 
         ''' <summary>The count and sum of the simple documents of a kind a day (Length 10) or a month (Length 7).</summary>
         Private Function SimpleDocSums(ByVal Length As Integer, ByVal FDate1 As String, ByVal FDate2 As String, ByVal Fix_SimpleDocType_ID As Integer, ByVal Where As String) As DataTable
-            Return Report("SELECT SUBSTRING(S.FDate, 1, @L) AS FDate, MAX(F.RowName) AS DocType, COUNT(*) AS CountRecords, SUM(S.DocPrice) AS DocPrice FROM SimpleDoc S" &
+            Return Report("SELECT SUBSTRING(S.FDate, 1, " & Length & ") AS FDate, MAX(F.RowName) AS DocType, COUNT(*) AS CountRecords, SUM(S.DocPrice) AS DocPrice FROM SimpleDoc S" &
                           " LEFT JOIN Fix_SimpleDocType F ON F.RowID = S.Fix_SimpleDocType_ID WHERE S.FDate BETWEEN @F1 AND @F2 AND (S.Fix_SimpleDocType_ID = @T OR @T <= 0)" &
-                          " GROUP BY SUBSTRING(S.FDate, 1, @L)", Where & " ORDER BY FDate", "@L", Length, "@F1", FDate1, "@F2", FDate2, "@T", Fix_SimpleDocType_ID)
+                          " GROUP BY SUBSTRING(S.FDate, 1, " & Length & ")", Where & " ORDER BY FDate", "@F1", FDate1, "@F2", FDate2, "@T", Fix_SimpleDocType_ID)
         End Function
 
         Public Function SimpleDoc_DailySum(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Fix_SimpleDocType_ID As Integer, ByVal Where As String) As DataTable
