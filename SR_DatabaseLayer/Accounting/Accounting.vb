@@ -225,12 +225,15 @@ Namespace Accounting
         Public Function PersonRemainder(ByVal Person_ID As Long) As Boolean
             Try
                 Dim R As DataRow = Table("SELECT * FROM Person WHERE RowID = @ID", "@ID", Person_ID).Rows(0)
+                Dim Kind As Integer = CInt(If(IsDBNull(R("Fix_PersonRemainderType_ID")), 0, R("Fix_PersonRemainderType_ID")))
+                If (Kind <> 1 AndAlso Kind <> 2) OrElse CDec(R("RemainderTot")) = 0 Then Return New DocH(Tr, Cn).Delete_2(9, Person_ID)
                 Dim FDate As Object = If(IsDBNull(R("FDate")) OrElse R("FDate").ToString() = "", FDateNow(), R("FDate"))
                 Dim D As Long = NewDoc(9, Person_ID, FDate, "مانده اول دوره " & R("RowName").ToString())
-                Select Case CInt(If(IsDBNull(R("Fix_PersonRemainderType_ID")), 3, R("Fix_PersonRemainderType_ID")))
-                    Case 1 : Pair(D, 5, 1, Person_ID, 11, 0, Nothing, CDec(R("RemainderTot")), "")
-                    Case 2 : Pair(D, 11, 0, Nothing, 5, 1, Person_ID, CDec(R("RemainderTot")), "")
-                End Select
+                If Kind = 1 Then
+                    Pair(D, 5, 1, Person_ID, 11, 0, Nothing, CDec(R("RemainderTot")), "")
+                Else
+                    Pair(D, 11, 0, Nothing, 5, 1, Person_ID, CDec(R("RemainderTot")), "")
+                End If
                 Return True
             Catch
                 Return Fail("AutoDoc.PersonRemainder")
