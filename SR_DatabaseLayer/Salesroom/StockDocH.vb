@@ -12,6 +12,10 @@ Namespace Salesroom
 
         Private ReadOnly Name As String, PublishH As Integer
 
+        Protected Sub New(ByVal Name As String, ByVal PublishH As Integer)
+            Me.Name = Name : Me.PublishH = PublishH
+        End Sub
+
         Protected Sub New(ByVal Name As String, ByVal PublishH As Integer, ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
             MyBase.New(Tr, Cn)
             Me.Name = Name : Me.PublishH = PublishH
@@ -67,13 +71,13 @@ Namespace Salesroom
 
         Protected Overridable ReadOnly Property Names As String
             Get
-                Return ", W.RowName AS Warehouse_ID_N"
+                Return ", W.RowName AS Warehouse_ID_N, FR.RowName AS Fix_RecordStatusType_ID_N"
             End Get
         End Property
 
         Protected Overridable ReadOnly Property Joins As String
             Get
-                Return " LEFT JOIN Warehouse W ON W.RowID = T.Warehouse_ID"
+                Return " LEFT JOIN Warehouse W ON W.RowID = T.Warehouse_ID LEFT JOIN Fix_RecordStatusType FR ON FR.RowID = T.Fix_RecordStatusType_ID"
             End Get
         End Property
 
@@ -92,7 +96,7 @@ Namespace Salesroom
         Inherits StockDocH
 
         Public Sub New()
-            MyBase.New("Manufacture", 19, Nothing, Nothing)
+            MyBase.New("Manufacture", 19)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
@@ -114,7 +118,7 @@ Namespace Salesroom
         Inherits StockDocH
 
         Public Sub New()
-            MyBase.New("Shift", 25, Nothing, Nothing)
+            MyBase.New("Shift", 25)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
@@ -123,13 +127,14 @@ Namespace Salesroom
 
         Protected Overrides ReadOnly Property Names As String
             Get
-                Return ", W1.RowName AS Warehouse_ID_From_N, W2.RowName AS Warehouse_ID_To_N"
+                Return ", W1.RowName AS Warehouse_ID_From_N, W2.RowName AS Warehouse_ID_To_N, FR.RowName AS Fix_RecordStatusType_ID_N"
             End Get
         End Property
 
         Protected Overrides ReadOnly Property Joins As String
             Get
-                Return " LEFT JOIN Warehouse W1 ON W1.RowID = T.Warehouse_ID_From LEFT JOIN Warehouse W2 ON W2.RowID = T.Warehouse_ID_To"
+                Return " LEFT JOIN Warehouse W1 ON W1.RowID = T.Warehouse_ID_From LEFT JOIN Warehouse W2 ON W2.RowID = T.Warehouse_ID_To" &
+                    " LEFT JOIN Fix_RecordStatusType FR ON FR.RowID = T.Fix_RecordStatusType_ID"
             End Get
         End Property
 
@@ -148,7 +153,7 @@ Namespace Salesroom
         Inherits StockDocH
 
         Public Sub New()
-            MyBase.New("WarehouseComputation", 30, Nothing, Nothing)
+            MyBase.New("WarehouseComputation", 30)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
