@@ -161,6 +161,14 @@ INSERT INTO Fix_Reports (RowID, RowName) VALUES (1, N'چاپ فاکتور ساي
 -- Grid layouts and report definitions the grid toolbar saves per screen (SchemaType tells which)
 CREATE TABLE GridEXSchema (SchemaName NVARCHAR(250) NOT NULL, SchemaType NVARCHAR(20) NOT NULL, SchemaValue NVARCHAR(MAX) NULL, PRIMARY KEY (SchemaName, SchemaType));
 
+-- The menu screen and desktop (GN_FrmMenu): a tree of items under the root 1; Function_RowID is the
+-- command an item runs (General.GN_MenuClickEvent)
+CREATE TABLE GN_Menue (RowID BIGINT PRIMARY KEY, Parent_ID BIGINT, RowName NVARCHAR(100), Function_RowID BIGINT NOT NULL DEFAULT 0, OrderNo INT NOT NULL DEFAULT 0);
+INSERT INTO GN_Menue (RowID, Parent_ID, RowName, Function_RowID, OrderNo) VALUES
+  (1, NULL, N'منوی اصلی', 0, 0), (2, 1, N'فاکتورها', 0, 1),
+  (3, 2, N'فاکتور خرید', 20100100, 1), (4, 2, N'فاکتور فروش', 20100101, 2),
+  (5, 2, N'برگشت از خرید', 20100102, 3), (6, 2, N'برگشت از فروش', 20100103, 4);
+
 -- Seed rows: the administrator (login admin, password admin; the password is kept as its SHA-256
 -- hash) with his settings, the program's settings, and the rows the program starts from.
 INSERT INTO UserInfo (RowName, UserLoginName, UserLoginPassword, IsAdmin, DefinedBySystem, RowUpdateVersion, UniqueIdentifierValue)
