@@ -36,6 +36,7 @@ case "${1:-}" in
     cd "$ROOT/bin/AttachDB" && mono AttachDB.exe
     ;;
   valrobex)
+    build
     server
     cd "$ROOT/bin/ValroBex" && mono ValroBex.exe
     ;;

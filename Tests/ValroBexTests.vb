@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Xunit
 Imports SR_Common
 
@@ -10,34 +9,17 @@ Imports SR_Common
 Public Class ValroBexTests
     Implements IDisposable
 
-    Private Shared ReadOnly CnField As FieldInfo = GetType(PublicVariables).GetField("CnString_", BindingFlags.NonPublic Or BindingFlags.Static)
-    Private ReadOnly SavedCn As Object = CnField.GetValue(Nothing)
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-
-    Public Sub New()
-        CnField.SetValue(Nothing, TestServer.NewDatabase())
-    End Sub
+    Private ReadOnly SavedCn As Object = Ui.UseNewDatabase()
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        CnField.SetValue(Nothing, SavedCn)
+        Ui.UseDatabase(SavedCn)
     End Sub
 
-    ''' <summary>Types into one of the form's boxes and presses its login button, closing the message it shows; the captions of the messages shown.</summary>
+    ''' <summary>Types into the form's boxes and presses its login button; the captions of the messages shown.</summary>
     Private Shared Function Login(ByVal F As ValroBex.FrmLogin, ByVal Name As String, ByVal Password As String) As List(Of String)
-        CType(GetType(ValroBex.FrmLogin).GetProperty("txtUserLoginName", Flags).GetValue(F), Control).Text = Name
-        CType(GetType(ValroBex.FrmLogin).GetProperty("txtUserLoginPassword", Flags).GetValue(F), Control).Text = Password
-        Dim Shown As New List(Of String)
-        Using T As New Timer With {.Interval = 50}
-            AddHandler T.Tick, Sub()
-                                   For Each M As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot F).ToList()
-                                       Shown.Add(M.Text)
-                                       M.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            GetType(ValroBex.FrmLogin).GetMethod("btnLogin_Click", Flags).Invoke(F, {Nothing, EventArgs.Empty})
-        End Using
-        Return Shown
+        CType(Ui.Member(F, "txtUserLoginName"), Control).Text = Name
+        CType(Ui.Member(F, "txtUserLoginPassword"), Control).Text = Password
+        Return Ui.Press(F, "btnLogin_Click").Select(Function(m) m.Split(":"c)(0)).ToList()
     End Function
 
     ''' <summary>
@@ -48,7 +30,7 @@ Public Class ValroBexTests
     <Fact>
     Public Sub LoginRefusesAnEmptyPasswordUncountedAndAWrongOneCounted()
         Using F As New ValroBex.FrmLogin
-            Dim Failures = Function() CInt(GetType(ValroBex.FrmLogin).GetField("CountFailedLogin_", Flags).GetValue(F))
+            Dim Failures = Function() CInt(Ui.Member(F, "CountFailedLogin_"))
             Dim User As Long = PublicVariables.CurrentUserInfo_.RowID
             Assert.Equal({"خطا"}, Login(F, "admin", "  "))
             Assert.Equal(0, Failures())
