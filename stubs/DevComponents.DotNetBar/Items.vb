@@ -194,6 +194,16 @@ Namespace DevComponents.DotNetBar
     Public Class ButtonItem
         Inherits BaseItem
         Private _image As Image, _checked As Boolean, _fontBold As Boolean
+        Private _onBar As Boolean
+        Private Shared ReadOnly Placeholder As Image = MakePlaceholder()
+
+        Private Shared Function MakePlaceholder() As Image
+            Dim b As New Bitmap(16, 16)
+            Using g = Graphics.FromImage(b)
+                g.DrawRectangle(Pens.Gray, 0, 0, 15, 15)
+            End Using
+            Return b
+        End Function
         Private _foreColor As Color = Color.Empty
 
         Public Property ImageFixedSize As Size
@@ -268,7 +278,8 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub Sync()
             MyBase.Sync()
             If Not HasView() Then Return
-            View.Image = _image
+            ' A tool-bar button whose picture is missing and that has no text shows a framed box in its place.
+            View.Image = If(_image Is Nothing AndAlso _onBar AndAlso Text = "", Placeholder, _image)
             If _foreColor <> Color.Empty Then View.ForeColor = _foreColor
             If _fontBold Then View.Font = New Font(View.Font, FontStyle.Bold)
             Dim m = TryCast(View, ToolStripMenuItem)
@@ -280,6 +291,7 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Friend Overrides Function Views(inMenu As Boolean) As List(Of ToolStripItem)
+            _onBar = Not inMenu
             Sync()
             ' On a tool bar a button with a picture shows only the picture unless told to show its text too.
             View.DisplayStyle = If(Not inMenu AndAlso _image IsNot Nothing AndAlso ButtonStyle = eButtonStyle.Default AndAlso Not TypeOf Host Is SideBar AndAlso Not TypeOf Parent Is SideBarPanelItem,
