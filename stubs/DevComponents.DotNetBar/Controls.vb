@@ -309,6 +309,17 @@ Namespace DevComponents.DotNetBar.Controls
     ''' <summary>A combo box that also draws its items itself when set to owner-draw.</summary>
     Public Class ComboBoxEx
         Inherits ComboBox
+        ''' <summary>The value of the selected item; a number given in another type than the items' key (a Decimal for an Integer) still finds its item.</summary>
+        Public Shadows Property SelectedValue As Object
+            Get
+                Return MyBase.SelectedValue
+            End Get
+            Set(value As Object)
+                Dim key = If(Items.Count > 0 AndAlso ValueMember <> "", FilterItemOnProperty(Items(0), ValueMember), Nothing)
+                If TypeOf value Is IConvertible AndAlso TypeOf key Is IConvertible AndAlso IsNumeric(value) AndAlso IsNumeric(key) Then value = Convert.ChangeType(value, key.GetType())
+                MyBase.SelectedValue = value
+            End Set
+        End Property
         Protected Overrides Sub OnDrawItem(e As DrawItemEventArgs)
             e.DrawBackground()
             If e.Index >= 0 Then
