@@ -204,7 +204,7 @@ Namespace Salesroom
 
         ''' <summary>The count and sum of the invoices of each type.</summary>
         Public Function WhDocH_Summorize(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Where As String) As DataTable
-            Return Report("SELECT F2.RowID, F2.RowName, COUNT(H.RowID) AS CountRecords, ISNULL(SUM(H.PayablePrice), 0) AS PayablePrice FROM Fix_WhDocType2 F2" &
+            Return Report("SELECT F2.RowID, F2.RowID AS SortField, F2.RowName, COUNT(H.RowID) AS CountRecords, ISNULL(SUM(H.PayablePrice), 0) AS PayablePrice FROM Fix_WhDocType2 F2" &
                           " LEFT JOIN WhDocH H ON H.Fix_WhDocType2_ID = F2.RowID AND H.FDate BETWEEN @F1 AND @F2 WHERE F2.IsInvoice = 1 GROUP BY F2.RowID, F2.RowName", Where, "@F1", FDate1, "@F2", FDate2)
         End Function
 

@@ -19,6 +19,7 @@ Namespace Janus.Windows.GridEX
 
         Private ReadOnly Table_ As GridEXTable
         Private Binding_ As Boolean
+        Private Bound_ As DataTable
         Friend Quiet As Boolean
 
         Public Sub New()
@@ -199,8 +200,19 @@ Namespace Janus.Windows.GridEX
         End Property
 
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+            If Bound_ IsNot Nothing Then RemoveHandler Bound_.Columns.CollectionChanged, AddressOf BoundColumnsChanged
+            Bound_ = DataTable
+            If Bound_ IsNot Nothing Then AddHandler Bound_.Columns.CollectionChanged, AddressOf BoundColumnsChanged
             BindColumns()
             MyBase.OnDataSourceChanged(e)
+        End Sub
+
+        ''' <summary>A column taken from the bound table after binding: the grid binds to the table again.</summary>
+        Private Sub BoundColumnsChanged(ByVal sender As Object, ByVal e As CollectionChangeEventArgs)
+            If e.Action <> CollectionChangeAction.Remove Then Exit Sub
+            Dim src = DataSource
+            DataSource = Nothing
+            DataSource = src
         End Sub
 
         Private Sub BindColumns()
