@@ -94,7 +94,9 @@ Public Class JobsReportsTests
         If Column <> "" Then
             Ui.Member(W, "cboFields").SelectedIndex = Array.IndexOf(CType(Ui.Member(W, "DataMembers"), String()), Column)
             Ui.Member(W, "cboCondition").SelectedIndex = Condition
-            Ui.Member(W, "txtSearch1").Text = Value
+            Dim Box As Control = Ui.Member(W, "txtSearch1")
+            Assert.True(Box.Visible AndAlso Box.Width > 0, "the value box shows")
+            Box.Text = Value
         End If
         Ui.Press(W, "btnSearch_Click")
     End Sub

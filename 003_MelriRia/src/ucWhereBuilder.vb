@@ -19,6 +19,12 @@ Public Class ucWhereBuilder
      txtSearch2_Left_Location As Point, btnSearch_Left_Location As Point
 
 
+    ''' <summary>The search box's size from the designer, which each condition change gives it back.</summary>
+    Public Sub New()
+        InitializeComponent()
+        txtSearch1_DefaultSize = txtSearch1.Size
+    End Sub
+
 #Region "Propertie"
     Private CurrentLanguage_ As Enums.Language
     ''' <summary>
