@@ -8,8 +8,8 @@ Imports SR_DatabaseLayer.Accounting
 ''' <summary>
 ''' The report windows (V36–V60) as FrmMain opens them, on a fresh database holding, dated today: a
 ''' purchase from person P1 of 10 of good A at 100 and 2 of a service S at 50, a sale to him of 3 of A
-''' at 150 settled in cash, a sale of 1 of A at 150 to P2 on credit, a cheque of 500 received from the person and one of 400 paid to him, and a cash receipt of
-''' 300 from him into the coffer.
+''' at 150 settled in cash, a sale of 1 of A at 150 to P2 on credit, a cheque of 500 received from P1
+''' and one of 400 paid to him, and a cash receipt of 300 from him into the coffer.
 ''' </summary>
 <Collection("DataLayer1")>
 Public Class JobsReportsTests
@@ -102,8 +102,8 @@ Public Class JobsReportsTests
     End Sub
 
     ''' <summary>A column of the window's grid as it shows, its rows joined by commas.</summary>
-    Private Shared Function Column(ByVal F As Form, ByVal Name As String, Optional ByVal Grid As String = "GridEX1") As String
-        Dim G = Ui.Member(F, Grid)
+    Private Shared Function Column(ByVal F As Form, ByVal Name As String) As String
+        Dim G = Ui.Member(F, "GridEX1")
         Dim Values As New List(Of String)
         For i As Integer = 0 To G.RowCount - 1
             Dim V As Object = G.GetRow(i).Cells(Name).Value
