@@ -112,10 +112,13 @@ Public Class JobsReportsTests
         Return String.Join(",", Values)
     End Function
 
-    ''' <summary>V44–V47: the invoices, their lines and the cheques of the person picked; the where builder narrows the invoices to the sales.</summary>
+    ''' <summary>V44–V47: the invoices, their lines and the cheques of the person picked (of all with none picked); the where builder narrows the invoices to the sales.</summary>
     <Fact>
     Public Sub PersonReportsShowThePickedPersonsInvoicesAndCheques()
         Using F = Open(Of ValroBex.FrmReportPersonInvoices)()
+            ' No person picked: every person's, as the cheque reports do.
+            Search(F)
+            Assert.Equal("1100,450,150", Column(F, "PayablePrice"))
             Ui.Member(F, "ucfPerson").ID = Person
             Search(F)
             Assert.Equal("1100,450", Column(F, "PayablePrice"))

@@ -166,13 +166,13 @@ Namespace Salesroom
         ''' <summary>A person's invoices dated FDate1 to FDate2.</summary>
         Public Function PersonInvoices(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Person_ID As Long, ByVal Where As String) As DataTable
             Return Report("SELECT H.RowID, H.FDate, H.DocNo, H.Fix_WhDocType1_ID, H.Fix_WhDocType2_ID, F2.RowName AS Fix_WhDocType2_ID_N, H.PayablePrice, H.RowDesc FROM WhDocH H" &
-                          " LEFT JOIN Fix_WhDocType2 F2 ON F2.RowID = H.Fix_WhDocType2_ID WHERE H.Person_ID = @P AND H.FDate BETWEEN @F1 AND @F2 AND " & Invoices, Where,
+                          " LEFT JOIN Fix_WhDocType2 F2 ON F2.RowID = H.Fix_WhDocType2_ID WHERE (H.Person_ID = @P OR @P = -1) AND H.FDate BETWEEN @F1 AND @F2 AND " & Invoices, Where,
                           "@P", Person_ID, "@F1", FDate1, "@F2", FDate2, "@T", 0)
         End Function
 
         ''' <summary>The lines of a person's invoices dated FDate1 to FDate2.</summary>
         Public Function PersonInvoicesDetails(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Person_ID As Long, ByVal Where As String) As DataTable
-            Return Report(Lines & " WHERE H.Person_ID = @P AND H.FDate BETWEEN @F1 AND @F2 AND " & Invoices, Where, "@P", Person_ID, "@F1", FDate1, "@F2", FDate2, "@T", 0)
+            Return Report(Lines & " WHERE (H.Person_ID = @P OR @P = -1) AND H.FDate BETWEEN @F1 AND @F2 AND " & Invoices, Where, "@P", Person_ID, "@F1", FDate1, "@F2", FDate2, "@T", 0)
         End Function
 
         ''' <summary>Profit and loss from FDate1 to FDate2: sales, sales returns, the purchase price of the goods sold net of those returned, expenses, and the profit.</summary>
