@@ -167,6 +167,15 @@ Public Class ucFKSelector2
     Private btnSelect_Left_Location As Point
     Private btnClear_Left_Location As Point
     Private txtDesc_Left_Location As Point
+
+    ''' <summary>The left-to-right places are the designer's, so English keeps the box and its buttons apart.</summary>
+    Public Sub New()
+        InitializeComponent()
+        btnSelect_Left_Location = btnSelect.Location
+        btnClear_Left_Location = btnClear.Location
+        txtDesc_Left_Location = txtDesc.Location
+    End Sub
+
     Private CurrentLanguage_ As Enums.Language
     Public Property CurrentLanguage() As Enums.Language
         Get
