@@ -71,6 +71,77 @@ Public Class JobsBaseInfo2Tests
         Return G.Find(G.CurrentTable.Columns("RowName"), Janus.Windows.GridEX.ConditionOperator.Equal, Name, -1, 1)
     End Function
 
+    ''' <summary>Calls a list window's method that opens a dialog and does Act on the dialog while it is shown.</summary>
+    Private Shared Sub Dialog(Of T As Form)(ByVal S As Form, ByVal Method As String, ByVal Act As Action(Of T))
+        Dim Done As Boolean = False
+        Using Tm As New Timer With {.Interval = 50}
+            AddHandler Tm.Tick, Sub()
+                                    Dim D = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Modal)
+                                    If D Is Nothing Then Exit Sub
+                                    Tm.Stop()
+                                    Act(D)
+                                    If D.Visible Then D.Close()
+                                    Done = True
+                                End Sub
+            Tm.Start()
+            S.GetType().GetMethod(Method, Ui.Flags).Invoke(S, New Object() {})
+        End Using
+        Assert.True(Done)
+    End Sub
+
+    Private Shared Function Column(ByVal S As Form, ByVal Name As String) As List(Of String)
+        Dim G = Grid(S)
+        Return Enumerable.Range(0, G.RowCount).Select(Function(i) G.GetRow(i).Cells(Name).Value.ToString()).ToList()
+    End Function
+
+    ''' <summary>
+    ''' V11 cheque books: a new book on a bank account makes one page a serial from its first
+    ''' serial; its page list shows them; an edit to the count makes the pages again; a page is
+    ''' voided through FrmNewChequeBookPage; the book is deleted.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequeBookMakesItsPagesAndAPageIsVoided()
+        Assert.True(New SR_DatabaseLayer.Salesroom.BankAccount().Insert_("100", "Bank one", False, ""))
+        Using S As New ValroBex.FrmSelectChequeBook
+            S.Show()
+            Dialog(Of ValroBex.FrmNewChequeBook)(S, "UcGridToolBar1_Add_Click",
+                Sub(F)
+                    CType(Ui.Member(F, "ucfBankAccount"), MelriRia.ucFKSelector).ID = 1
+                    SetText(F, "txtRowName", "Book one")
+                    SetText(F, "txtFrirsPageSerial", "1000")
+                    SetText(F, "txtPagesCount", "3")
+                    Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                End Sub)
+            Assert.True(Find(S, "Book one"))
+            Assert.Empty(Ui.Press(S, "btnViewPages_Click"))
+            Dim P = Application.OpenForms.OfType(Of ValroBex.FrmSelectChequeBookPage)().Last()
+            Assert.Equal({"1000", "1001", "1002"}, Column(P, "PageSerial"))
+            P.Close()
+
+            Dialog(Of ValroBex.FrmNewChequeBook)(S, "UcGridToolBar1_Edit_Click",
+                Sub(F)
+                    Assert.Equal("1000", CType(Ui.Member(F, "txtFrirsPageSerial"), Control).Text)
+                    SetText(F, "txtFrirsPageSerial", "2000")
+                    SetText(F, "txtPagesCount", "2")
+                    Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                End Sub)
+            Ui.Press(S, "btnViewPages_Click")
+            P = Application.OpenForms.OfType(Of ValroBex.FrmSelectChequeBookPage)().Last()
+            Assert.Equal({"2000", "2001"}, Column(P, "PageSerial"))
+            Dialog(Of ValroBex.FrmNewChequeBookPage)(P, "UcGridToolBar1_Edit_Click",
+                Sub(E)
+                    CType(Ui.Member(E, "chkIsVoid"), CheckBox).Checked = True
+                    Assert.Empty(Ui.Press(E, "btnSaveAndClose_Click"))
+                End Sub)
+            Assert.Equal(1, Column(P, "IsVoid").Where(Function(v) v = "True").Count())
+            P.Close()
+
+            Grid(S).SelectedItems.Add(Grid(S).CurrentRow.RowIndex)
+            Assert.Equal(2, Ui.Press(S, "UcGridToolBar1_Delete_Click", "Yes").Count)
+            Assert.False(Find(S, "Book one"))
+        End Using
+    End Sub
+
     ''' <summary>V12 coffers: new, edit, view and delete through FrmNewCoffer.</summary>
     <Fact>
     Public Sub CofferListNewEditDelete()
