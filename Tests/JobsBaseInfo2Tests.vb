@@ -178,9 +178,39 @@ Public Class JobsBaseInfo2Tests
         Round(Of ValroBex.FrmSelectInvoiceDecrease, ValroBex.FrmNewInvoiceDecrease)(Nothing)
     End Sub
 
+    ''' <summary>
+    ''' V17 num-pad categories and goods: the category's round, then a good linked to a key of a
+    ''' category through its goods list (FrmSelectGoodNumPad, FrmNewGoodNumPad); a good already
+    ''' linked is refused a second key.
+    ''' </summary>
     <Fact>
-    Public Sub NumPadCategory()
+    Public Sub NumPadCategoryAndItsGoods()
         Round(Of ValroBex.FrmSelectGoodNumPadCategory, ValroBex.FrmNewGoodNumPadCategory)(Nothing)
+        Using Cn As New SqlClient.SqlConnection(PublicVariables.CnString), Cmd As New SqlClient.SqlCommand("INSERT INTO Good (RowName) VALUES (@N)", Cn)
+            Cn.Open()
+            Cmd.Parameters.AddWithValue("@N", "Good one")
+            Cmd.ExecuteNonQuery()
+        End Using
+        Assert.True(New SR_DatabaseLayer.Salesroom.GoodNumPadCategory().Insert_("Keys", ""))
+        Using S As New ValroBex.FrmSelectGoodNumPadCategory
+            S.Show()
+            Assert.True(Find(S, "Keys"))
+            Ui.Press(S, "btnGoodNumPad_Click")
+            Dim G = Application.OpenForms.OfType(Of ValroBex.FrmSelectGoodNumPad)().Last()
+            Dim Link = Sub(Key As Integer, Expect As String())
+                           Dialog(Of ValroBex.FrmNewGoodNumPad)(G, "UcGridToolBar1_Add_Click",
+                               Sub(F)
+                                   CType(Ui.Member(F, "ucfGood"), MelriRia.ucFKSelector).ID = 1
+                                   CType(Ui.Member(F, "ucfFix_NumPad"), MelriRia.ucFKSelector2).ID = Key
+                                   Assert.Equal(Expect, Ui.Press(F, "btnSaveAndClose_Click").Select(Function(m) m.Split(":"c)(0)).ToArray())
+                               End Sub)
+                       End Sub
+            Link(5, {})
+            Assert.Equal({"5"}, Column(G, "Fix_NumPad_ID"))
+            Link(6, {"خطا"})
+            Assert.Equal(1, Grid(G).RowCount)
+            G.Close()
+        End Using
     End Sub
 
     <Fact>
