@@ -71,13 +71,21 @@ Public Class JobsBaseInfo2Tests
         Return G.Find(G.CurrentTable.Columns("RowName"), Janus.Windows.GridEX.ConditionOperator.Equal, Name, -1, 1)
     End Function
 
-    ''' <summary>Calls a list window's method that opens a dialog and does Act on the dialog while it is shown.</summary>
-    Private Shared Sub Dialog(Of T As Form)(ByVal S As Form, ByVal Method As String, ByVal Act As Action(Of T))
-        Dim Done As Boolean = False
+    ''' <summary>
+    ''' Calls a list window's method that opens a dialog and does Act on the dialog while it is
+    ''' shown; the messages shown before it (closed) are given back.
+    ''' </summary>
+    Private Shared Function Dialog(Of T As Form)(ByVal S As Form, ByVal Method As String, ByVal Act As Action(Of T)) As List(Of String)
+        Dim Done As Boolean = False, Shown As New List(Of String)
+        Dim Before = Application.OpenForms.Cast(Of Form)().ToList()
         Using Tm As New Timer With {.Interval = 50}
             AddHandler Tm.Tick, Sub()
+                                    For Each M In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not TypeOf x Is T AndAlso Not Before.Contains(x)).ToList()
+                                        Shown.Add(M.Text)
+                                        M.Close()
+                                    Next
                                     Dim D = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Modal)
-                                    If D Is Nothing Then Exit Sub
+                                    If D Is Nothing OrElse Done Then Exit Sub
                                     Tm.Stop()
                                     Act(D)
                                     If D.Visible Then D.Close()
@@ -87,7 +95,8 @@ Public Class JobsBaseInfo2Tests
             S.GetType().GetMethod(Method, Ui.Flags).Invoke(S, New Object() {})
         End Using
         Assert.True(Done)
-    End Sub
+        Return Shown
+    End Function
 
     Private Shared Function Column(ByVal S As Form, ByVal Name As String) As List(Of String)
         Dim G = Grid(S)
@@ -217,4 +226,30 @@ Public Class JobsBaseInfo2Tests
     Public Sub ExpenseType()
         Round(Of ValroBex.FrmSelectExpenseType, ValroBex.FrmNewExpenseType)(Nothing)
     End Sub
+    ''' <summary>
+    ''' V19 fixed reports: each report of the list opens in the designer with the data its layout
+    ''' expects registered and no error; a layout saved there is read back the next time.
+    ''' </summary>
+    <Fact>
+    Public Sub FixedReportsOpenInTheDesignerAndKeepTheirLayout()
+        Using S As New ValroBex.FrmSelectFix_Reports
+            S.Show()
+            Assert.Equal(8, Grid(S).RowCount)
+            For i As Integer = 0 To 7
+                Grid(S).MoveTo(i)
+                Dim Row As Integer = i
+                Assert.Empty(Dialog(Of ValroBex.FrmFix_ReportDesiner)(S, "UcGridToolBar1_Edit_Click",
+                    Sub(D)
+                        Dim R = CType(Ui.Member(D, "DesignerControl1"), FastReport.Design.StandardDesigner.DesignerControl).Report
+                        Assert.NotEmpty(R.DataSourceNames)
+                        R.Layout = "layout " & Row
+                        Assert.Equal({"توجه"}, Ui.Press(D, "btnSaveReport_Click").Select(Function(m) m.Split(":"c)(0)))
+                    End Sub))
+            Next
+            Grid(S).MoveTo(4)
+            Dialog(Of ValroBex.FrmFix_ReportDesiner)(S, "UcGridToolBar1_Edit_Click",
+                Sub(D) Assert.Equal("layout 4", CType(Ui.Member(D, "DesignerControl1"), FastReport.Design.StandardDesigner.DesignerControl).Report.Layout))
+        End Using
+    End Sub
+
 End Class
