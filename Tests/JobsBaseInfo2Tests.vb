@@ -49,12 +49,15 @@ Public Class JobsBaseInfo2Tests
             If Fill IsNot Nothing Then Fill(F)
             Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
             Assert.Equal(Seed + 1, Grid(S).RowCount)
-            Assert.True(Find(S, "Row one"))
+            Search(S, "RowName", "Row one")
+            Assert.Equal({"Row one"}, Column(S, "RowName"))
             F = Open(Of TN)(S, "Edit")
             Assert.Equal("Row one", CType(Ui.Member(F, "txtRowName"), Control).Text)
             SetText(F, "txtRowName", "Row two")
             Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
-            Assert.Equal("Row two", Grid(S).CurrentRow.Cells("RowName").Value)
+            Assert.Equal(0, Grid(S).RowCount)
+            Search(S, "RowName", "")
+            Assert.True(Find(S, "Row two"))
             F = Open(Of TN)(S, "View")
             Assert.Equal("Row two", CType(Ui.Member(F, "txtRowName"), Control).Text)
             F.Close()
@@ -64,6 +67,16 @@ Public Class JobsBaseInfo2Tests
             Assert.Equal(Seed, Grid(S).RowCount)
             Assert.False(Find(S, "Row two"))
         End Using
+    End Sub
+
+    ''' <summary>Searches the list with its where builder: Column's value equal to Text (an empty Text shows all).</summary>
+    Private Shared Sub Search(ByVal S As Form, ByVal Column As String, ByVal Text As String)
+        Dim W As Object = Ui.Member(S, "ucWhere1")
+        Dim Fields As Object = Ui.Member(W, "cboFields")
+        Fields.SelectedIndex = If(Text = "", 0, Fields.Items.IndexOf(Grid(S).CurrentTable.Columns(Column).Caption))
+        If Text <> "" Then Ui.Member(W, "cboCondition").SelectedIndex = 3
+        Ui.Member(W, "txtSearch1").Text = Text
+        Assert.Empty(Ui.Press(W, "btnSearch_Click"))
     End Sub
 
     Private Shared Function Find(ByVal S As Form, ByVal Name As String) As Boolean
@@ -121,7 +134,8 @@ Public Class JobsBaseInfo2Tests
                     SetText(F, "txtPagesCount", "3")
                     Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
                 End Sub)
-            Assert.True(Find(S, "Book one"))
+            Search(S, "RowName", "Book one")
+            Assert.Equal({"Book one"}, Column(S, "RowName"))
             Assert.Empty(Ui.Press(S, "btnViewPages_Click"))
             Dim P = Application.OpenForms.OfType(Of ValroBex.FrmSelectChequeBookPage)().Last()
             Assert.Equal({"1000", "1001", "1002"}, Column(P, "PageSerial"))
