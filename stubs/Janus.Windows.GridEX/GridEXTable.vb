@@ -85,10 +85,16 @@ Namespace Janus.Windows.GridEX
             Me.Table = table
         End Sub
 
-        ''' <summary>The column with this key (any letter case), or Nothing.</summary>
+        ''' <summary>
+        ''' The column with this key (any letter case), or Nothing. Before any data is bound the columns a
+        ''' designer layout would hold are asked for by key: such a column is made then, bound later to the
+        ''' data's column of that name.
+        ''' </summary>
         Default Public ReadOnly Property Item(ByVal key As String) As GridEXColumn
             Get
-                Return List.FirstOrDefault(Function(c) String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase))
+                Dim c = List.FirstOrDefault(Function(x) String.Equals(x.Key, key, StringComparison.OrdinalIgnoreCase))
+                If c Is Nothing AndAlso Table.Grid.DataTable Is Nothing AndAlso Not String.IsNullOrEmpty(key) Then c = Add(key, key, key, Nothing, Nothing, False)
+                Return c
             End Get
         End Property
 
