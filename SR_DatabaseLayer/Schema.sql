@@ -357,7 +357,7 @@ CREATE TABLE Fix_WhDocHTempType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_WhDocHTempType VALUES (1, N'موقت'), (2, N'لغو شده'), (3, N'بازیابی شده');
 CREATE TABLE Fix_ChequeRecStatus (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_ChequeRecStatus VALUES (1, N'در جریان'), (2, N'وصول شده'), (3, N'واگذار شده به بانک'), (4, N'خرج شده'),
-  (5, N'برگشتی'), (6, N'خرج شده بابت هزینه'), (7, N'تبدیل شده');
+  (5, N'برگشتی'), (6, N'برگشتی خرج شده'), (7, N'تبدیل شده');
 CREATE TABLE Fix_ChequePayStatus (RowID INT PRIMARY KEY, RowName NVARCHAR(100));
 INSERT INTO Fix_ChequePayStatus VALUES (1, N'پاس نشده'), (2, N'پاس شده');
 CREATE TABLE Fix_DocHType (RowID INT PRIMARY KEY, RowName NVARCHAR(100));

@@ -208,6 +208,37 @@ Public Class JobsChequesTests
         Assert.Equal(CInt(Enums.Fix_ChequeRecStatus.Cashed), CInt(Scalar("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecH")))
     End Sub
 
+    ''' <summary>What the person owes by the accounting documents (debit less credit).</summary>
+    Private Shared Function Owes(ByVal P As Long) As Decimal
+        Return CDec(DatabaseHelper.ExecuteScalar(Nothing, Nothing, "SELECT ISNULL(SUM(BedPrice - BesPrice), 0) FROM DocD WHERE Fix_Acc2Type_ID = 1 AND Acc2RowID = @P", "@P", P))
+    End Function
+
+    ''' <summary>
+    ''' V32 rule: a cheque received, spent to another person (FrmNewChequeRecD_3) and given back by
+    ''' that person (FrmNewChequeRecD_7, from the list of spent cheques) leaves that person square
+    ''' and takes back the credit of the person who gave it.
+    ''' </summary>
+    <Fact>
+    Public Sub SpentChequeGivenBackSquaresBothPersons()
+        Dim List = Open(Of FrmSelectChequeRecH)()
+        Assert.Empty(ReceiveCheque("777003", List))
+        Dim Other = NewRow("INSERT INTO Person (Fix_PersonType_ID, RowCode, RowName) VALUES (1, '102', N'مریم')")
+        Ui.Press(List, "btnDisburseCheque_Click")
+        Dim Spend = Shown(Of FrmNewChequeRecD_3)()
+        CType(Ui.Member(Spend, "ucfPerson"), MelriRia.ucFKSelector).ID = Other
+        Assert.Empty(Said(Spend, "btnSaveAndClose_Click"))
+        Assert.Equal(-1200000D, Owes(Person))
+        Assert.Equal(1200000D, Owes(Other))
+
+        Dim Spent = Open(Of FrmSelectChequeRecH_5)()
+        Assert.Equal(1, Rows(Spent))
+        Ui.Press(Spent, "btnBounceCheque_Click")
+        Assert.Empty(Said(Shown(Of FrmNewChequeRecD_7)(), "btnSaveAndClose_Click"))
+        Assert.Equal(0, Rows(Spent))
+        Assert.Equal(0D, Owes(Person))
+        Assert.Equal(0D, Owes(Other))
+    End Sub
+
     ''' <summary>Fills FrmNewSimpleDoc of that type (its number is the next one offered) and saves it.</summary>
     Private Function SimpleDoc(ByVal Type As Enums.Fix_SimpleDocType, ByVal Price As Decimal, Optional ByVal DocNo As String = Nothing) As List(Of String)
         Dim F = Open(Of FrmNewSimpleDoc)(Sub(x) x.Fix_SimpleDocType_ID_ = Type)

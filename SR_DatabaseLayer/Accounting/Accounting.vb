@@ -176,9 +176,17 @@ Namespace Accounting
             Return ChequeRec(ChequeRecD_ID, 4)
         End Function
 
-        ''' <summary>Spent to a person on an expense.</summary>
+        ''' <summary>A spent cheque given back by the person it was spent to (the person of the line): the person who gave it against that person.</summary>
         Public Function ChequeRec_7(ByVal ChequeRecD_ID As Long) As Boolean
-            Return ChequeRec(ChequeRecD_ID, 3)
+            Try
+                Dim R As DataRow = Table("SELECT D.Person_ID, D.FDate, H.Person_ID AS H_Person_ID, H.ChequePrice, H.PageSerial FROM ChequeRecD D INNER JOIN ChequeRecH H ON H.RowID = D.ChequeRecH_ID WHERE D.RowID = @ID",
+                                         "@ID", ChequeRecD_ID).Rows(0)
+                Dim Desc As String = "تغییر وضعیت چک شماره " & R("PageSerial").ToString()
+                Pair(NewDoc(5, ChequeRecD_ID, R("FDate"), Desc), 5, 1, R("H_Person_ID"), 5, 1, R("Person_ID"), CDec(R("ChequePrice")), Desc)
+                Return True
+            Catch
+                Return Fail("AutoDoc.ChequeRec_7")
+            End Try
         End Function
 
         ''' <summary>A cheque paid: the person against cheques paid.</summary>
