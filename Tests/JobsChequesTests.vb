@@ -158,7 +158,8 @@ Public Class JobsChequesTests
     ''' <summary>
     ''' V32: a cheque received entered in FrmNewChequeRecH shows in the list of cheques not cashed;
     ''' cashing it into the coffer there (FrmNewChequeRecD_1) moves it to the list of cashed ones
-    ''' with its status line and the cashing document.
+    ''' with its status line and the cashing document; undoing the last operation there puts it
+    ''' back.
     ''' </summary>
     <Fact>
     Public Sub ChequeReceivedIsEnteredAndCashedIntoTheCoffer()
@@ -172,9 +173,15 @@ Public Class JobsChequesTests
         CType(Ui.Member(Cash, "cboCoffer"), ComboBox).SelectedValue = 1L
         Assert.Empty(Said(Cash, "btnSaveAndClose_Click"))
         Assert.Equal(0, Rows(List))
-        Assert.Equal(1, Rows(Open(Of FrmSelectChequeRecH_2)()))
+        Dim Cashed = Open(Of FrmSelectChequeRecH_2)()
+        Assert.Equal(1, Rows(Cashed))
         Assert.Equal(CInt(Enums.Fix_ChequeRecStatus.Cashed), CInt(Scalar("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecH")))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM DocH WHERE Fix_DocHType_ID = 8")))
+
+        Ui.Press(Cashed, "CancelLastOperation_Click", "Yes")
+        Assert.Equal(0, Rows(Cashed))
+        Assert.Equal(CInt(Enums.Fix_ChequeRecStatus.Pending), CInt(Scalar("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecH")))
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM DocH WHERE Fix_DocHType_ID = 8")))
     End Sub
 
     ''' <summary>
