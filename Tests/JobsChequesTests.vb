@@ -130,6 +130,23 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
+    ''' V31: a cheque paid opened from the list for editing (F2) shows its own cheque book page and
+    ''' saves the new amount with its accounting document.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequePaidIsEditedOnItsOwnPage()
+        Dim List = Open(Of FrmSelectChequePayH)()
+        Assert.Empty(PayCheque(5003, 1000, List))
+        List.GetType().GetMethod("ThisForm_KeyDown", Ui.Flags).Invoke(List, {Nothing, New KeyEventArgs(Keys.F2)})
+        Dim Edit = Shown(Of FrmNewChequePayH)()
+        Assert.Equal("5003", CType(Ui.Member(Edit, "cboChequeBookPage_ID"), ComboBox).Text)
+        CType(Ui.Member(Edit, "ucmChequePrice"), MelriRia.ucMoney).Value = 1500
+        Assert.Empty(Said(Edit, "btnSaveAndClose_Click"))
+        Assert.Equal("5003", CStr(Scalar("SELECT P.PageSerial FROM ChequePayH H INNER JOIN ChequeBookPage P ON P.RowID = H.ChequeBookPage_ID")))
+        Assert.Equal(1500D, CDec(Scalar("SELECT SUM(BedPrice) FROM DocD")))
+    End Sub
+
+    ''' <summary>
     ''' V31 rules: a cheque book page already used is not offered for a second cheque; with the setting
     ''' that keeps bank accounts from going negative, passing a cheque the account cannot cover is
     ''' refused and rolled back; a cheque already passed cannot be passed again.
