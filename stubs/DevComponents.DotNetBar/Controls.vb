@@ -318,18 +318,6 @@ Namespace DevComponents.DotNetBar.Controls
             e.DrawFocusRectangle()
             MyBase.OnDrawItem(e)
         End Sub
-
-        ''' <summary>A number of another type finds its row too (2D selects the row whose key is 2L), as the forms set it.</summary>
-        Public Shadows Property SelectedValue As Object
-            Get
-                Return MyBase.SelectedValue
-            End Get
-            Set(ByVal value As Object)
-                Dim Key = If(Items.Count > 0 AndAlso ValueMember <> "", FilterItemOnProperty(Items(0), ValueMember), Nothing)
-                If Key IsNot Nothing AndAlso value IsNot Nothing AndAlso Key.GetType() IsNot value.GetType() AndAlso IsNumeric(Key) AndAlso IsNumeric(value) Then value = Convert.ChangeType(value, Key.GetType())
-                MyBase.SelectedValue = value
-            End Set
-        End Property
     End Class
 
     Public Class ProgressBarX
