@@ -318,6 +318,22 @@ Namespace DevComponents.DotNetBar.Controls
             e.DrawFocusRectangle()
             MyBase.OnDrawItem(e)
         End Sub
+
+        ''' <summary>Setting it picks the row whose value equals it; a number finds the same number of another type (1D finds a Long 1).</summary>
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+        Public Shadows Property SelectedValue As Object
+            Get
+                Return MyBase.SelectedValue
+            End Get
+            Set(value As Object)
+                MyBase.SelectedValue = value
+                If SelectedIndex >= 0 OrElse ValueMember = "" OrElse Not IsNumeric(value) Then Exit Property
+                For i = 0 To Items.Count - 1
+                    Dim v = FilterItemOnProperty(Items(i), ValueMember)
+                    If IsNumeric(v) AndAlso CDec(v) = CDec(value) Then SelectedIndex = i : Exit For
+                Next
+            End Set
+        End Property
     End Class
 
     Public Class ProgressBarX
