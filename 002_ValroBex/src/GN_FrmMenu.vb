@@ -15,6 +15,8 @@ Public Class GN_FrmMenu
 
     Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
+            ' Becoming a child of the main window below loads the form once more: fill it once only.
+            If dt_.Rows.Count > 0 Then Exit Sub
             Dim da As New SqlClient.SqlDataAdapter("SELECT RowID, Parent_ID, RowName, Function_RowID FROM GN_Menue ORDER BY OrderNo, RowID", PublicVariables.CnString)
             da.Fill(dt_)
             If Is_Desktop Then

@@ -473,7 +473,11 @@ Namespace DevComponents.DotNetBar
             If f IsNot _form Then
                 _form = f
                 ' The list follows the children: it is rebuilt after a child is activated or closed.
-                AddHandler f.MdiChildActivate, Sub() If f.IsHandleCreated Then f.BeginInvoke(New MethodInvoker(AddressOf h.RebuildItems))
+                Dim Rebuild As EventHandler = Sub() If f.IsHandleCreated Then f.BeginInvoke(New MethodInvoker(AddressOf h.RebuildItems))
+                AddHandler f.MdiChildActivate, Rebuild
+                For Each mc In f.Controls.OfType(Of MdiClient)()
+                    AddHandler mc.ControlRemoved, Sub(s, e) Rebuild(s, e)
+                Next
             End If
             If BeginGroup Then r.Add(New ToolStripSeparator())
             For Each child In f.MdiChildren
