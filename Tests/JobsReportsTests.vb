@@ -162,7 +162,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V36: the account book of P1 runs its remainder line by line to the 1500 he is owed.</summary>
+    ''' <summary>V36: the account book of P1 runs its remainder line by line to the 1500 he is owed; the toolbar's search panel keeps its debits.</summary>
     <Fact>
     Public Sub AccountBookRunsThePersonsRemainder()
         Using F = Open(Of ValroBex.FrmReportAccountBook)()
@@ -172,6 +172,18 @@ Public Class JobsReportsTests
             ' Credited 1100 (purchase), debited 450 (sale), credited 450 (its cash), 500 (cheque received), debited 400 (cheque paid), credited 300 (cash receipt).
             Assert.Equal("1100,650,1100,1600,1200,1500", Column(F, "Remainder"))
             Assert.Equal("بستانکار", Column(F, "RemainderType").Split(","c).Last())
+            ' The toolbar's search panel: "greater than" picked from the debit row's list, and 0.
+            Ui.Press(F, "UcGridToolBar1_Search_Click")
+            Dim W = Ui.Member(F, "ucWhere2")
+            Dim G As DataGridView = Ui.Member(W, "GridEX1")
+            Dim Row = Enumerable.Range(0, G.RowCount).First(Function(i) Ui.Member(W, "GridEX1").GetRow(i).Cells("FieldName").Value.ToString() = "BedPrice")
+            G.CurrentCell = G.Rows(Row).Cells(G.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "Condition").Index)
+            G.BeginEdit(True)
+            CType(G.EditingControl, ComboBox).SelectedIndex = 6
+            G.EndEdit()
+            Ui.Member(W, "GridEX1").GetRow(Row).Cells("Value1").Value = "0"
+            Ui.Press(W, "btnSearch_Click")
+            Assert.Equal("450,400", Column(F, "BedPrice"))
         End Using
     End Sub
 

@@ -376,6 +376,13 @@ Namespace Janus.Windows.GridEX
         Private Updated_ As DataGridViewColumn
 
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+            ' An item picked from a value list comes in as its text: the cell takes the item's value.
+            Dim c = If(e.RowIndex < 0 OrElse e.ColumnIndex < 0, Nothing, Table_.Columns.Of(Columns(e.ColumnIndex)))
+            If c IsNot Nothing AndAlso c.ValueList.Count > 0 Then
+                Dim v = Convert.ToString(Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                Dim item = c.ValueList.FirstOrDefault(Function(i) i.Text = v)
+                If item IsNot Nothing AndAlso Not c.ValueList.Any(Function(i) Convert.ToString(i.Value) = v) Then Rows(e.RowIndex).Cells(e.ColumnIndex).Value = item.Value : Exit Sub
+            End If
             MyBase.OnCellValueChanged(e)
             If Quiet OrElse Binding_ OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
             If IsCurrentCellInEditMode Then
