@@ -147,6 +147,25 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
+    ''' V31: several cheques selected in the list (its select-all button) are passed together in
+    ''' FrmNewChequePayD_1_Batch, each with its pass line and accounting document.
+    ''' </summary>
+    <Fact>
+    Public Sub SelectedChequesPaidArePassedTogether()
+        Dim List = Open(Of FrmSelectChequePayH)()
+        Assert.Empty(PayCheque(5001, 1000, List))
+        Assert.Empty(PayCheque(5002, 2000, List))
+        Ui.Press(List, "btnSelectAll_Click")
+        Ui.Press(List, "btnPassCheque_Click")
+        Dim Batch = Shown(Of FrmNewChequePayD_1_Batch)()
+        Assert.Equal(2, Rows(Batch))
+        Assert.Empty(Said(Batch, "btnSaveAndClose_Click"))
+        Assert.Equal(0, Rows(List))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM ChequePayH WHERE Fix_ChequePayStatus_ID = 2")))
+        Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM DocH WHERE Fix_DocHType_ID = 6")))
+    End Sub
+
+    ''' <summary>
     ''' V31 rules: a cheque book page already used is not offered for a second cheque; with the setting
     ''' that keeps bank accounts from going negative, passing a cheque the account cannot cover is
     ''' refused and rolled back; a cheque already passed cannot be passed again.
