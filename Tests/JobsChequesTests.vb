@@ -282,6 +282,38 @@ Public Class JobsChequesTests
         Assert.Equal(0D, Owes(Other))
     End Sub
 
+    ''' <summary>
+    ''' V32: a deposited cheque's deposit is undone from the list of deposited cheques (back in
+    ''' hand); deposited again and returned by the bank there (FrmNewChequeRecD_6), it is a
+    ''' returned cheque and the person who gave it owes it again.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequeReceivedDepositIsUndoneOrReturnedByTheBank()
+        Dim List = Open(Of FrmSelectChequeRecH)()
+        Assert.Empty(ReceiveCheque("777004", List))
+        Dim Deposit = Sub()
+                          Ui.Press(List, "btnDepositCheque_Click")
+                          Dim F = Shown(Of FrmNewChequeRecD_4)()
+                          CType(Ui.Member(F, "ucfBankAccount"), MelriRia.ucFKSelector).ID = Bank
+                          Assert.Empty(Said(F, "btnSaveAndClose_Click"))
+                      End Sub
+        Deposit()
+        Dim Deposited = Open(Of FrmSelectChequeRecH_4)()
+        Assert.Equal(1, Rows(Deposited))
+        Ui.Press(Deposited, "CancelLastOperation_Click", "Yes")
+        Assert.Equal(0, Rows(Deposited))
+        List.Fill_Grid()
+        Assert.Equal(1, Rows(List))
+
+        Deposit()
+        Deposited.Fill_Grid()
+        Ui.Press(Deposited, "btnBounceCheque_Click")
+        Assert.Empty(Said(Shown(Of FrmNewChequeRecD_6)(), "btnSaveAndClose_Click"))
+        Assert.Equal(0, Rows(Deposited))
+        Assert.Equal(1, Rows(Open(Of FrmSelectChequeRecH_3)()))
+        Assert.Equal(0D, Owes(Person))
+    End Sub
+
     ''' <summary>Fills FrmNewSimpleDoc of that type (its number is the next one offered) and saves it.</summary>
     Private Function SimpleDoc(ByVal Type As Enums.Fix_SimpleDocType, ByVal Price As Decimal, Optional ByVal DocNo As String = Nothing) As List(Of String)
         Dim F = Open(Of FrmNewSimpleDoc)(Sub(x) x.Fix_SimpleDocType_ID_ = Type)
