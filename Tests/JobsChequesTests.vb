@@ -166,6 +166,23 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
+    ''' V31: a cheque paid deleted from the list (answered yes) goes with its status line and its
+    ''' accounting document, and its cheque book page is offered again; answered no, nothing goes.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequePaidDeletedFreesItsPage()
+        Dim List = Open(Of FrmSelectChequePayH)()
+        Assert.Empty(PayCheque(5001, 1000, List))
+        Ui.Press(List, "btnSelectAll_Click")
+        Ui.Press(List, "UcGridToolBar1_Delete_Click", "No")
+        Assert.Equal(1, Rows(List))
+        Ui.Press(List, "UcGridToolBar1_Delete_Click", "Yes")
+        Assert.Equal(0, Rows(List))
+        Assert.Equal(0, CInt(Scalar("SELECT (SELECT COUNT(*) FROM ChequePayH) + (SELECT COUNT(*) FROM ChequePayD) + (SELECT COUNT(*) FROM DocH)")))
+        Assert.Empty(PayCheque(5001, 1000, List))
+    End Sub
+
+    ''' <summary>
     ''' V31 rules: a cheque book page already used is not offered for a second cheque; with the setting
     ''' that keeps bank accounts from going negative, passing a cheque the account cannot cover is
     ''' refused and rolled back; a cheque already passed cannot be passed again.
