@@ -147,6 +147,42 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
+    ''' V31: several cheques selected in the list (its select-all button) are passed together in
+    ''' FrmNewChequePayD_1_Batch, each with its pass line and accounting document.
+    ''' </summary>
+    <Fact>
+    Public Sub SelectedChequesPaidArePassedTogether()
+        Dim List = Open(Of FrmSelectChequePayH)()
+        Assert.Empty(PayCheque(5001, 1000, List))
+        Assert.Empty(PayCheque(5002, 2000, List))
+        Ui.Press(List, "btnSelectAll_Click")
+        Ui.Press(List, "btnPassCheque_Click")
+        Dim Batch = Shown(Of FrmNewChequePayD_1_Batch)()
+        Assert.Equal(2, Rows(Batch))
+        Assert.Empty(Said(Batch, "btnSaveAndClose_Click"))
+        Assert.Equal(0, Rows(List))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM ChequePayH WHERE Fix_ChequePayStatus_ID = 2")))
+        Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM DocH WHERE Fix_DocHType_ID = 6")))
+    End Sub
+
+    ''' <summary>
+    ''' V31: a cheque paid deleted from the list (answered yes) goes with its status line and its
+    ''' accounting document, and its cheque book page is offered again; answered no, nothing goes.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequePaidDeletedFreesItsPage()
+        Dim List = Open(Of FrmSelectChequePayH)()
+        Assert.Empty(PayCheque(5001, 1000, List))
+        Ui.Press(List, "btnSelectAll_Click")
+        Ui.Press(List, "UcGridToolBar1_Delete_Click", "No")
+        Assert.Equal(1, Rows(List))
+        Ui.Press(List, "UcGridToolBar1_Delete_Click", "Yes")
+        Assert.Equal(0, Rows(List))
+        Assert.Equal(0, CInt(Scalar("SELECT (SELECT COUNT(*) FROM ChequePayH) + (SELECT COUNT(*) FROM ChequePayD) + (SELECT COUNT(*) FROM DocH)")))
+        Assert.Empty(PayCheque(5001, 1000, List))
+    End Sub
+
+    ''' <summary>
     ''' V31 rules: a cheque book page already used is not offered for a second cheque; with the setting
     ''' that keeps bank accounts from going negative, passing a cheque the account cannot cover is
     ''' refused and rolled back; a cheque already passed cannot be passed again.
@@ -261,6 +297,38 @@ Public Class JobsChequesTests
         Assert.Equal(0, Rows(Spent))
         Assert.Equal(0D, Owes(Person))
         Assert.Equal(0D, Owes(Other))
+    End Sub
+
+    ''' <summary>
+    ''' V32: a deposited cheque's deposit is undone from the list of deposited cheques (back in
+    ''' hand); deposited again and returned by the bank there (FrmNewChequeRecD_6), it is a
+    ''' returned cheque and the person who gave it owes it again.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequeReceivedDepositIsUndoneOrReturnedByTheBank()
+        Dim List = Open(Of FrmSelectChequeRecH)()
+        Assert.Empty(ReceiveCheque("777004", List))
+        Dim Deposit = Sub()
+                          Ui.Press(List, "btnDepositCheque_Click")
+                          Dim F = Shown(Of FrmNewChequeRecD_4)()
+                          CType(Ui.Member(F, "ucfBankAccount"), MelriRia.ucFKSelector).ID = Bank
+                          Assert.Empty(Said(F, "btnSaveAndClose_Click"))
+                      End Sub
+        Deposit()
+        Dim Deposited = Open(Of FrmSelectChequeRecH_4)()
+        Assert.Equal(1, Rows(Deposited))
+        Ui.Press(Deposited, "CancelLastOperation_Click", "Yes")
+        Assert.Equal(0, Rows(Deposited))
+        List.Fill_Grid()
+        Assert.Equal(1, Rows(List))
+
+        Deposit()
+        Deposited.Fill_Grid()
+        Ui.Press(Deposited, "btnBounceCheque_Click")
+        Assert.Empty(Said(Shown(Of FrmNewChequeRecD_6)(), "btnSaveAndClose_Click"))
+        Assert.Equal(0, Rows(Deposited))
+        Assert.Equal(1, Rows(Open(Of FrmSelectChequeRecH_3)()))
+        Assert.Equal(0D, Owes(Person))
     End Sub
 
     ''' <summary>Fills FrmNewSimpleDoc of that type (its number is the next one offered) and saves it.</summary>
