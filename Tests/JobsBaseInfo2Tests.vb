@@ -37,8 +37,9 @@ Public Class JobsBaseInfo2Tests
     End Function
 
     ''' <summary>
-    ''' The whole round of a list window: new (name and the other boxes filled by Fill), the row in
-    ''' the grid, edit of its name, view, delete with its confirmation.
+    ''' The whole round of a list window: new (name and the other boxes filled by Fill), the row
+    ''' found with the where builder, edit of its name (the search kept), view, delete with its
+    ''' confirmation.
     ''' </summary>
     Private Shared Sub Round(Of TS As {Form, New}, TN As Form)(ByVal Fill As Action(Of Form))
         Using S As New TS
@@ -171,33 +172,49 @@ Public Class JobsBaseInfo2Tests
         Round(Of ValroBex.FrmSelectCoffer, ValroBex.FrmNewCoffer)(Nothing)
     End Sub
 
+    ''' <summary>
+    ''' V13 coding systems: the round through FrmNewCodingSystems; a coding system the program
+    ''' brought with it is not deleted (its message comes before any confirmation).
+    ''' </summary>
     <Fact>
-    Public Sub CodingSystems()
+    Public Sub CodingSystemsListNewEditDeleteButNotTheSystemsOwn()
         Round(Of ValroBex.FrmSelectCodingSystems, ValroBex.FrmNewCodingSystems)(Nothing)
+        Using S As New ValroBex.FrmSelectCodingSystems
+            S.Show()
+            Dim Seed As Integer = Grid(S).RowCount
+            Grid(S).SelectedItems.Add(0)
+            Assert.Equal({"خطا"}, Ui.Press(S, "UcGridToolBar1_Delete_Click", "Yes").Select(Function(m) m.Split(":"c)(0)))
+            Assert.Equal(Seed, Grid(S).RowCount)
+        End Using
     End Sub
 
+    ''' <summary>V14 discount groups of persons: new (with its percent), edit, view and delete through FrmNewDiscountGroupPerson.</summary>
     <Fact>
-    Public Sub DiscountGroupPerson()
+    Public Sub DiscountGroupPersonListNewEditDelete()
         Round(Of ValroBex.FrmSelectDiscountGroupPerson, ValroBex.FrmNewDiscountGroupPerson)(Sub(F) SetText(F, "txtDiscountPercent", "12.5"))
     End Sub
 
+    ''' <summary>V14 discount groups of goods: new (with its percent), edit, view and delete through FrmNewDiscountGroupGood.</summary>
     <Fact>
-    Public Sub DiscountGroupGood()
+    Public Sub DiscountGroupGoodListNewEditDelete()
         Round(Of ValroBex.FrmSelectDiscountGroupGood, ValroBex.FrmNewDiscountGroupGood)(Sub(F) SetText(F, "txtDiscountPercent", "12.5"))
     End Sub
 
+    ''' <summary>V15 tax groups of goods: new (with its percent), edit, view and delete through FrmNewTaxGroupGood.</summary>
     <Fact>
-    Public Sub TaxGroupGood()
+    Public Sub TaxGroupGoodListNewEditDelete()
         Round(Of ValroBex.FrmSelectTaxGroupGood, ValroBex.FrmNewTaxGroupGood)(Sub(F) SetText(F, "txtTaxPercent", "9"))
     End Sub
 
+    ''' <summary>V16 invoice increase items: new, edit, view and delete through FrmNewInvoiceIncrease.</summary>
     <Fact>
-    Public Sub InvoiceIncrease()
+    Public Sub InvoiceIncreaseListNewEditDelete()
         Round(Of ValroBex.FrmSelectInvoiceIncrease, ValroBex.FrmNewInvoiceIncrease)(Nothing)
     End Sub
 
+    ''' <summary>V16 invoice decrease items: new, edit, view and delete through FrmNewInvoiceDecrease.</summary>
     <Fact>
-    Public Sub InvoiceDecrease()
+    Public Sub InvoiceDecreaseListNewEditDelete()
         Round(Of ValroBex.FrmSelectInvoiceDecrease, ValroBex.FrmNewInvoiceDecrease)(Nothing)
     End Sub
 
@@ -236,8 +253,9 @@ Public Class JobsBaseInfo2Tests
         End Using
     End Sub
 
+    ''' <summary>V18 expense types: new, edit, view and delete through FrmNewExpenseType.</summary>
     <Fact>
-    Public Sub ExpenseType()
+    Public Sub ExpenseTypeListNewEditDelete()
         Round(Of ValroBex.FrmSelectExpenseType, ValroBex.FrmNewExpenseType)(Nothing)
     End Sub
     ''' <summary>
@@ -263,6 +281,81 @@ Public Class JobsBaseInfo2Tests
             Grid(S).MoveTo(4)
             Dialog(Of ValroBex.FrmFix_ReportDesiner)(S, "UcGridToolBar1_Edit_Click",
                 Sub(D) Assert.Equal("layout 4", CType(Ui.Member(D, "DesignerControl1"), FastReport.Design.StandardDesigner.DesignerControl).Report.Layout))
+        End Using
+    End Sub
+
+    ''' <summary>Fills a new row's form from the list and presses save; the texts of the messages shown.</summary>
+    Private Shared Function SaveNew(Of TN As Form)(ByVal S As Form, ByVal ParamArray Boxes() As String) As List(Of String)
+        Dim F = Open(Of TN)(S, "Add")
+        For i As Integer = 0 To Boxes.Length - 2 Step 2
+            SetText(F, Boxes(i), Boxes(i + 1))
+        Next
+        SaveNew = Ui.Press(F, "btnSaveAndClose_Click").Select(Function(m) m.Split(":"c)(0)).ToList()
+        F.Close()
+    End Function
+
+    ''' <summary>
+    ''' The FrmNew… forms' checks: a name already in the table is refused (also when it differs only
+    ''' in extra blanks); a discount or tax percent outside 0 to 100, or not a number, is refused;
+    ''' 0 and 100 pass. Nothing refused is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub NewFormsRefuseADuplicateNameAndAPercentOutOfRange()
+        Using S As New ValroBex.FrmSelectCoffer
+            S.Show()
+            Dim Seed As Integer = Grid(S).RowCount
+            Assert.Empty(SaveNew(Of ValroBex.FrmNewCoffer)(S, "txtRowName", "Till  A"))
+            Assert.Equal({"خطا"}, SaveNew(Of ValroBex.FrmNewCoffer)(S, "txtRowName", " Till A "))
+            Assert.Equal(Seed + 1, Grid(S).RowCount)
+        End Using
+        Using S As New ValroBex.FrmSelectDiscountGroupGood
+            S.Show()
+            For Each P In {"101", "-1", "x"}
+                Assert.Equal({"خطا"}, SaveNew(Of ValroBex.FrmNewDiscountGroupGood)(S, "txtRowName", "G" & P, "txtDiscountPercent", P))
+            Next
+            Assert.Equal(0, Grid(S).RowCount)
+            Assert.Empty(SaveNew(Of ValroBex.FrmNewDiscountGroupGood)(S, "txtRowName", "G100", "txtDiscountPercent", "100"))
+            Assert.Empty(SaveNew(Of ValroBex.FrmNewDiscountGroupGood)(S, "txtRowName", "G0", "txtDiscountPercent", "0"))
+            Assert.Equal(2, Grid(S).RowCount)
+        End Using
+        Using S As New ValroBex.FrmSelectTaxGroupGood
+            S.Show()
+            Assert.Equal({"خطا"}, SaveNew(Of ValroBex.FrmNewTaxGroupGood)(S, "txtRowName", "T", "txtTaxPercent", "100.5"))
+            Assert.Equal(0, Grid(S).RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' V11's rules: a cheque book's name is unique on its bank account only, so another account
+    ''' may use it; a book needs an account, and a serial and count that are numbers.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequeBookNameIsUniquePerBankAccount()
+        Dim Bank As New SR_DatabaseLayer.Salesroom.BankAccount()
+        Assert.True(Bank.Insert_("100", "Bank one", False, ""))
+        Assert.True(Bank.Insert_("200", "Bank two", False, ""))
+        Using S As New ValroBex.FrmSelectChequeBook
+            S.Show()
+            Dim Book = Function(Account As Integer, Serial As String)
+                           Dim Shown As New List(Of String)
+                           Dialog(Of ValroBex.FrmNewChequeBook)(S, "UcGridToolBar1_Add_Click",
+                               Sub(F)
+                                   If Account > 0 Then CType(Ui.Member(F, "ucfBankAccount"), MelriRia.ucFKSelector).ID = Account
+                                   SetText(F, "txtRowName", "Book")
+                                   SetText(F, "txtFrirsPageSerial", Serial)
+                                   SetText(F, "txtPagesCount", "2")
+                                   Shown = Ui.Press(F, "btnSaveAndClose_Click").Select(Function(m) m.Split(":"c)(0)).ToList()
+                               End Sub)
+                           Return Shown
+                       End Function
+            Assert.Empty(Book(1, "10"))
+            Assert.Equal({"خطا"}, Book(1, "20"))
+            Assert.Empty(Book(2, "20"))
+            Assert.Equal({"خطا"}, Book(0, "30"))
+            Assert.Equal({"خطا"}, Book(2, "3x"))
+            Assert.Equal(2, Grid(S).RowCount)
+            Dim Pages As New SR_DatabaseLayer.Salesroom.ChequeBookPage()
+            Assert.Equal({2, 2}, {Pages.Select_All(1, "").Rows.Count, Pages.Select_All(2, "").Rows.Count})
         End Using
     End Sub
 

@@ -396,6 +396,7 @@ Namespace DevComponents.DotNetBar
             p.Maximum = Math.Max(_min, _max)
             p.Value = Math.Min(Math.Max(_value, p.Minimum), p.Maximum)
             p.Width = _width
+            p.Control.Visible = Visible ' the hosted bar stays on screen when only its strip item is hidden
         End Sub
     End Class
 
