@@ -359,4 +359,48 @@ Public Class JobsBaseInfo2Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' V11 once a cheque has been paid from a book: its serial and count are locked and an edit
+    ''' keeps its pages; the used page is not edited; the book is not deleted.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequeBookWithAPaidChequeKeepsItsPages()
+        Assert.True(New SR_DatabaseLayer.Salesroom.BankAccount().Insert_("100", "Bank one", False, ""))
+        Assert.True(New SR_DatabaseLayer.Salesroom.ChequeBook().Insert_(1, "Book", 1000, 2, ""))
+        Dim Pages As New SR_DatabaseLayer.Salesroom.ChequeBookPage()
+        Assert.True(Pages.Insert_(1, 1000) And Pages.Insert_(1, 1001))
+        Using Cn As New SqlClient.SqlConnection(PublicVariables.CnString), Cmd As New SqlClient.SqlCommand("INSERT INTO ChequePayH (ChequeBookPage_ID, ChequePrice) VALUES (@P, 500)", Cn)
+            Cn.Open()
+            Cmd.Parameters.AddWithValue("@P", 2)
+            Cmd.ExecuteNonQuery()
+        End Using
+        Using S As New ValroBex.FrmSelectChequeBook
+            S.Show()
+            Dialog(Of ValroBex.FrmNewChequeBook)(S, "UcGridToolBar1_Edit_Click",
+                Sub(F)
+                    Assert.True(CType(Ui.Member(F, "txtFrirsPageSerial"), TextBox).ReadOnly)
+                    SetText(F, "txtRowName", "Book renamed")
+                    Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                End Sub)
+            Assert.True(Find(S, "Book renamed"))
+            Assert.Equal({"1", "2"}, Pages.Select_All(1, "").Rows.Cast(Of DataRow)().Select(Function(r) r("RowID").ToString()))
+
+            Ui.Press(S, "btnViewPages_Click")
+            Dim P = Application.OpenForms.OfType(Of ValroBex.FrmSelectChequeBookPage)().Last()
+            Grid(P).MoveTo(1)
+            Dialog(Of ValroBex.FrmNewChequeBookPage)(P, "UcGridToolBar1_Edit_Click",
+                Sub(E)
+                    CType(Ui.Member(E, "chkIsVoid"), CheckBox).Checked = True
+                    Assert.Equal({"خطا"}, Ui.Press(E, "btnSaveAndClose_Click").Select(Function(m) m.Split(":"c)(0)))
+                End Sub)
+            Assert.Equal({"False", "False"}, Column(P, "IsVoid"))
+            P.Close()
+
+            Grid(S).SelectedItems.Add(Grid(S).CurrentRow.RowIndex)
+            Assert.Equal({"تائید حذف", "خطا"}, Ui.Press(S, "UcGridToolBar1_Delete_Click", "Yes").Select(Function(m) m.Split(":"c)(0)))
+            Assert.True(Find(S, "Book renamed"))
+            Assert.Equal(2, Pages.Select_All(1, "").Rows.Count)
+        End Using
+    End Sub
+
 End Class

@@ -51,6 +51,15 @@ Namespace Salesroom
             Return CInt(Scalar("SELECT COUNT(*) FROM ChequeBook WHERE RowName = @N AND BankAccount_ID = @B AND RowID <> @RowID", "@N", RowName, "@B", BankAccount_ID, "@RowID", RowID)) = 0
         End Function
 
+        ''' <summary>A book a cheque has been paid from is kept, with its pages: the cheque points at one of them.</summary>
+        Public Shadows Function Delete_(ByVal RowID As Int64) As Boolean
+            If IsExist_In_ChequePayH(RowID) Then
+                SR_Common.PublicVariables.LastErrorDesc_ = "این اطلاعات در جای دیگری به کار رفته است و حذف یا تغییر آن ممکن نیست"
+                Return False
+            End If
+            Return MyBase.Delete_(RowID)
+        End Function
+
         ''' <summary>True when a cheque has been paid from a page of the book.</summary>
         Public Function IsExist_In_ChequePayH(ByVal RowID As Int64) As Boolean
             Return CInt(Scalar("SELECT COUNT(*) FROM ChequePayH H JOIN ChequeBookPage P ON P.RowID = H.ChequeBookPage_ID WHERE P.ChequeBook_ID = @RowID", "@RowID", RowID)) > 0
