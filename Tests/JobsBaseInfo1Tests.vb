@@ -1,0 +1,166 @@
+Imports Xunit
+Imports SR_Common
+
+''' <summary>
+''' Base information lists V2 to V10: each list window with its FrmNew… form, as the user drives
+''' them (the grid toolbar's new / edit / view / delete, the form's save buttons, the where
+''' builder), on a database of their own.
+''' </summary>
+<Collection("DataLayer1")>
+Public Class JobsBaseInfo1Tests
+    Implements IDisposable
+
+    Private ReadOnly SavedCn As Object = Ui.UseNewDatabase()
+    Private ReadOnly SavedSuper As Boolean = PublicVariables.IsSuperUser_Logged
+
+    Public Sub New()
+        PublicVariables.IsSuperUser_Logged = True
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        PublicVariables.IsSuperUser_Logged = SavedSuper
+        Ui.UseDatabase(SavedCn)
+    End Sub
+
+    Private Shared Function Grid(ByVal F As Form) As Janus.Windows.GridEX.GridEX
+        Return CType(Ui.Member(F, "GridEX1"), Janus.Windows.GridEX.GridEX)
+    End Function
+
+    Private Shared Sub SetText(ByVal F As Form, ByVal Box As String, ByVal Text As String)
+        CType(Ui.Member(F, Box), Control).Text = Text
+    End Sub
+
+    Private Shared Function GetText(ByVal F As Form, ByVal Box As String) As String
+        Return CType(Ui.Member(F, Box), Control).Text
+    End Function
+
+    ''' <summary>
+    ''' Presses a list window's toolbar command and does Act on the FrmNew… form it opens, shown
+    ''' modal or not; the form is closed after if Act leaves it open.
+    ''' </summary>
+    Private Shared Sub Drive(Of T As Form)(ByVal S As Form, ByVal Command As String, ByVal Act As Action(Of Form))
+        Dim Done As Boolean = False
+        Using Tm As New Timer With {.Interval = 50}
+            AddHandler Tm.Tick, Sub()
+                                    Dim D = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Modal)
+                                    If D Is Nothing OrElse Done Then Exit Sub
+                                    Done = True
+                                    Tm.Stop()
+                                    Act(D)
+                                    If D.Visible Then D.Close()
+                                End Sub
+            Tm.Start()
+            S.GetType().GetMethod("UcGridToolBar1_" & Command & "_Click", Ui.Flags).Invoke(S, New Object() {})
+        End Using
+        If Done Then Return
+        Dim F = Application.OpenForms.OfType(Of T)().Last()
+        Act(F)
+        If F.Visible Then F.Close()
+    End Sub
+
+    ''' <summary>The values of a grid column, top to bottom.</summary>
+    Private Shared Function Column(ByVal S As Form, ByVal Name As String) As List(Of String)
+        Dim G = Grid(S)
+        Return Enumerable.Range(0, G.RowCount).Select(Function(i) G.GetRow(i).Cells(Name).Value.ToString()).ToList()
+    End Function
+
+    ''' <summary>Makes the row whose RowName is Name the grid's current row.</summary>
+    Private Shared Sub Pick(ByVal S As Form, ByVal Name As String)
+        Dim G = Grid(S)
+        Assert.True(G.Find(G.CurrentTable.Columns("RowName"), Janus.Windows.GridEX.ConditionOperator.Equal, Name, -1, 1), Name)
+    End Sub
+
+    ''' <summary>Searches with the list's where builder: Column containing Text (smart search), or all rows for an empty Text.</summary>
+    Private Shared Sub Search(ByVal S As Form, ByVal Column As String, ByVal Text As String)
+        Dim W As Object = Ui.Member(S, "ucWhere1")
+        Dim Fields As Object = Ui.Member(W, "cboFields")
+        Fields.SelectedIndex = If(Text = "", 0, Fields.Items.IndexOf(Grid(S).CurrentTable.Columns(Column).Caption))
+        Dim Box As Control = Ui.Member(W, "txtSearch1")
+        If Text <> "" Then Assert.True(Box.Visible AndAlso Box.Width > 0, "the search box shows")
+        Box.Text = Text
+        Assert.Empty(Ui.Press(W, "btnSearch_Click"))
+    End Sub
+
+    ''' <summary>Deletes the current row through the toolbar, saying yes; the messages shown.</summary>
+    Private Shared Function Delete(ByVal S As Form) As List(Of String)
+        Grid(S).SelectedItems.Add(Grid(S).CurrentRow.RowIndex)
+        Return Ui.Press(S, "UcGridToolBar1_Delete_Click", "Yes")
+    End Function
+
+    ''' <summary>
+    ''' The round of a list window: new (a name, and what Fill sets), found by the where builder,
+    ''' edited (Check sees the edit form first), viewed, deleted.
+    ''' </summary>
+    Private Shared Sub Round(Of TS As {Form, New}, TN As Form)(ByVal Fill As Action(Of Form), Optional ByVal Check As Action(Of Form) = Nothing)
+        Using S As New TS
+            S.Show()
+            Search(S, "RowName", "")
+            Dim Seed As Integer = Grid(S).RowCount
+            Drive(Of TN)(S, "Add", Sub(F)
+                                       SetText(F, "txtRowName", "Row one")
+                                       If Fill IsNot Nothing Then Fill(F)
+                                       Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                   End Sub)
+            Search(S, "RowName", "Row one")
+            Assert.Equal({"Row one"}, Column(S, "RowName"))
+            Drive(Of TN)(S, "Edit", Sub(F)
+                                        Assert.Equal("Row one", GetText(F, "txtRowName"))
+                                        If Check IsNot Nothing Then Check(F)
+                                        SetText(F, "txtRowName", "Row two")
+                                        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                    End Sub)
+            Search(S, "RowName", "")
+            Assert.Equal(Seed + 1, Grid(S).RowCount)
+            Pick(S, "Row two")
+            Drive(Of TN)(S, "View", Sub(F) Assert.Equal("Row two", GetText(F, "txtRowName")))
+            Assert.Equal(2, Delete(S).Count)
+            Assert.Equal(Seed, Grid(S).RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>V2 persons: a person's type and opening remainder type come back into the edit form as saved.</summary>
+    <Fact>
+    Public Sub PersonsRoundKeepsTypeAndRemainderType()
+        Round(Of ValroBex.FrmSelectPerson, ValroBex.FrmNewPerson)(Nothing,
+            Sub(F)
+                Assert.Equal(1, CInt(Ui.Member(F, "cboFix_PersonType_ID").SelectedValue))
+                Assert.NotEqual(-1, CInt(Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedIndex))
+            End Sub)
+    End Sub
+
+    ''' <summary>V3 person categories.</summary>
+    <Fact>
+    Public Sub PersonCategoriesRound()
+        Round(Of ValroBex.FrmSelectPersonCategory, ValroBex.FrmNewPersonCategory)(Nothing)
+    End Sub
+
+    ''' <summary>V6 measure units.</summary>
+    <Fact>
+    Public Sub MeasureUnitsRound()
+        Round(Of ValroBex.FrmSelectMeasureUnit, ValroBex.FrmNewMeasureUnit)(Nothing)
+    End Sub
+
+    ''' <summary>V7 warehouses.</summary>
+    <Fact>
+    Public Sub WarehousesRound()
+        Round(Of ValroBex.FrmSelectWarehouse, ValroBex.FrmNewWarehouse)(Nothing)
+    End Sub
+
+    ''' <summary>V8 services.</summary>
+    <Fact>
+    Public Sub ServicesRound()
+        Round(Of ValroBex.FrmSelectServices, ValroBex.FrmNewServices)(Sub(F) SetText(F, "txtRowCode", "501"))
+    End Sub
+
+    ''' <summary>V10 bank accounts.</summary>
+    <Fact>
+    Public Sub BankAccountsRound()
+        Round(Of ValroBex.FrmSelectBankAccount, ValroBex.FrmNewBankAccount)(Sub(F) SetText(F, "txtRowCode", "4455"))
+    End Sub
+
+    ''' <summary>V5 good categories (the list).</summary>
+    <Fact>
+    Public Sub GoodCategoriesRound()
+        Round(Of ValroBex.FrmSelectGoodCategory, ValroBex.FrmNewGoodCategory)(Sub(F) SetText(F, "txtRowCode", "7"))
+    End Sub
+End Class
