@@ -158,6 +158,50 @@ Public Class JobsBaseInfo1Tests
         Round(Of ValroBex.FrmSelectBankAccount, ValroBex.FrmNewBankAccount)(Sub(F) SetText(F, "txtRowCode", "4455"))
     End Sub
 
+    ''' <summary>
+    ''' V4 goods: a good saved with its Iran code beside its barcode, found in the list, then a
+    ''' second measure unit (a box of ten) given to it through the good's measure-unit list, whose
+    ''' unit picker shows its select button apart from its clear button.
+    ''' </summary>
+    <Fact>
+    Public Sub GoodSavedWithItsCodesAndASecondMeasureUnit()
+        Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
+        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(0, "AND RowName = 'Box'").Rows(0)("RowID"))
+        Using S As New ValroBex.FrmSelectGood
+            S.Show()
+            Drive(Of ValroBex.FrmNewGood)(S, "Add", Sub(F)
+                                                        SetText(F, "txtRowCode", "1001")
+                                                        SetText(F, "txtRowName", "Rice")
+                                                        Ui.Member(F, "ucfMain_MeasureUnit_ID").ID = 1
+                                                        Ui.Member(F, "ucfDefault_MeasureUnit_ID").ID = 1
+                                                        Ui.Member(F, "ucmPurchasePrice").Value = 1000D
+                                                        Ui.Member(F, "ucmSalePrice").Value = 1500D
+                                                        Dim Codes = Grid(F)
+                                                        Assert.True(Codes.Find(Codes.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, 2, -1, 1))
+                                                        Codes.CurrentRow.Cells("RowCode").Value = "IR-5"
+                                                        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                    End Sub)
+            Search(S, "RowName", "")
+            Assert.Equal({"Rice"}, Column(S, "RowName"))
+            Assert.Equal({"1001"}, Column(S, "RowCode"))
+            Assert.Equal({"IR-5"}, Column(S, "IranCode"))
+            Ui.Press(S, "btnGoodMeasureUnit_Click")
+            Using U = Application.OpenForms.OfType(Of ValroBex.FrmSelectGoodMeasureUnit)().Last()
+                Drive(Of ValroBex.FrmNewGoodMeasureUnit)(U, "Add", Sub(F)
+                                                                       Dim Picker As Control = Ui.Member(F, "ucfMeasureUnit_ID")
+                                                                       Assert.False(CType(Ui.Member(Picker, "btnSelect"), Control).Bounds.IntersectsWith(CType(Ui.Member(Picker, "btnClear"), Control).Bounds))
+                                                                       Ui.Member(F, "ucfMeasureUnit_ID").ID = Box
+                                                                       SetText(F, "txtTransformRatio", "10")
+                                                                       Ui.Member(F, "ucmPurchasePrice").Value = 10000D
+                                                                       Ui.Member(F, "ucmSalePrice").Value = 15000D
+                                                                       Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                                   End Sub)
+                Assert.Equal({Box.ToString()}, Column(U, "MeasureUnit_ID"))
+                Assert.Equal(10D, CDec(Column(U, "TransformRatio")(0)))
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>V5 good categories (the list).</summary>
     <Fact>
     Public Sub GoodCategoriesRound()
