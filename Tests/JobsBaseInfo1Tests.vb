@@ -202,6 +202,30 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' V5 good categories, the tree: a category under another shows under it, and the tree's
+    ''' command opens the list of the chosen category's children.
+    ''' </summary>
+    <Fact>
+    Public Sub GoodCategoryTreeNestsAndOpensTheChildrenList()
+        Dim C As New SR_DatabaseLayer.Salesroom.GoodCategory
+        Assert.True(C.Insert_(-1, "1", "Food", ""))
+        Dim Food As Long = CLng(C.Select_All_(2, -1, "").Rows(0)("RowID"))
+        Assert.True(C.Insert_(Food, "1", "Rice", ""))
+        Using T As New ValroBex.FrmTreeGoodCategory
+            T.Show()
+            Dim Tree As TreeView = Ui.Member(T, "TreeView1")
+            Dim Root = Tree.Nodes(0)
+            Assert.Equal({"1 - Food"}, Root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal({"1 - Rice"}, Root.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Tree.SelectedNode = Root.Nodes(0)
+            Ui.Press(T, "btnShowAccountTreeForm_Click")
+            Using L = Application.OpenForms.OfType(Of ValroBex.FrmSelectGoodCategory)().Last()
+                Assert.Equal({"Rice"}, Column(L, "RowName"))
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>V5 good categories (the list).</summary>
     <Fact>
     Public Sub GoodCategoriesRound()
