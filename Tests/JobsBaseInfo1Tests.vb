@@ -226,6 +226,38 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' V9 production formulas: a product's formula entered through the products list (new opens
+    ''' the product's formula list, whose new takes a primary good and its amount) makes it a
+    ''' product in that list; deleting the product there takes its formula away.
+    ''' </summary>
+    <Fact>
+    Public Sub ProductionFormulaMakesAProductAndGoesWithIt()
+        Dim G As New SR_DatabaseLayer.Salesroom.Good
+        Assert.True(G.Insert_(Main_MeasureUnit_ID:=1, Default_MeasureUnit_ID:=1, RowCode:="1", RowName:="Bread"))
+        Assert.True(G.Insert_(Main_MeasureUnit_ID:=1, Default_MeasureUnit_ID:=1, RowCode:="2", RowName:="Flour"))
+        Dim Id = Function(Name As String) CLng(G.Select_All(2, "AND RowName = '" & Name & "'").Rows(0)("RowID"))
+        Using P As New ValroBex.FrmSelectGood_Products
+            P.Show()
+            Assert.Equal(0, Grid(P).RowCount)
+            Assert.Empty(Ui.Press(P, "UcGridToolBar1_Add_Click"))
+            Using S = Application.OpenForms.OfType(Of ValroBex.FrmSelectProductionFormula)().Last()
+                Ui.Member(S, "ucfGood").ID = Id("Bread")
+                Drive(Of ValroBex.FrmNewProductionFormula)(S, "Add", Sub(F)
+                                                                         Ui.Member(F, "ucfGood").ID = Id("Flour")
+                                                                         SetText(F, "txtConsumeValue", "0.5")
+                                                                         Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                                     End Sub)
+                Assert.Equal(1, Grid(S).RowCount)
+            End Using
+            Ui.Press(P, "Fill_Grid")
+            Assert.Equal({"Bread"}, Column(P, "Product_Good_ID_N"))
+            Assert.Equal(2, Delete(P).Count)
+            Assert.Equal(0, Grid(P).RowCount)
+            Assert.Equal(0, New SR_DatabaseLayer.Salesroom.ProductionFormula().Select_ProductionFormula(Id("Bread"), "").Rows.Count)
+        End Using
+    End Sub
+
     ''' <summary>V5 good categories (the list).</summary>
     <Fact>
     Public Sub GoodCategoriesRound()
