@@ -396,6 +396,8 @@ Namespace DevComponents.DotNetBar
             p.Maximum = Math.Max(_min, _max)
             p.Value = Math.Min(Math.Max(_value, p.Minimum), p.Maximum)
             p.Width = _width
+            ' The bar itself is hidden too, as a hidden strip item may leave its control showing.
+            p.Control.Visible = Visible
         End Sub
     End Class
 
