@@ -1,0 +1,266 @@
+Imports Xunit
+Imports SR_Common
+
+''' <summary>
+''' Base information lists V2 to V10: each list window with its FrmNew… form, as the user drives
+''' them (the grid toolbar's new / edit / view / delete, the form's save buttons, the where
+''' builder), on a database of their own.
+''' </summary>
+<Collection("DataLayer1")>
+Public Class JobsBaseInfo1Tests
+    Implements IDisposable
+
+    Private ReadOnly SavedCn As Object = Ui.UseNewDatabase()
+    Private ReadOnly SavedSuper As Boolean = PublicVariables.IsSuperUser_Logged
+
+    Public Sub New()
+        PublicVariables.IsSuperUser_Logged = True
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        PublicVariables.IsSuperUser_Logged = SavedSuper
+        Ui.UseDatabase(SavedCn)
+    End Sub
+
+    Private Shared Function Grid(ByVal F As Form) As Janus.Windows.GridEX.GridEX
+        Return CType(Ui.Member(F, "GridEX1"), Janus.Windows.GridEX.GridEX)
+    End Function
+
+    Private Shared Sub SetText(ByVal F As Form, ByVal Box As String, ByVal Text As String)
+        CType(Ui.Member(F, Box), Control).Text = Text
+    End Sub
+
+    Private Shared Function GetText(ByVal F As Form, ByVal Box As String) As String
+        Return CType(Ui.Member(F, Box), Control).Text
+    End Function
+
+    ''' <summary>
+    ''' Presses a list window's toolbar command and does Act on the FrmNew… form it opens, shown
+    ''' modal or not; the form is closed after if Act leaves it open.
+    ''' </summary>
+    Private Shared Sub Drive(Of T As Form)(ByVal S As Form, ByVal Command As String, ByVal Act As Action(Of Form))
+        Dim Done As Boolean = False
+        Using Tm As New Timer With {.Interval = 50}
+            AddHandler Tm.Tick, Sub()
+                                    Dim D = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Modal)
+                                    If D Is Nothing OrElse Done Then Exit Sub
+                                    Done = True
+                                    Tm.Stop()
+                                    Act(D)
+                                    If D.Visible Then D.Close()
+                                End Sub
+            Tm.Start()
+            S.GetType().GetMethod("UcGridToolBar1_" & Command & "_Click", Ui.Flags).Invoke(S, New Object() {})
+        End Using
+        If Done Then Return
+        Dim F = Application.OpenForms.OfType(Of T)().Last()
+        Act(F)
+        If F.Visible Then F.Close()
+    End Sub
+
+    ''' <summary>The values of a grid column, top to bottom.</summary>
+    Private Shared Function Column(ByVal S As Form, ByVal Name As String) As List(Of String)
+        Dim G = Grid(S)
+        Return Enumerable.Range(0, G.RowCount).Select(Function(i) G.GetRow(i).Cells(Name).Value.ToString()).ToList()
+    End Function
+
+    ''' <summary>Makes the row whose RowName is Name the grid's current row.</summary>
+    Private Shared Sub Pick(ByVal S As Form, ByVal Name As String)
+        Dim G = Grid(S)
+        Assert.True(G.Find(G.CurrentTable.Columns("RowName"), Janus.Windows.GridEX.ConditionOperator.Equal, Name, -1, 1), Name)
+    End Sub
+
+    ''' <summary>Searches with the list's where builder: Column containing Text (smart search), or all rows for an empty Text.</summary>
+    Private Shared Sub Search(ByVal S As Form, ByVal Column As String, ByVal Text As String)
+        Dim W As Object = Ui.Member(S, "ucWhere1")
+        Dim Fields As Object = Ui.Member(W, "cboFields")
+        Fields.SelectedIndex = If(Text = "", 0, Fields.Items.IndexOf(Grid(S).CurrentTable.Columns(Column).Caption))
+        Dim Box As Control = Ui.Member(W, "txtSearch1")
+        If Text <> "" Then Assert.True(Box.Visible AndAlso Box.Width > 0, "the search box shows")
+        Box.Text = Text
+        Assert.Empty(Ui.Press(W, "btnSearch_Click"))
+    End Sub
+
+    ''' <summary>Deletes the current row through the toolbar, saying yes; the messages shown.</summary>
+    Private Shared Function Delete(ByVal S As Form) As List(Of String)
+        Grid(S).SelectedItems.Add(Grid(S).CurrentRow.RowIndex)
+        Return Ui.Press(S, "UcGridToolBar1_Delete_Click", "Yes")
+    End Function
+
+    ''' <summary>
+    ''' The round of a list window: new (a name, and what Fill sets), found by the where builder,
+    ''' edited (Check sees the edit form first), viewed, deleted.
+    ''' </summary>
+    Private Shared Sub Round(Of TS As {Form, New}, TN As Form)(ByVal Fill As Action(Of Form), Optional ByVal Check As Action(Of Form) = Nothing)
+        Using S As New TS
+            S.Show()
+            Search(S, "RowName", "")
+            Dim Seed As Integer = Grid(S).RowCount
+            Drive(Of TN)(S, "Add", Sub(F)
+                                       SetText(F, "txtRowName", "Row one")
+                                       If Fill IsNot Nothing Then Fill(F)
+                                       Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                   End Sub)
+            Search(S, "RowName", "Row one")
+            Assert.Equal({"Row one"}, Column(S, "RowName"))
+            Drive(Of TN)(S, "Edit", Sub(F)
+                                        Assert.Equal("Row one", GetText(F, "txtRowName"))
+                                        If Check IsNot Nothing Then Check(F)
+                                        SetText(F, "txtRowName", "Row two")
+                                        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                    End Sub)
+            Search(S, "RowName", "")
+            Assert.Equal(Seed + 1, Grid(S).RowCount)
+            Pick(S, "Row two")
+            Drive(Of TN)(S, "View", Sub(F) Assert.Equal("Row two", GetText(F, "txtRowName")))
+            Assert.Equal(2, Delete(S).Count)
+            Assert.Equal(Seed, Grid(S).RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>V2 persons: a person's type and opening remainder type come back into the edit form as saved.</summary>
+    <Fact>
+    Public Sub PersonsRoundKeepsTypeAndRemainderType()
+        Round(Of ValroBex.FrmSelectPerson, ValroBex.FrmNewPerson)(Nothing,
+            Sub(F)
+                Assert.Equal(1, CInt(Ui.Member(F, "cboFix_PersonType_ID").SelectedValue))
+                Assert.NotEqual(-1, CInt(Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedIndex))
+            End Sub)
+    End Sub
+
+    ''' <summary>V3 person categories.</summary>
+    <Fact>
+    Public Sub PersonCategoriesRound()
+        Round(Of ValroBex.FrmSelectPersonCategory, ValroBex.FrmNewPersonCategory)(Nothing)
+    End Sub
+
+    ''' <summary>V6 measure units.</summary>
+    <Fact>
+    Public Sub MeasureUnitsRound()
+        Round(Of ValroBex.FrmSelectMeasureUnit, ValroBex.FrmNewMeasureUnit)(Nothing)
+    End Sub
+
+    ''' <summary>V7 warehouses.</summary>
+    <Fact>
+    Public Sub WarehousesRound()
+        Round(Of ValroBex.FrmSelectWarehouse, ValroBex.FrmNewWarehouse)(Nothing)
+    End Sub
+
+    ''' <summary>V8 services.</summary>
+    <Fact>
+    Public Sub ServicesRound()
+        Round(Of ValroBex.FrmSelectServices, ValroBex.FrmNewServices)(Sub(F) SetText(F, "txtRowCode", "501"))
+    End Sub
+
+    ''' <summary>V10 bank accounts.</summary>
+    <Fact>
+    Public Sub BankAccountsRound()
+        Round(Of ValroBex.FrmSelectBankAccount, ValroBex.FrmNewBankAccount)(Sub(F) SetText(F, "txtRowCode", "4455"))
+    End Sub
+
+    ''' <summary>
+    ''' V4 goods: a good saved with its Iran code beside its barcode, found in the list, then a
+    ''' second measure unit (a box of ten) given to it through the good's measure-unit list, whose
+    ''' unit picker shows its select button apart from its clear button.
+    ''' </summary>
+    <Fact>
+    Public Sub GoodSavedWithItsCodesAndASecondMeasureUnit()
+        Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
+        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(0, "AND RowName = 'Box'").Rows(0)("RowID"))
+        Using S As New ValroBex.FrmSelectGood
+            S.Show()
+            Drive(Of ValroBex.FrmNewGood)(S, "Add", Sub(F)
+                                                        SetText(F, "txtRowCode", "1001")
+                                                        SetText(F, "txtRowName", "Rice")
+                                                        Ui.Member(F, "ucfMain_MeasureUnit_ID").ID = 1
+                                                        Ui.Member(F, "ucfDefault_MeasureUnit_ID").ID = 1
+                                                        Ui.Member(F, "ucmPurchasePrice").Value = 1000D
+                                                        Ui.Member(F, "ucmSalePrice").Value = 1500D
+                                                        Dim Codes = Grid(F)
+                                                        Assert.True(Codes.Find(Codes.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, 2, -1, 1))
+                                                        Codes.CurrentRow.Cells("RowCode").Value = "IR-5"
+                                                        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                    End Sub)
+            Search(S, "RowName", "")
+            Assert.Equal({"Rice"}, Column(S, "RowName"))
+            Assert.Equal({"1001"}, Column(S, "RowCode"))
+            Assert.Equal({"IR-5"}, Column(S, "IranCode"))
+            Ui.Press(S, "btnGoodMeasureUnit_Click")
+            Using U = Application.OpenForms.OfType(Of ValroBex.FrmSelectGoodMeasureUnit)().Last()
+                Drive(Of ValroBex.FrmNewGoodMeasureUnit)(U, "Add", Sub(F)
+                                                                       Dim Picker As Control = Ui.Member(F, "ucfMeasureUnit_ID")
+                                                                       Assert.False(CType(Ui.Member(Picker, "btnSelect"), Control).Bounds.IntersectsWith(CType(Ui.Member(Picker, "btnClear"), Control).Bounds))
+                                                                       Ui.Member(F, "ucfMeasureUnit_ID").ID = Box
+                                                                       SetText(F, "txtTransformRatio", "10")
+                                                                       Ui.Member(F, "ucmPurchasePrice").Value = 10000D
+                                                                       Ui.Member(F, "ucmSalePrice").Value = 15000D
+                                                                       Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                                   End Sub)
+                Assert.Equal({Box.ToString()}, Column(U, "MeasureUnit_ID"))
+                Assert.Equal(10D, CDec(Column(U, "TransformRatio")(0)))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' V5 good categories, the tree: a category under another shows under it, and the tree's
+    ''' command opens the list of the chosen category's children.
+    ''' </summary>
+    <Fact>
+    Public Sub GoodCategoryTreeNestsAndOpensTheChildrenList()
+        Dim C As New SR_DatabaseLayer.Salesroom.GoodCategory
+        Assert.True(C.Insert_(-1, "1", "Food", ""))
+        Dim Food As Long = CLng(C.Select_All_(2, -1, "").Rows(0)("RowID"))
+        Assert.True(C.Insert_(Food, "1", "Rice", ""))
+        Using T As New ValroBex.FrmTreeGoodCategory
+            T.Show()
+            Dim Tree As TreeView = Ui.Member(T, "TreeView1")
+            Dim Root = Tree.Nodes(0)
+            Assert.Equal({"1 - Food"}, Root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal({"1 - Rice"}, Root.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Tree.SelectedNode = Root.Nodes(0)
+            Ui.Press(T, "btnShowAccountTreeForm_Click")
+            Using L = Application.OpenForms.OfType(Of ValroBex.FrmSelectGoodCategory)().Last()
+                Assert.Equal({"Rice"}, Column(L, "RowName"))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' V9 production formulas: a product's formula entered through the products list (new opens
+    ''' the product's formula list, whose new takes a primary good and its amount) makes it a
+    ''' product in that list; deleting the product there takes its formula away.
+    ''' </summary>
+    <Fact>
+    Public Sub ProductionFormulaMakesAProductAndGoesWithIt()
+        Dim G As New SR_DatabaseLayer.Salesroom.Good
+        Assert.True(G.Insert_(Main_MeasureUnit_ID:=1, Default_MeasureUnit_ID:=1, RowCode:="1", RowName:="Bread"))
+        Assert.True(G.Insert_(Main_MeasureUnit_ID:=1, Default_MeasureUnit_ID:=1, RowCode:="2", RowName:="Flour"))
+        Dim Id = Function(Name As String) CLng(G.Select_All(2, "AND RowName = '" & Name & "'").Rows(0)("RowID"))
+        Using P As New ValroBex.FrmSelectGood_Products
+            P.Show()
+            Assert.Equal(0, Grid(P).RowCount)
+            Assert.Empty(Ui.Press(P, "UcGridToolBar1_Add_Click"))
+            Using S = Application.OpenForms.OfType(Of ValroBex.FrmSelectProductionFormula)().Last()
+                Ui.Member(S, "ucfGood").ID = Id("Bread")
+                Drive(Of ValroBex.FrmNewProductionFormula)(S, "Add", Sub(F)
+                                                                         Ui.Member(F, "ucfGood").ID = Id("Flour")
+                                                                         SetText(F, "txtConsumeValue", "0.5")
+                                                                         Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                                     End Sub)
+                Assert.Equal(1, Grid(S).RowCount)
+            End Using
+            Ui.Press(P, "Fill_Grid")
+            Assert.Equal({"Bread"}, Column(P, "Product_Good_ID_N"))
+            Assert.Equal(2, Delete(P).Count)
+            Assert.Equal(0, Grid(P).RowCount)
+            Assert.Equal(0, New SR_DatabaseLayer.Salesroom.ProductionFormula().Select_ProductionFormula(Id("Bread"), "").Rows.Count)
+        End Using
+    End Sub
+
+    ''' <summary>V5 good categories (the list).</summary>
+    <Fact>
+    Public Sub GoodCategoriesRound()
+        Round(Of ValroBex.FrmSelectGoodCategory, ValroBex.FrmNewGoodCategory)(Sub(F) SetText(F, "txtRowCode", "7"))
+    End Sub
+End Class
