@@ -97,7 +97,8 @@ Public Module DatabaseHelper
 
     ''' <summary>Records a failure where the forms look for it (ClsGeneral.MsgLastError) and in the error log.</summary>
     Public Function Fail(ByVal Where As String) As Boolean
-        PublicVariables.LastErrorDesc_ = Err.Description
+        ' A refused delete of a row in use (547) and the like are told in the user's words.
+        PublicVariables.LastErrorDesc_ = If(Err.GetException() Is Nothing, Err.Description, AmirLibrary.Msg.GetFarsiException(Err.GetException()))
         ErrorLog.WriteLog(Err.Number.ToString(), "SR_DatabaseLayer\" & Where, Err.Description)
         Return False
     End Function

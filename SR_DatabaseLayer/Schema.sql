@@ -17,28 +17,28 @@ CREATE TABLE Roles (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, RowName NVARCHAR(200
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE UserInfoRoles (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, UserInfo_ID BIGINT NOT NULL, Roles_ID BIGINT NOT NULL,
+CREATE TABLE UserInfoRoles (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, UserInfo_ID BIGINT NOT NULL REFERENCES UserInfo(RowID), Roles_ID BIGINT NOT NULL REFERENCES Roles(RowID),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE RolesFix_AppObject (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Roles_ID BIGINT NOT NULL, Fix_AppObject_ID INT NOT NULL,
+CREATE TABLE RolesFix_AppObject (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Roles_ID BIGINT NOT NULL REFERENCES Roles(RowID), Fix_AppObject_ID INT NOT NULL,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
 CREATE TABLE AppSettings (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, InvoiceHeader NVARCHAR(500), InvoiceFooter NVARCHAR(500), DefaultDiscountPercent FLOAT NOT NULL DEFAULT 0, DefaultTaxPercent FLOAT NOT NULL DEFAULT 0,
-  CanSalePriceLessThanPurchasePrice BIT NOT NULL DEFAULT 0, CanSaleMoreThanStock BIT NOT NULL DEFAULT 0, PreferDocNoBySystem BIT NOT NULL DEFAULT 1, CodingSystems_ID BIGINT,
+  CanSalePriceLessThanPurchasePrice BIT NOT NULL DEFAULT 0, CanSaleMoreThanStock BIT NOT NULL DEFAULT 0, PreferDocNoBySystem BIT NOT NULL DEFAULT 1, CodingSystems_ID BIGINT REFERENCES CodingSystems(RowID),
   ChequePayAlarm BIT NOT NULL DEFAULT 1, ChequeRecAlarm BIT NOT NULL DEFAULT 1, ChequePayAlarmDays INT NOT NULL DEFAULT 3, ChequeRecAlarmDays INT NOT NULL DEFAULT 3,
   PreventNegateCoffer BIT NOT NULL DEFAULT 0, PreventNegateBankAccount BIT NOT NULL DEFAULT 0, IsChangePurchasePriceWithInvoice BIT NOT NULL DEFAULT 1,
   IsChangeSalePriceWithInvoice BIT NOT NULL DEFAULT 0, IsAutoCompleteActive BIT NOT NULL DEFAULT 1, OrderPointAlarm BIT NOT NULL DEFAULT 0, IsDibaTarazoUsed BIT NOT NULL DEFAULT 0,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE AppUserSettings (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, UserInfo_ID BIGINT NOT NULL, PrintCount INT NOT NULL DEFAULT 1, InvoicePrintPreview BIT NOT NULL DEFAULT 1, ShowSettleFormAfterPurchase BIT NOT NULL DEFAULT 0,
+CREATE TABLE AppUserSettings (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, UserInfo_ID BIGINT NOT NULL REFERENCES UserInfo(RowID), PrintCount INT NOT NULL DEFAULT 1, InvoicePrintPreview BIT NOT NULL DEFAULT 1, ShowSettleFormAfterPurchase BIT NOT NULL DEFAULT 0,
   ShowSettleFormAfterSale BIT NOT NULL DEFAULT 0, ShowSettleFormAfterPurchaseReturn BIT NOT NULL DEFAULT 0, ShowSettleFormAfterSaleReturn BIT NOT NULL DEFAULT 0,
   ShowChequeFormAfterPurchase BIT NOT NULL DEFAULT 0, ShowChequeFormAfterSale BIT NOT NULL DEFAULT 0, ShowChequeFormAfterPurchaseReturn BIT NOT NULL DEFAULT 0,
   ShowChequeFormAfterSaleReturn BIT NOT NULL DEFAULT 0, AutomaticSettelAfterSale BIT NOT NULL DEFAULT 0, AutomaticSettelAfterSaleReturn BIT NOT NULL DEFAULT 0,
   VocalAlarmIfNotFoundGood BIT NOT NULL DEFAULT 0, MsgboxAlarmIfNotFoundGood BIT NOT NULL DEFAULT 1, AutomaticSummurizeWhDocD BIT NOT NULL DEFAULT 1,
-  QuestionBeforeDeleteWhDocD BIT NOT NULL DEFAULT 1, DefaultFix_Reports_ID BIGINT NOT NULL DEFAULT 1, Coffer_ID BIGINT NOT NULL DEFAULT 1,
+  QuestionBeforeDeleteWhDocD BIT NOT NULL DEFAULT 1, DefaultFix_Reports_ID BIGINT NOT NULL DEFAULT 1, Coffer_ID BIGINT NOT NULL DEFAULT 1 REFERENCES Coffer(RowID),
   ShowSettleWithCardReaderFormAfterSale BIT NOT NULL DEFAULT 0, ShowSettleWithCardReaderFormAfterPurchaseReturn BIT NOT NULL DEFAULT 0, IsSaveSearchFDate BIT NOT NULL DEFAULT 0,
   ShowSettleWithCardReaderFormAfterPurchase BIT NOT NULL DEFAULT 0, ShowSettleWithCardReaderFormAfterSaleReturn BIT NOT NULL DEFAULT 0,
   DefaultPerson_ID_FactorForosh BIGINT NOT NULL DEFAULT -1, IsDefaultPerson_ID_FactorForosh BIT NOT NULL DEFAULT 0,
@@ -90,19 +90,19 @@ CREATE TABLE Good (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, GoodCategory_ID BIGIN
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE GoodMeasureUnit (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Good_ID BIGINT NOT NULL, MeasureUnit_ID BIGINT NOT NULL, TransformRatio FLOAT NOT NULL DEFAULT 1, PurchasePrice MONEY NOT NULL DEFAULT 0, SalePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
+CREATE TABLE GoodMeasureUnit (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Good_ID BIGINT NOT NULL REFERENCES Good(RowID), MeasureUnit_ID BIGINT NOT NULL REFERENCES MeasureUnit(RowID), TransformRatio FLOAT NOT NULL DEFAULT 1, PurchasePrice MONEY NOT NULL DEFAULT 0, SalePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE GoodCodingSystems (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Good_ID BIGINT NOT NULL, CodingSystems_ID BIGINT NOT NULL, RowCode NVARCHAR(50),
+CREATE TABLE GoodCodingSystems (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Good_ID BIGINT NOT NULL REFERENCES Good(RowID), CodingSystems_ID BIGINT NOT NULL REFERENCES CodingSystems(RowID), RowCode NVARCHAR(50),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE GoodMeasureUnitCodingSystems (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, GoodMeasureUnit_ID BIGINT NOT NULL, CodingSystems_ID BIGINT NOT NULL, RowCode NVARCHAR(50),
+CREATE TABLE GoodMeasureUnitCodingSystems (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, GoodMeasureUnit_ID BIGINT NOT NULL REFERENCES GoodMeasureUnit(RowID), CodingSystems_ID BIGINT NOT NULL REFERENCES CodingSystems(RowID), RowCode NVARCHAR(50),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ProductionFormula (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Product_Good_ID BIGINT NOT NULL, Primary_Good_ID BIGINT NOT NULL, ConsumeValue FLOAT NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
+CREATE TABLE ProductionFormula (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Product_Good_ID BIGINT NOT NULL REFERENCES Good(RowID), Primary_Good_ID BIGINT NOT NULL REFERENCES Good(RowID), ConsumeValue FLOAT NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
@@ -110,7 +110,7 @@ CREATE TABLE GoodNumPadCategory (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, RowName
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE GoodNumPad (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Good_ID BIGINT NOT NULL, GoodNumPadCategory_ID BIGINT NOT NULL, Fix_NumPad_ID INT NOT NULL, RowDesc NVARCHAR(500),
+CREATE TABLE GoodNumPad (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Good_ID BIGINT NOT NULL REFERENCES Good(RowID), GoodNumPadCategory_ID BIGINT NOT NULL REFERENCES GoodNumPadCategory(RowID), Fix_NumPad_ID INT NOT NULL, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
@@ -122,11 +122,11 @@ CREATE TABLE BankAccount (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, RowCode NVARCH
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ChequeBook (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, BankAccount_ID BIGINT NOT NULL, RowName NVARCHAR(200) NOT NULL, RowDesc NVARCHAR(500), FrirsPageSerial BIGINT NOT NULL, PagesCount INT NOT NULL,
+CREATE TABLE ChequeBook (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, BankAccount_ID BIGINT NOT NULL REFERENCES BankAccount(RowID), RowName NVARCHAR(200) NOT NULL, RowDesc NVARCHAR(500), FrirsPageSerial BIGINT NOT NULL, PagesCount INT NOT NULL,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ChequeBookPage (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, ChequeBook_ID BIGINT NOT NULL, PageSerial BIGINT NOT NULL, IsVoid BIT NOT NULL DEFAULT 0,
+CREATE TABLE ChequeBookPage (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, ChequeBook_ID BIGINT NOT NULL REFERENCES ChequeBook(RowID), PageSerial BIGINT NOT NULL, IsVoid BIT NOT NULL DEFAULT 0,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
@@ -173,14 +173,14 @@ INSERT INTO GN_Menue (RowID, Parent_ID, RowName, Function_RowID, OrderNo) VALUES
 -- hash) with his settings, the program's settings, and the rows the program starts from.
 INSERT INTO UserInfo (RowName, UserLoginName, UserLoginPassword, IsAdmin, DefinedBySystem, RowUpdateVersion, UniqueIdentifierValue)
   VALUES (N'مدیر سیستم', N'admin', N'8c6976e5b5410415bde908bd4dee15dfb167a9c873fc4bb8a81f6f2ab448a918', 1, 1, 1, N'00000000-0000-0000-0000-000000000001');
-INSERT INTO AppUserSettings (UserInfo_ID, RowUpdateVersion) VALUES (1, 1);
-INSERT INTO AppSettings (InvoiceHeader, InvoiceFooter, CodingSystems_ID, RowUpdateVersion) VALUES (N'', N'', 1, 1);
 INSERT INTO CodingSystems (RowName, DefinedBySystem) VALUES (N'بارکد', 1);
 INSERT INTO CodingSystems (RowName, DefinedBySystem) VALUES (N'ایران کد', 1);
 INSERT INTO CodingSystems (RowName, DefinedBySystem) VALUES (N'GS1', 1);
 INSERT INTO MeasureUnit (RowName, DefinedBySystem) VALUES (N'عدد', 1);
 INSERT INTO Warehouse (RowName, DefinedBySystem) VALUES (N'انبار اصلی', 1);
 INSERT INTO Coffer (RowName, DefinedBySystem) VALUES (N'صندوق اصلی', 1);
+INSERT INTO AppUserSettings (UserInfo_ID, RowUpdateVersion) VALUES (1, 1);
+INSERT INTO AppSettings (InvoiceHeader, InvoiceFooter, CodingSystems_ID, RowUpdateVersion) VALUES (N'', N'', 1, 1);
 
 INSERT INTO Fix_AppObject (RowID, RowName) VALUES
   (1001, N'mnuPerson_BaseInfo'), (1002, N'mnuGoods_BaseInfo'), (1003, N'mnuInvoices_BaseInfo'), (1004, N'mnuBank_BaseInfo'), (1005, N'mnuMali_BaseInfo'), (1006, N'mnuAnbar_BaseInfo'),
@@ -229,26 +229,26 @@ INSERT INTO Fix_AppObject (RowID, RowName) VALUES
 -- GoodWarehouse; the accounting entries (DocH / DocD) post amounts to a first-level account
 -- (Fix_Acc1) and, where one is named, to a person, coffer, bank account or expense type (Acc2).
 
-CREATE TABLE WhDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Fix_WhDocType1_ID INT, Fix_WhDocType2_ID INT, Warehouse_ID BIGINT, Fix_DiscountType_ID INT, Coffer_ID BIGINT, Person_ID BIGINT,
+CREATE TABLE WhDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Fix_WhDocType1_ID INT, Fix_WhDocType2_ID INT, Warehouse_ID BIGINT REFERENCES Warehouse(RowID), Fix_DiscountType_ID INT, Coffer_ID BIGINT REFERENCES Coffer(RowID), Person_ID BIGINT,
   DocNo BIGINT, FDate NVARCHAR(10), MDate DATETIME, DiscountPercent FLOAT NOT NULL DEFAULT 0, DiscountPrice MONEY NOT NULL DEFAULT 0, SettlePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   TaxPercent FLOAT NOT NULL DEFAULT 0, TaxPrice MONEY NOT NULL DEFAULT 0, TotalPrice MONEY NOT NULL DEFAULT 0, TotalDiscountPrice MONEY NOT NULL DEFAULT 0, TotalTaxPrice MONEY NOT NULL DEFAULT 0, PayablePrice MONEY NOT NULL DEFAULT 0, ReferenceValue NVARCHAR(50),
-  TotalIncreasePrice MONEY NOT NULL DEFAULT 0, TotalDecreasePrice MONEY NOT NULL DEFAULT 0, TotalQuantityInUnitPrice MONEY NOT NULL DEFAULT 0, ManufactureDocH_ID BIGINT, ShiftDocH_ID BIGINT,
-  WarehouseComputationDocH_ID BIGINT, Fix_RecordStatusType_ID INT,
+  TotalIncreasePrice MONEY NOT NULL DEFAULT 0, TotalDecreasePrice MONEY NOT NULL DEFAULT 0, TotalQuantityInUnitPrice MONEY NOT NULL DEFAULT 0, ManufactureDocH_ID BIGINT REFERENCES ManufactureDocH(RowID), ShiftDocH_ID BIGINT REFERENCES ShiftDocH(RowID),
+  WarehouseComputationDocH_ID BIGINT REFERENCES WarehouseComputationDocH(RowID), Fix_RecordStatusType_ID INT,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, WhDocH_ID BIGINT NOT NULL, Good_ID BIGINT, MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT, Fix_DiscountType_ID INT,
+CREATE TABLE WhDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, WhDocH_ID BIGINT NOT NULL REFERENCES WhDocH(RowID), Good_ID BIGINT REFERENCES Good(RowID), MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT, Fix_DiscountType_ID INT,
   InputValue FLOAT NOT NULL DEFAULT 0, CalculatedInputValue FLOAT NOT NULL DEFAULT 0, OutputValue FLOAT NOT NULL DEFAULT 0, CalculatedOutputValue FLOAT NOT NULL DEFAULT 0, UnitPrice MONEY NOT NULL DEFAULT 0, TotalPrice MONEY NOT NULL DEFAULT 0,
   QuantityInUnitPrice MONEY NOT NULL DEFAULT 0, DiscountPercent FLOAT NOT NULL DEFAULT 0, DiscountPrice MONEY NOT NULL DEFAULT 0, PurchaseUnitPrice MONEY NOT NULL DEFAULT 0, PurchaseTotalPrice MONEY NOT NULL DEFAULT 0, TaxPercent FLOAT NOT NULL DEFAULT 0, TaxPrice MONEY NOT NULL DEFAULT 0,
   RowDesc NVARCHAR(500), SaleUnitPrice MONEY NOT NULL DEFAULT 0,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocHInvoiceIncrease (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL, InvoiceIncrease_ID BIGINT, Fix_PercentOrPrice_ID INT, IncreasePercent FLOAT NOT NULL DEFAULT 0, IncreasePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
+CREATE TABLE WhDocHInvoiceIncrease (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL REFERENCES WhDocH(RowID), InvoiceIncrease_ID BIGINT REFERENCES InvoiceIncrease(RowID), Fix_PercentOrPrice_ID INT, IncreasePercent FLOAT NOT NULL DEFAULT 0, IncreasePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocHInvoiceDecrease (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL, InvoiceDecrease_ID BIGINT, Fix_PercentOrPrice_ID INT, DecreasePercent FLOAT NOT NULL DEFAULT 0, DecreasePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
+CREATE TABLE WhDocHInvoiceDecrease (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL REFERENCES WhDocH(RowID), InvoiceDecrease_ID BIGINT REFERENCES InvoiceDecrease(RowID), Fix_PercentOrPrice_ID INT, DecreasePercent FLOAT NOT NULL DEFAULT 0, DecreasePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
@@ -256,41 +256,41 @@ CREATE TABLE GoodWarehouse (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Good_ID BIGI
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocHTemp (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Fix_WhDocHTempType_ID INT NOT NULL DEFAULT 1, Fix_WhDocType1_ID INT, Fix_WhDocType2_ID INT, Warehouse_ID BIGINT, Fix_DiscountType_ID INT, Person_ID BIGINT,
+CREATE TABLE WhDocHTemp (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, Fix_WhDocHTempType_ID INT NOT NULL DEFAULT 1, Fix_WhDocType1_ID INT, Fix_WhDocType2_ID INT, Warehouse_ID BIGINT REFERENCES Warehouse(RowID), Fix_DiscountType_ID INT, Person_ID BIGINT,
   DocNo BIGINT, FDate NVARCHAR(10), DiscountPercent FLOAT NOT NULL DEFAULT 0, DiscountPrice MONEY NOT NULL DEFAULT 0, SettlePrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500), TaxPercent FLOAT NOT NULL DEFAULT 0, TaxPrice MONEY NOT NULL DEFAULT 0,
   TotalPrice MONEY NOT NULL DEFAULT 0, TotalDiscountPrice MONEY NOT NULL DEFAULT 0, TotalTaxPrice MONEY NOT NULL DEFAULT 0, PayablePrice MONEY NOT NULL DEFAULT 0,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocDTemp (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocHTemp_ID BIGINT NOT NULL, Temp_RowID BIGINT, Good_ID BIGINT, MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT, Fix_DiscountType_ID INT,
+CREATE TABLE WhDocDTemp (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocHTemp_ID BIGINT NOT NULL REFERENCES WhDocHTemp(RowID), Temp_RowID BIGINT, Good_ID BIGINT REFERENCES Good(RowID), MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT, Fix_DiscountType_ID INT,
   Quantity FLOAT NOT NULL DEFAULT 0, CalculatedQuantity FLOAT NOT NULL DEFAULT 0, UnitPrice MONEY NOT NULL DEFAULT 0, TotalPrice MONEY NOT NULL DEFAULT 0, DiscountPercent FLOAT NOT NULL DEFAULT 0, DiscountPrice MONEY NOT NULL DEFAULT 0, PurchaseUnitPrice MONEY NOT NULL DEFAULT 0,
   PurchaseTotalPrice MONEY NOT NULL DEFAULT 0, TaxPercent FLOAT NOT NULL DEFAULT 0, TaxPrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500), SaleUnitPrice MONEY NOT NULL DEFAULT 0, QuantityInUnitPrice MONEY NOT NULL DEFAULT 0,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ManufactureDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Warehouse_ID BIGINT, DocNo BIGINT, FDate NVARCHAR(10), MDate DATETIME, RowDesc NVARCHAR(500), Fix_RecordStatusType_ID INT,
+CREATE TABLE ManufactureDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Warehouse_ID BIGINT REFERENCES Warehouse(RowID), DocNo BIGINT, FDate NVARCHAR(10), MDate DATETIME, RowDesc NVARCHAR(500), Fix_RecordStatusType_ID INT,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ManufactureDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, ManufactureDocH_ID BIGINT NOT NULL, Good_ID BIGINT, MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT,
+CREATE TABLE ManufactureDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, ManufactureDocH_ID BIGINT NOT NULL REFERENCES ManufactureDocH(RowID), Good_ID BIGINT REFERENCES Good(RowID), MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT,
   Quantity FLOAT NOT NULL DEFAULT 0, CalculatedQuantity FLOAT NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ShiftDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Warehouse_ID_From BIGINT, Warehouse_ID_To BIGINT, DocNo BIGINT, FDate NVARCHAR(10), MDate DATETIME, RowDesc NVARCHAR(500), Fix_RecordStatusType_ID INT,
+CREATE TABLE ShiftDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Warehouse_ID_From BIGINT REFERENCES Warehouse(RowID), Warehouse_ID_To BIGINT REFERENCES Warehouse(RowID), DocNo BIGINT, FDate NVARCHAR(10), MDate DATETIME, RowDesc NVARCHAR(500), Fix_RecordStatusType_ID INT,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ShiftDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, ShiftDocH_ID BIGINT NOT NULL, Good_ID BIGINT, MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT,
+CREATE TABLE ShiftDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, ShiftDocH_ID BIGINT NOT NULL REFERENCES ShiftDocH(RowID), Good_ID BIGINT REFERENCES Good(RowID), MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT,
   Quantity FLOAT NOT NULL DEFAULT 0, CalculatedQuantity FLOAT NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WarehouseComputationDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Warehouse_ID BIGINT, DocNo BIGINT, FDate NVARCHAR(10), MDate DATETIME, RowDesc NVARCHAR(500), Fix_RecordStatusType_ID INT,
+CREATE TABLE WarehouseComputationDocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, Warehouse_ID BIGINT REFERENCES Warehouse(RowID), DocNo BIGINT, FDate NVARCHAR(10), MDate DATETIME, RowDesc NVARCHAR(500), Fix_RecordStatusType_ID INT,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WarehouseComputationDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, WarehouseComputationDocH_ID BIGINT NOT NULL, Good_ID BIGINT, MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT,
+CREATE TABLE WarehouseComputationDocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, WarehouseComputationDocH_ID BIGINT NOT NULL REFERENCES WarehouseComputationDocH(RowID), Good_ID BIGINT REFERENCES Good(RowID), MeasureUnit_ID BIGINT, Main_MeasureUnit_ID BIGINT,
   Quantity FLOAT NOT NULL DEFAULT 0, CalculatedQuantity FLOAT NOT NULL DEFAULT 0, Stock FLOAT NOT NULL DEFAULT 0, CalculatedInputValue FLOAT NOT NULL DEFAULT 0, CalculatedOutputValue FLOAT NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
@@ -300,35 +300,35 @@ CREATE TABLE SimpleDoc (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ChequeRecH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, BankName NVARCHAR(100), BranchName NVARCHAR(100), AccountNumber NVARCHAR(50), PageSerial BIGINT, Person_ID BIGINT,
+CREATE TABLE ChequeRecH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, BankName NVARCHAR(100), BranchName NVARCHAR(100), AccountNumber NVARCHAR(50), PageSerial BIGINT, Person_ID BIGINT REFERENCES Person(RowID),
   FDate1 NVARCHAR(10), FDate2 NVARCHAR(10), MDate1 DATETIME, MDate2 DATETIME, ChequePrice MONEY NOT NULL DEFAULT 0, Regard NVARCHAR(500), RowDesc NVARCHAR(500),
   Fix_ChequeRecStatus_ID INT, Fix_RecordStatusType_ID INT,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ChequeRecD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, ChequeRecH_ID BIGINT NOT NULL, Fix_ChequeRecStatus_ID INT, Person_ID BIGINT, BankAccount_ID BIGINT, Coffer_ID BIGINT, FDate NVARCHAR(10),
+CREATE TABLE ChequeRecD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, ChequeRecH_ID BIGINT NOT NULL REFERENCES ChequeRecH(RowID), Fix_ChequeRecStatus_ID INT, Person_ID BIGINT, BankAccount_ID BIGINT, Coffer_ID BIGINT, FDate NVARCHAR(10),
   RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ChequePayH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, ChequeBookPage_ID BIGINT, Person_ID BIGINT, FDate1 NVARCHAR(10), FDate2 NVARCHAR(10), MDate1 DATETIME, MDate2 DATETIME,
+CREATE TABLE ChequePayH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGINT, ChequeBookPage_ID BIGINT REFERENCES ChequeBookPage(RowID), Person_ID BIGINT REFERENCES Person(RowID), FDate1 NVARCHAR(10), FDate2 NVARCHAR(10), MDate1 DATETIME, MDate2 DATETIME,
   ChequePrice MONEY NOT NULL DEFAULT 0, Regard NVARCHAR(500), RowDesc NVARCHAR(500), Fix_ChequePayStatus_ID INT, Fix_RecordStatusType_ID INT,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ChequePayD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, ChequePayH_ID BIGINT NOT NULL, Fix_ChequePayStatus_ID INT, FDate NVARCHAR(10), RowDesc NVARCHAR(500),
+CREATE TABLE ChequePayD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, ChequePayH_ID BIGINT NOT NULL REFERENCES ChequePayH(RowID), Fix_ChequePayStatus_ID INT, FDate NVARCHAR(10), RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocHChequeRecH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL, ChequeRecH_ID BIGINT, ChequeRecD_ID BIGINT,
+CREATE TABLE WhDocHChequeRecH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL REFERENCES WhDocH(RowID), ChequeRecH_ID BIGINT REFERENCES ChequeRecH(RowID), ChequeRecD_ID BIGINT,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocHChequePayH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL, ChequePayH_ID BIGINT,
+CREATE TABLE WhDocHChequePayH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL REFERENCES WhDocH(RowID), ChequePayH_ID BIGINT REFERENCES ChequePayH(RowID),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE WhDocHBankAccount (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL, BankAccount_ID BIGINT, SettlePrice MONEY NOT NULL DEFAULT 0,
+CREATE TABLE WhDocHBankAccount (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, WhDocH_ID BIGINT NOT NULL REFERENCES WhDocH(RowID), BankAccount_ID BIGINT REFERENCES BankAccount(RowID), SettlePrice MONEY NOT NULL DEFAULT 0,
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
@@ -336,7 +336,7 @@ CREATE TABLE DocH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_ID BIGI
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE DocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, DocH_ID BIGINT NOT NULL, Fix_Acc1_ID INT, Fix_Acc2Type_ID INT, Acc2RowID BIGINT, BedPrice MONEY NOT NULL DEFAULT 0, BesPrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
+CREATE TABLE DocD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, DocH_ID BIGINT NOT NULL REFERENCES DocH(RowID), Fix_Acc1_ID INT, Fix_Acc2Type_ID INT, Acc2RowID BIGINT, BedPrice MONEY NOT NULL DEFAULT 0, BesPrice MONEY NOT NULL DEFAULT 0, RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);

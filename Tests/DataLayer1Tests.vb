@@ -237,7 +237,7 @@ Public Class DataLayer1Tests
         Assert.Equal("ملی", Value(Book.Select_All(All, -1, ""), "BankAccount_ID_N"))
         Dim PageRows = Pages.Select_All(BookID, "")
         Assert.True(Pages.Update_(CLng(PageRows.Rows(0)("RowID")), True))
-        DatabaseHelper.ExecuteCommand(Nothing, Nothing, "INSERT INTO ChequePayH (ChequeBookPage_ID, Person_ID, ChequePrice) VALUES (@P, -1, 100)", "@P", PageRows.Rows(1)("RowID"))
+        DatabaseHelper.ExecuteCommand(Nothing, Nothing, "INSERT INTO ChequePayH (ChequeBookPage_ID, Person_ID, ChequePrice) VALUES (@P, NULL, 100)", "@P", PageRows.Rows(1)("RowID"))
         Assert.True(Book.IsExist_In_ChequePayH(BookID))
         Dim Usable = Pages.Select_UsablePages(BookID, -1, "")
         Assert.Equal(1, Usable.Rows.Count)
