@@ -227,7 +227,7 @@ Public Class FrmSelectWhDocHTemp
                 Case SR_Common.Enums.Fix_WhDocType2.WhDoc_SellFactor
                     .Fix_WhDocType1_ID_ = Fix_WhDocType1.WhDoc_Sell
                 Case SR_Common.Enums.Fix_WhDocType2.WhDoc_PreSellFactor
-                    .Fix_WhDocType1_ID_ = Fix_WhDocType1.WhDoc_Buy
+                    .Fix_WhDocType1_ID_ = Fix_WhDocType1.WhDoc_Sell
                 Case SR_Common.Enums.Fix_WhDocType2.WhDoc_ReturnSell
                     .Fix_WhDocType1_ID_ = Fix_WhDocType1.WhDoc_Buy
                 Case SR_Common.Enums.Fix_WhDocType2.WhDoc_BuyFactor

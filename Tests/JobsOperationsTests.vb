@@ -1,0 +1,204 @@
+Imports System.Data.SqlClient
+Imports Xunit
+Imports SR_Common
+
+''' <summary>
+''' The warehouse operations (invoices, returns, wastage, drafts, manufacture, shift and stock-count
+''' documents) through their own forms, on a database of their own with one person and two goods'
+''' worth of base data.
+''' </summary>
+<Collection("DataLayer1")>
+Public Class JobsOperationsTests
+    Implements IDisposable
+
+    Private ReadOnly SavedCn As Object = Ui.UseNewDatabase()
+    Private ReadOnly SavedUser As PublicVariables.UserInfoRow = PublicVariables.CurrentUserInfo_
+
+    Public Sub New()
+        PublicVariables.CurrentUserInfo_ = New PublicVariables.UserInfoRow With {.RowID = 1, .IsAdmin = True}
+        ' a person and a good (code 200, unit 1, bought at 1000, sold at 1500); warehouse 1 and unit 1 come with the schema
+        Sql("INSERT INTO Person (Fix_PersonType_ID, Fix_PersonRemainderType_ID, RowCode, RowName) VALUES (1, 4, '100', @N)", "@N", "Person 1")
+        Sql("INSERT INTO Good (Main_MeasureUnit_ID, Default_MeasureUnit_ID, Fix_GoodType_ID, RowCode, RowName, PurchasePrice, SalePrice) VALUES (1, 1, 1, '200', @N, 1000, 1500)", "@N", "Good 1")
+        Sql("INSERT INTO GoodMeasureUnit (Good_ID, MeasureUnit_ID, TransformRatio, PurchasePrice, SalePrice) VALUES (1, 1, 1, 1000, 1500)")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each F In Application.OpenForms.Cast(Of Form)().ToList()
+            F.Close()
+        Next
+        PublicVariables.CurrentUserInfo_ = SavedUser
+        Ui.UseDatabase(SavedCn)
+    End Sub
+
+    Private Shared Function Sql(ByVal Text As String, ByVal ParamArray NamesValues() As Object) As Object
+        Using Cn As New SqlConnection(PublicVariables.CnString), Cmd As New SqlCommand(Text, Cn)
+            For i = 0 To NamesValues.Length - 1 Step 2
+                Cmd.Parameters.AddWithValue(CStr(NamesValues(i)), NamesValues(i + 1))
+            Next
+            Cn.Open()
+            Return Cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>The stock of a good in a warehouse.</summary>
+    Private Shared Function Stock(ByVal Good As Long, ByVal Warehouse As Long) As Decimal
+        Return CDec(Sql("SELECT ISNULL(SUM(Stock), 0) FROM GoodWarehouse WHERE Good_ID = @G AND Warehouse_ID = @W", "@G", Good, "@W", Warehouse))
+    End Function
+
+    ''' <summary>Scans a code into the form's barcode box (typed, then Enter).</summary>
+    Private Shared Sub Scan(ByVal F As Form, ByVal Code As String)
+        Dim Box = CType(Ui.Member(F, "txtSearchBarcode"), Control)
+        Box.Text = Code
+        F.GetType().GetMethod("txtSearchBarcode_KeyDown", Ui.Flags).Invoke(F, {Box, New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    ''' <summary>Shows a form as its menu does and lets it load.</summary>
+    Private Shared Function Open(Of T As Form)(ByVal F As T) As T
+        F.Show()
+        Application.DoEvents()
+        Return F
+    End Function
+
+    ''' <summary>Opens FrmNewWhDoc as its menu does, for the given direction and kind.</summary>
+    Private Shared Function NewWhDoc(ByVal T1 As Enums.Fix_WhDocType1, ByVal T2 As Enums.Fix_WhDocType2) As ValroBex.FrmNewWhDoc
+        Dim F As New ValroBex.FrmNewWhDoc
+        F.Fix_WhDocType1_ID_ = T1
+        F.Fix_WhDocType2_ = T2
+        CType(Ui.Member(F, "cboFix_WhDocType2_ID"), Control).Visible = False
+        Return Open(F)
+    End Function
+
+    ''' <summary>
+    ''' V20 to V24, FrmNewWhDoc in each mode its menu opens: a scanned good saved with the person
+    ''' makes a document of that kind priced at the good's purchase or sale price, and moves the
+    ''' stock (10 before) by its direction. The wastage menu makes an input document of its own
+    ''' kind, with no person and no price.
+    ''' </summary>
+    <Theory>
+    <InlineData(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.Purchase, 1000, 11)>
+    <InlineData(Enums.Fix_WhDocType1.Output, Enums.Fix_WhDocType2.Sale, 1500, 9)>
+    <InlineData(Enums.Fix_WhDocType1.Output, Enums.Fix_WhDocType2.PurchaseReturn, 1000, 9)>
+    <InlineData(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.SaleReturn, 1500, 11)>
+    <InlineData(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.Input_OmoorTolidi_Zaye, 0, 11)>
+    Public Sub NewWhDocSavesItsKindAndMovesTheStock(ByVal T1 As Enums.Fix_WhDocType1, ByVal T2 As Enums.Fix_WhDocType2, ByVal Price As Decimal, ByVal After As Decimal)
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = NewWhDoc(T1, T2)
+        Dim Wastage = (T2 = Enums.Fix_WhDocType2.Input_OmoorTolidi_Zaye)
+        If Not Wastage Then CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+        Scan(F, "200")
+        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(CLng(T2), CLng(Sql("SELECT Fix_WhDocType2_ID FROM WhDocH")))
+        Assert.Equal(If(Wastage, -1L, 1L), CLng(Sql("SELECT Person_ID FROM WhDocH")))
+        Assert.Equal(Price, CDec(Sql("SELECT TotalPrice FROM WhDocH")))
+        Assert.Equal(After, Stock(1, 1))
+    End Sub
+
+    ''' <summary>
+    ''' V25, an invoice opened for edit as its list opens it: a quantity typed as "3+" on its line
+    ''' replaces the line and the stock; the cash settle form then records the amount paid.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedInvoiceEditedAndSettled()
+        Dim F = NewWhDoc(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.Purchase)
+        CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+        Scan(F, "200")
+        Ui.Press(F, "btnSaveAndClose_Click", "Yes")
+        Dim Id = CLng(Sql("SELECT RowID FROM WhDocH"))
+        Dim E As New ValroBex.FrmNewWhDoc With {.FormMode_ = Enums.FrmNewEditModes.Edit, .Fix_WhDocType1_ID_ = Enums.Fix_WhDocType1.Input,
+                                                .Fix_WhDocType2_ = Enums.Fix_WhDocType2.Purchase, .RowID_ = Id}
+        Open(E)
+        CObj(Ui.Member(E, "GridEX1")).MoveFirst()
+        Scan(E, "3+")
+        Assert.Empty(Ui.Press(E, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(3D, Stock(1, 1))
+        Assert.Equal(3000D, CDec(Sql("SELECT PayablePrice FROM WhDocH WHERE RowID = @I", "@I", Id)))
+        Dim S = Open(New ValroBex.FrmEditWhDocH_1 With {.RowID_ = Id})
+        CObj(Ui.Member(S, "ucmSettlePrice")).Value = 1200D
+        Ui.Press(S, "btnSaveAndClose_Click", "Yes")
+        Assert.Equal(1200D, CDec(Sql("SELECT SettlePrice FROM WhDocH WHERE RowID = @I", "@I", Id)))
+    End Sub
+
+    ''' <summary>
+    ''' V26, an invoice closed unsaved stays as a cancelled draft with its line; the draft list
+    ''' restores it into a new invoice of its kind and direction (a purchase return goes out, as a
+    ''' sale does), and saving that invoice takes the draft away.
+    ''' </summary>
+    <Theory>
+    <InlineData(Enums.Fix_WhDocType1.Output, Enums.Fix_WhDocType2.Sale)>
+    <InlineData(Enums.Fix_WhDocType1.Output, Enums.Fix_WhDocType2.PurchaseReturn)>
+    Public Sub UnsavedInvoiceKeptAsDraftAndRestored(ByVal T1 As Enums.Fix_WhDocType1, ByVal T2 As Enums.Fix_WhDocType2)
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = NewWhDoc(T1, T2)
+        CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+        Scan(F, "200")
+        F.Close()
+        Assert.Equal(CLng(Enums.Fix_WhDocHTempType.Cancel), CLng(Sql("SELECT Fix_WhDocHTempType_ID FROM WhDocHTemp")))
+        Dim L = Open(New ValroBex.FrmSelectWhDocHTemp)
+        CObj(Ui.Member(L, "cboFix_WhDocType2_ID")).SelectedValue = T2
+        CObj(Ui.Member(L, "GridEX1")).MoveFirst()
+        Dim Before = Application.OpenForms.OfType(Of ValroBex.FrmNewWhDoc)().ToList()
+        Assert.Empty(Ui.Press(L, "btnRestoreWhDocHTemp_Click"))
+        Dim R = Application.OpenForms.OfType(Of ValroBex.FrmNewWhDoc)().Single(Function(x) Not Before.Contains(x))
+        Application.DoEvents()
+        Assert.Empty(Ui.Press(R, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(CLng(T2), CLng(Sql("SELECT Fix_WhDocType2_ID FROM WhDocH")))
+        Assert.Equal(9D, Stock(1, 1))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM WhDocHTemp")))
+    End Sub
+
+    ''' <summary>V27, a manufacture document: the product scanned comes in, its formula's primary good goes out.</summary>
+    <Fact>
+    Public Sub ManufactureTakesTheFormulaGoodsOut()
+        Sql("INSERT INTO Good (Main_MeasureUnit_ID, Default_MeasureUnit_ID, Fix_GoodType_ID, RowCode, RowName) VALUES (1, 1, 1, '300', @N)", "@N", "Product")
+        Sql("INSERT INTO GoodMeasureUnit (Good_ID, MeasureUnit_ID, TransformRatio) VALUES (2, 1, 1)")
+        Sql("INSERT INTO ProductionFormula (Product_Good_ID, Primary_Good_ID, ConsumeValue) VALUES (2, 1, 2)")
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = Open(New ValroBex.FrmNewManufactureDoc)
+        Scan(F, "300")
+        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(1D, Stock(2, 1))
+        Assert.Equal(8D, Stock(1, 1))
+    End Sub
+
+    ''' <summary>V28, the wastage list as its menu opens it lists the wastage documents and no other kind.</summary>
+    <Fact>
+    Public Sub WastageListShowsOnlyWastage()
+        For Each T In {Enums.Fix_WhDocType2.Input_OmoorTolidi_Zaye, Enums.Fix_WhDocType2.Purchase}
+            Dim F = NewWhDoc(Enums.Fix_WhDocType1.Input, T)
+            CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+            Scan(F, "200")
+            Ui.Press(F, "btnSaveAndClose_Click", "Yes")
+        Next
+        Dim L As New ValroBex.FrmSelectWhDoc_2 With {.Fix_WhDocType1_ = Enums.Fix_WhDocType1.Input,
+                                                    .cboFix_WhDocType2_ID_SelectedValue_ = Enums.Fix_WhDocType2.Input_OmoorTolidi_Zaye}
+        Open(L)
+        Dim G = CObj(Ui.Member(L, "GridEX1"))
+        Assert.Equal(1, CInt(G.RowCount))
+        G.MoveFirst()
+        Assert.Equal(CLng(Enums.Fix_WhDocType2.Input_OmoorTolidi_Zaye), CLng(G.CurrentRow.Cells("Fix_WhDocType2_ID").Value))
+    End Sub
+
+    ''' <summary>V29, a shift document moves the scanned good from one warehouse to the other.</summary>
+    <Fact>
+    Public Sub ShiftMovesStockBetweenWarehouses()
+        Sql("INSERT INTO Warehouse (RowName) VALUES (@N)", "@N", "Second")
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = Open(New ValroBex.FrmNewShiftDoc)
+        CObj(Ui.Member(F, "cboWarehouse_ID_To")).SelectedValue = 2
+        Scan(F, "200")
+        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(9D, Stock(1, 1))
+        Assert.Equal(1D, Stock(1, 2))
+    End Sub
+
+    ''' <summary>V30, a stock-count document sets the stock to the quantity counted.</summary>
+    <Fact>
+    Public Sub StockCountSetsTheCountedStock()
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = Open(New ValroBex.FrmNewWarehouseComputationDoc)
+        Scan(F, "200")
+        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(1D, Stock(1, 1))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM WarehouseComputationDocH")))
+    End Sub
+End Class
