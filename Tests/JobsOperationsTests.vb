@@ -13,9 +13,16 @@ Public Class JobsOperationsTests
 
     Private ReadOnly SavedCn As Object = Ui.UseNewDatabase()
     Private ReadOnly SavedUser As PublicVariables.UserInfoRow = PublicVariables.CurrentUserInfo_
+    Private ReadOnly SavedUserSettings As PublicVariables.AppUserSettingsRow = PublicVariables.AppUserSettings_
 
     Public Sub New()
         PublicVariables.CurrentUserInfo_ = New PublicVariables.UserInfoRow With {.RowID = 1, .IsAdmin = True}
+        ' the user's settings that open the settle, card-reader and cheque forms after a save are off
+        Dim U As ValueType = PublicVariables.AppUserSettings_
+        For Each Fi In U.GetType().GetFields().Where(Function(x) x.Name.StartsWith("Show") AndAlso x.FieldType Is GetType(Boolean))
+            Fi.SetValue(U, False)
+        Next
+        PublicVariables.AppUserSettings_ = CType(U, PublicVariables.AppUserSettingsRow)
         ' a person and a good (code 200, unit 1, bought at 1000, sold at 1500); warehouse 1 and unit 1 come with the schema
         Sql("INSERT INTO Person (Fix_PersonType_ID, Fix_PersonRemainderType_ID, RowCode, RowName) VALUES (1, 4, '100', @N)", "@N", "Person 1")
         Sql("INSERT INTO Good (Main_MeasureUnit_ID, Default_MeasureUnit_ID, Fix_GoodType_ID, RowCode, RowName, PurchasePrice, SalePrice) VALUES (1, 1, 1, '200', @N, 1000, 1500)", "@N", "Good 1")
@@ -27,6 +34,7 @@ Public Class JobsOperationsTests
             F.Close()
         Next
         PublicVariables.CurrentUserInfo_ = SavedUser
+        PublicVariables.AppUserSettings_ = SavedUserSettings
         Ui.UseDatabase(SavedCn)
     End Sub
 
