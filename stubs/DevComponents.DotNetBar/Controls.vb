@@ -309,26 +309,6 @@ Namespace DevComponents.DotNetBar.Controls
     ''' <summary>A combo box that also draws its items itself when set to owner-draw.</summary>
     Public Class ComboBoxEx
         Inherits ComboBox
-        ''' <summary>
-        ''' A value is looked up as the list holds it: an enum or an Integer finds its row in a list of
-        ''' Integer or Long keys, as the framework's list look-up converts it.
-        ''' </summary>
-        Public Shadows Property SelectedValue As Object
-            Get
-                Return MyBase.SelectedValue
-            End Get
-            Set(value As Object)
-                Dim Own As Object = If(Items.Count > 0 AndAlso ValueMember <> "", FilterItemOnProperty(Items(0), ValueMember), Nothing)
-                If TypeOf value Is IConvertible AndAlso TypeOf Own Is IConvertible AndAlso Not TypeOf Own Is DBNull Then
-                    Try
-                        value = Convert.ChangeType(value, Own.GetType())
-                    Catch ex As Exception
-                    End Try
-                End If
-                MyBase.SelectedValue = value
-            End Set
-        End Property
-
         Protected Overrides Sub OnDrawItem(e As DrawItemEventArgs)
             e.DrawBackground()
             If e.Index >= 0 Then
