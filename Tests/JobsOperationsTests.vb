@@ -209,4 +209,74 @@ Public Class JobsOperationsTests
         Assert.Equal(1D, Stock(1, 1))
         Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM WarehouseComputationDocH")))
     End Sub
+    ''' <summary>
+    ''' V25, deleting a sale from the invoice list gives its goods back to the stock and takes its
+    ''' accounting document away with it.
+    ''' </summary>
+    <Fact>
+    Public Sub DeletedSaleGivesItsStockBack()
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = NewWhDoc(Enums.Fix_WhDocType1.Output, Enums.Fix_WhDocType2.Sale)
+        CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+        Scan(F, "200")
+        Ui.Press(F, "btnSaveAndClose_Click", "Yes")
+        Dim Id = CLng(Sql("SELECT RowID FROM WhDocH"))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM DocH WHERE RelateRowID = @I", "@I", Id)))
+        Dim L = Open(New ValroBex.FrmSelectWhDoc)
+        CObj(Ui.Member(L, "cboFix_WhDocType2_ID")).SelectedValue = Enums.Fix_WhDocType2.Sale
+        Dim G = CObj(Ui.Member(L, "GridEX1"))
+        G.MoveFirst()
+        G.SelectedItems.Add(0)
+        Ui.Press(L, "UcGridToolBar1_Delete_Click", "Yes")
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM WhDocH")))
+        Assert.Equal(10D, Stock(1, 1))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM DocH WHERE RelateRowID = @I", "@I", Id)))
+    End Sub
+
+    ''' <summary>
+    ''' The sale checks of FrmNewWhDoc: with the stock check on, a sale of more than the stock is
+    ''' refused with its message and nothing is saved; with it off, the same sale is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub SaleBeyondStockRefusedOnlyWhenStockIsChecked()
+        Dim Saved = PublicVariables.AppSettings_
+        Try
+            For Each Check In {True, False}
+                PublicVariables.AppSettings_.CanSaleMoreThanStock = Check
+                Dim F = NewWhDoc(Enums.Fix_WhDocType1.Output, Enums.Fix_WhDocType2.Sale)
+                CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+                Scan(F, "200")
+                Dim Shown = Ui.Press(F, "btnSaveAndClose_Click", "Yes")
+                Assert.Equal(If(Check, 0, 1), CInt(Sql("SELECT COUNT(*) FROM WhDocH")))
+                Assert.Equal(If(Check, 1, 0), Shown.Count)
+                F.Close()
+            Next
+            Assert.Equal(-1D, Stock(1, 1))
+        Finally
+            PublicVariables.AppSettings_ = Saved
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The demo edition's trial limit stays in force: with 20 documents of a kind saved, a new one of
+    ''' that kind is refused with its notice, while another kind is still saved.
+    ''' </summary>
+    <Fact>
+    Public Sub DemoEditionStopsAtTwentyDocumentsOfAKind()
+        Assert.Equal(Enums.EXE.Demo, PublicVariables.EXE_)
+        For i = 1 To 20
+            Sql("INSERT INTO WhDocH (Fix_WhDocType1_ID, Fix_WhDocType2_ID, Warehouse_ID, Person_ID, DocNo) VALUES (1, 1, 1, 1, @N)", "@N", i)
+        Next
+        Dim F = NewWhDoc(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.Purchase)
+        CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+        Scan(F, "200")
+        Assert.Equal({"توجه"}, Ui.Press(F, "btnSaveAndClose_Click", "Yes").Select(Function(m) m.Split(":"c)(0)))
+        Assert.Equal(20, CInt(Sql("SELECT COUNT(*) FROM WhDocH")))
+        F.Close()
+        Dim R = NewWhDoc(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.SaleReturn)
+        CObj(Ui.Member(R, "ucfPerson_ID")).ID = 1
+        Scan(R, "200")
+        Assert.Empty(Ui.Press(R, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(21, CInt(Sql("SELECT COUNT(*) FROM WhDocH")))
+    End Sub
 End Class
