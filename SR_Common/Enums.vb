@@ -415,10 +415,11 @@ Namespace Enums
         FIFOInvoice
         EndFirstInvoice
         WhDoc_Fix_DirectStockAdjusment
-        DarEnte
-        DarEnteDasti
-        PornForush
-        ForoshForoush
+        ' the card-reader settle form's names of the four invoices: paid out, then received
+        DarEnte = Purchase
+        DarEnteDasti = SaleReturn
+        PornForush = PurchaseReturn
+        ForoshForoush = Sale
     End Enum
 
     ''' <summary>Fix_ChequeRecStatus: where a received cheque is.</summary>

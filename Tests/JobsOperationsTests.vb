@@ -103,7 +103,8 @@ Public Class JobsOperationsTests
 
     ''' <summary>
     ''' V25, an invoice opened for edit as its list opens it: a quantity typed as "3+" on its line
-    ''' replaces the line and the stock; the cash settle form then records the amount paid.
+    ''' replaces the line and the stock; the cash and card-reader settle forms then record the
+    ''' amounts paid.
     ''' </summary>
     <Fact>
     Public Sub SavedInvoiceEditedAndSettled()
@@ -124,6 +125,13 @@ Public Class JobsOperationsTests
         CObj(Ui.Member(S, "ucmSettlePrice")).Value = 1200D
         Ui.Press(S, "btnSaveAndClose_Click", "Yes")
         Assert.Equal(1200D, CDec(Sql("SELECT SettlePrice FROM WhDocH WHERE RowID = @I", "@I", Id)))
+        Sql("INSERT INTO BankAccount (RowCode, RowName, HasCardReader) VALUES ('1', @N, 1)", "@N", "Bank")
+        Dim C = Open(New ValroBex.FrmEditWhDocH_3 With {.RowID_ = Id})
+        Assert.True(CType(Ui.Member(C, "btnSaveAndNew"), Control).Enabled)
+        CObj(Ui.Member(C, "cboBankAccount")).SelectedValue = 1
+        CObj(Ui.Member(C, "ucmSettlePrice")).Value = 500D
+        Assert.Empty(Ui.Press(C, "btnSaveAndNew_Click", "Yes"))
+        Assert.Equal(500D, CDec(Sql("SELECT SUM(SettlePrice) FROM WhDocHBankAccount WHERE WhDocH_ID = @I", "@I", Id)))
     End Sub
 
     ''' <summary>
