@@ -58,4 +58,30 @@ Public Class ForeignKeyTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' V4 goods: a good an invoice line uses is refused, and the measure units the data layer
+    ''' deleted before it come back with the list's rollback. Once the invoice is deleted (its lines
+    ''' before its header) the good goes, its units with it.
+    ''' </summary>
+    <Fact>
+    Public Sub UsedGoodIsKeptWithItsUnitsUntilItsInvoiceGoes()
+        Dim G As New SR_DatabaseLayer.Salesroom.Good, Units As New SR_DatabaseLayer.Salesroom.GoodMeasureUnit
+        Assert.True(G.Insert_(-1, 1, 1, 1, "10", "Good one"))
+        Dim GoodID = G.Get_RowID(2, 1, "10")
+        Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
+        Assert.True(Units.Insert_(GoodID, 2, 12, 0, 0, "", Guid.NewGuid()))
+        Dim DocID = CLng(SR_DatabaseLayer.DatabaseHelper.ExecuteScalar(Nothing, Nothing, "INSERT INTO WhDocH (Fix_WhDocType1_ID, Fix_WhDocType2_ID, Warehouse_ID, DocNo) VALUES (1, 1, 1, 1); SELECT SCOPE_IDENTITY()"))
+        SR_DatabaseLayer.DatabaseHelper.ExecuteCommand(Nothing, Nothing, "INSERT INTO WhDocD (WhDocH_ID, Good_ID, MeasureUnit_ID) VALUES (@H, @G, 2)", "@H", DocID, "@G", GoodID)
+        Using Cn As New SqlClient.SqlConnection(PublicVariables.CnString)
+            Cn.Open()
+            Dim Tr = Cn.BeginTransaction()
+            Assert.False(New SR_DatabaseLayer.Salesroom.Good(Tr, Cn).Delete_(GoodID))
+            Tr.Rollback()
+        End Using
+        Assert.Equal(1, Units.Select_All(GoodID, 2, "").Rows.Count)
+        Assert.True(New SR_DatabaseLayer.Salesroom.WhDocH().Delete_(DocID))
+        Assert.True(G.Delete_(GoodID))
+        Assert.Equal(0, Units.Select_All(GoodID, 2, "").Rows.Count)
+    End Sub
+
 End Class
