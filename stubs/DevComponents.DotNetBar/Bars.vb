@@ -55,7 +55,49 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
             MyBase.OnHandleCreated(e)
             RebuildItems()
+            ShortcutFilter.Hosts.Add(Me)
         End Sub
+
+        Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
+            ShortcutFilter.Hosts.Remove(Me)
+            MyBase.OnHandleDestroyed(e)
+        End Sub
+
+        ''' <summary>The enabled button item (at any depth) that has the shortcut Key.</summary>
+        Friend Shared Function FindShortcut(items As IEnumerable(Of BaseItem), key As Keys) As ButtonItem
+            For Each i In items
+                Dim b = TryCast(i, ButtonItem)
+                If b IsNot Nothing AndAlso b.Enabled AndAlso b.Shortcuts.Contains(CType(key, eShortcut)) Then Return b
+                Dim s = FindShortcut(i.SubItems, key)
+                If s IsNot Nothing Then Return s
+            Next
+            Return Nothing
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The shortcuts of a form's bar items work too while one of its MDI child windows has the focus
+    ''' (the tool strip itself answers them only when its own window has it).
+    ''' </summary>
+    Friend Class ShortcutFilter
+        Implements IMessageFilter
+        Friend Shared ReadOnly Hosts As New HashSet(Of ItemStripControl)
+
+        Shared Sub New()
+            Application.AddMessageFilter(New ShortcutFilter())
+        End Sub
+
+        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            If m.Msg <> &H100 AndAlso m.Msg <> &H104 Then Return False ' key down, with Alt too
+            Dim key = CType(m.WParam.ToInt32() And &HFFFF, Keys) Or Control.ModifierKeys
+            For Each h In Hosts.ToList()
+                Dim f = h.FindForm()
+                If f Is Nothing OrElse f.ActiveMdiChild Is Nothing OrElse Not f.ActiveMdiChild.ContainsFocus Then Continue For
+                Dim b = ItemStripControl.FindShortcut(h.Items, key)
+                If b IsNot Nothing Then b.PerformClick() : Return True
+            Next
+            Return False
+        End Function
     End Class
 
     ''' <summary>A tool bar, menu bar, status bar or docked window.</summary>
