@@ -329,19 +329,24 @@ Public Class JobsToolsTests
         End Using
     End Sub
 
-    ''' <summary>V74, FrmMain's window commands: minimize all minimizes every child; close all closes them and the window list empties.</summary>
+    ''' <summary>V74, FrmMain's window commands: minimize all minimizes every child, close all closes them; the dock bar command shows and hides the dock bar.</summary>
     <Fact>
     Public Sub WindowCommandsMinimizeAndCloseAllChildren()
         Dim M As New ValroBex.FrmMain
         Try
-            M.IsMdiContainer = True
-            M.CreateControl()
+            M.Show()
             Dim A As New Form With {.MdiParent = M, .Text = "A"}, B As New Form With {.MdiParent = M, .Text = "B"}
             A.Show() : B.Show()
             Ui.Press(M, "tolMinimizeAll_Click")
             Assert.All(M.MdiChildren, Sub(c) Assert.Equal(FormWindowState.Minimized, c.WindowState))
             Ui.Press(M, "tolCloseAll_Click")
             Assert.Empty(M.MdiChildren)
+            Dim DockShown = Function() CType(Ui.Member(M, "tolShowDockBar"), DevComponents.DotNetBar.ButtonItem).Checked
+            Dim Before = DockShown()
+            Ui.Press(M, "tolShowDockBar_Click")
+            Assert.NotEqual(Before, DockShown())
+            Ui.Press(M, "tolShowDockBar_Click")
+            Assert.Equal(Before, DockShown())
         Finally
             M.Dispose()
         End Try
