@@ -258,6 +258,61 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The rules a good rests on: a sale price under the purchase price is saved only when the
+    ''' user confirms it; a second measure unit needs a ratio over one, may not be the main unit
+    ''' and is given to a good once.
+    ''' </summary>
+    <Fact>
+    Public Sub GoodPricesAndSecondUnitsAreChecked()
+        Dim G As New SR_DatabaseLayer.Salesroom.Good
+        Dim Goods = Function() G.Select_All(2, "").Rows.Count
+        Using F As New ValroBex.FrmNewGood
+            F.Show()
+            SetText(F, "txtRowCode", "1001")
+            SetText(F, "txtRowName", "Rice")
+            Ui.Member(F, "ucfMain_MeasureUnit_ID").ID = 1
+            Ui.Member(F, "ucfDefault_MeasureUnit_ID").ID = 1
+            Ui.Member(F, "ucmPurchasePrice").Value = 2000D
+            Ui.Member(F, "ucmSalePrice").Value = 1500D
+            Assert.Single(Ui.Press(F, "btnSaveAndNew_Click", "No"))
+            Assert.Equal(0, Goods())
+            Assert.Single(Ui.Press(F, "btnSaveAndNew_Click", "Yes"))
+            Assert.Equal(1, Goods())
+        End Using
+        Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
+        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(0, "AND RowName = 'Box'").Rows(0)("RowID"))
+        Dim Units = Function() New SR_DatabaseLayer.Salesroom.GoodMeasureUnit().Select_All(2, "").Rows.Count
+        Dim Try_ = Function(Unit As Long, Ratio As String) As List(Of String)
+                       Using F As New ValroBex.FrmNewGoodMeasureUnit
+                           F.Good_ID = CLng(G.Select_All(2, "").Rows(0)("RowID"))
+                           F.Show()
+                           Ui.Member(F, "ucfMeasureUnit_ID").ID = Unit
+                           SetText(F, "txtTransformRatio", Ratio)
+                           Return Ui.Press(F, "btnSaveAndNew_Click")
+                       End Using
+                   End Function
+        Assert.Single(Try_(Box, "1"))
+        Assert.Single(Try_(1, "10"))
+        Assert.Equal(0, Units())
+        Assert.Empty(Try_(Box, "10"))
+        Assert.Equal(1, Units())
+        Assert.Single(Try_(Box, "12"))
+        Assert.Equal(1, Units())
+    End Sub
+
+    ''' <summary>V6: the measure unit the system defines is not deleted; the user is told so.</summary>
+    <Fact>
+    Public Sub MeasureUnitOfTheSystemIsNotDeleted()
+        Using S As New ValroBex.FrmSelectMeasureUnit
+            S.Show()
+            Dim Seed As Integer = Grid(S).RowCount
+            Pick(S, "عدد")
+            Assert.Single(Delete(S))
+            Assert.Equal(Seed, Grid(S).RowCount)
+        End Using
+    End Sub
+
     ''' <summary>V5 good categories (the list).</summary>
     <Fact>
     Public Sub GoodCategoriesRound()
