@@ -118,13 +118,22 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
-    ''' <summary>V2 persons: a person's type and opening remainder type come back into the edit form as saved.</summary>
+    ''' <summary>
+    ''' V2 persons: a person's type comes back into the edit form as saved, and a person with no
+    ''' opening remainder is saved with the remainder type that says so.
+    ''' </summary>
     <Fact>
     Public Sub PersonsRoundKeepsTypeAndRemainderType()
+        Using S As New ValroBex.FrmSelectPerson
+            S.Show()
+            ' The grid toolbar's new, edit, view and delete show something to click though the form gives them no picture.
+            Dim Strip = CType(CType(Ui.Member(Ui.Member(S, "UcGridToolBar1"), "ToolBar"), Control).Controls(0), ToolStrip)
+            Assert.True(Strip.Items.Cast(Of ToolStripItem)().Take(4).All(Function(i) i.Available AndAlso i.Image IsNot Nothing))
+        End Using
         Round(Of ValroBex.FrmSelectPerson, ValroBex.FrmNewPerson)(Nothing,
             Sub(F)
                 Assert.Equal(1, CInt(Ui.Member(F, "cboFix_PersonType_ID").SelectedValue))
-                Assert.NotEqual(-1, CInt(Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedIndex))
+                Assert.Equal(CInt(Enums.Fix_PersonRemainderType.PersonOE), CInt(Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedValue))
             End Sub)
     End Sub
 
