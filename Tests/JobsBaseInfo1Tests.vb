@@ -310,6 +310,28 @@ Public Class JobsBaseInfo1Tests
         Assert.Equal(1, Units())
     End Sub
 
+    ''' <summary>V7: a warehouse made inactive in its edit form leaves the list of active ones and shows among the inactive.</summary>
+    <Fact>
+    Public Sub WarehouseMadeInactiveMovesToTheInactiveList()
+        Using S As New ValroBex.FrmSelectWarehouse
+            S.Show()
+            Drive(Of ValroBex.FrmNewWarehouse)(S, "Add", Sub(F)
+                                                             SetText(F, "txtRowName", "Store B")
+                                                             Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                         End Sub)
+            Pick(S, "Store B")
+            Drive(Of ValroBex.FrmNewWarehouse)(S, "Edit", Sub(F)
+                                                              Ui.Member(F, "chkIsActive").Checked = False
+                                                              Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                          End Sub)
+            Assert.DoesNotContain("Store B", Column(S, "RowName"))
+            Dim Active As ComboBox = Ui.Member(S, "cboIsActive_Warehouse")
+            Active.SelectedIndex = 1
+            Assert.Equal({"Store B"}, Column(S, "RowName"))
+            Active.SelectedIndex = 0
+        End Using
+    End Sub
+
     ''' <summary>V6: the measure unit the system defines is not deleted; the user is told so.</summary>
     <Fact>
     Public Sub MeasureUnitOfTheSystemIsNotDeleted()
