@@ -170,7 +170,8 @@ Public Class JobsBaseInfo1Tests
     ''' <summary>
     ''' V4 goods: a good saved with its Iran code beside its barcode, found in the list, then a
     ''' second measure unit (a box of ten) given to it through the good's measure-unit list, whose
-    ''' unit picker shows its select button apart from its clear button.
+    ''' unit picker (in English) shows its select button apart from its clear button, and whose
+    ''' pick list shows its select and exit buttons.
     ''' </summary>
     <Fact>
     Public Sub GoodSavedWithItsCodesAndASecondMeasureUnit()
@@ -204,6 +205,10 @@ Public Class JobsBaseInfo1Tests
                 Drive(Of ValroBex.FrmNewGoodMeasureUnit)(U, "Add", Sub(F)
                                                                        Dim Picker As Control = Ui.Member(F, "ucfMeasureUnit_ID")
                                                                        Assert.False(CType(Ui.Member(Picker, "btnSelect"), Control).Bounds.IntersectsWith(CType(Ui.Member(Picker, "btnClear"), Control).Bounds))
+                                                                       Using K As New MelriRia.FrmForienKeySelector With {.CurrentLanguage = MelriRia.Enums.Language.English}
+                                                                           Dim R As Control = Ui.Member(K, "btnReturn"), X As Control = Ui.Member(K, "btnExit")
+                                                                           Assert.True(K.ClientRectangle.Contains(R.Bounds) AndAlso K.ClientRectangle.Contains(X.Bounds) AndAlso Not R.Bounds.IntersectsWith(X.Bounds))
+                                                                       End Using
                                                                        Ui.Member(F, "ucfMeasureUnit_ID").ID = Box
                                                                        SetText(F, "txtTransformRatio", "10")
                                                                        Ui.Member(F, "ucmPurchasePrice").Value = 10000D

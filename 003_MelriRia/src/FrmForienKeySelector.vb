@@ -26,6 +26,13 @@ Public Class FrmForienKeySelector
 	Private btnExit_Left_Location As Point
 	Private CurrentLanguage_ As Enums.Language
 
+	''' <summary>The left-to-right places mirror the designer's, so in English the buttons stand at the left edge.</summary>
+	Public Sub New()
+		InitializeComponent()
+		btnReturn_Left_Location = New Point(ClientSize.Width - btnReturn.Right, btnReturn.Top)
+		btnExit_Left_Location = New Point(ClientSize.Width - btnExit.Right, btnExit.Top)
+	End Sub
+
 	Public Property TableName() As String
 		Get
 			Return TableNameValue
