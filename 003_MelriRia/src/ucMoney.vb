@@ -9,6 +9,7 @@ Public Class ucMoney
     Friend WithEvents txtMoney As New TextBox With {.Dock = DockStyle.Fill, .RightToLeft = Windows.Forms.RightToLeft.No, .TextAlign = HorizontalAlignment.Right, .Text = "0"}
 
     Public Event TextChenged()
+    Private SelectOnMouseUp_ As Boolean
     Public Property LostFocusAfterSelect As Boolean
 
     Public Sub New()
@@ -70,6 +71,17 @@ Public Class ucMoney
             Exit Sub
         End If
         RaiseEvent TextChenged()
+    End Sub
+
+    ''' <summary>The amount is selected when the box is entered (by the key or the mouse), so what is typed replaces it and a 0 does not stay in front.</summary>
+    Private Sub txtMoney_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles txtMoney.Enter
+        txtMoney.SelectAll()
+        SelectOnMouseUp_ = True
+    End Sub
+
+    Private Sub txtMoney_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles txtMoney.MouseUp
+        If SelectOnMouseUp_ AndAlso txtMoney.SelectionLength = 0 Then txtMoney.SelectAll()
+        SelectOnMouseUp_ = False
     End Sub
 
     Private Sub txtMoney_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtMoney.KeyDown
