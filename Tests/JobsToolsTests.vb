@@ -79,9 +79,14 @@ Public Class JobsToolsTests
     ''' <summary>A small web site on 127.0.0.1 answering every request with Text; the addresses asked for are noted.</summary>
     Private Class Site
         Implements IDisposable
-        Public ReadOnly Url As String = "http://127.0.0.1:14348/"
+        Public ReadOnly Url As String = "http://127.0.0.1:" & FreePort() & "/"
         Public ReadOnly Asked As New List(Of String)
         Private ReadOnly Listener As New HttpListener
+
+        Private Shared Function FreePort() As Integer
+            Dim L As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            L.Start() : FreePort = CType(L.LocalEndpoint, IPEndPoint).Port : L.Stop()
+        End Function
 
         Public Sub New(ByVal Text As String)
             Listener.Prefixes.Add(Url)
