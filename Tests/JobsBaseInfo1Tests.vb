@@ -118,13 +118,22 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
-    ''' <summary>V2 persons: a person's type and opening remainder type come back into the edit form as saved.</summary>
+    ''' <summary>
+    ''' V2 persons: a person's type comes back into the edit form as saved, and a person with no
+    ''' opening remainder is saved with the remainder type that says so.
+    ''' </summary>
     <Fact>
     Public Sub PersonsRoundKeepsTypeAndRemainderType()
+        Using S As New ValroBex.FrmSelectPerson
+            S.Show()
+            ' The grid toolbar's new, edit, view and delete show something to click though the form gives them no picture.
+            Dim Strip = CType(CType(Ui.Member(Ui.Member(S, "UcGridToolBar1"), "ToolBar"), Control).Controls(0), ToolStrip)
+            Assert.True(Strip.Items.Cast(Of ToolStripItem)().Take(4).All(Function(i) i.Available AndAlso i.Image IsNot Nothing))
+        End Using
         Round(Of ValroBex.FrmSelectPerson, ValroBex.FrmNewPerson)(Nothing,
             Sub(F)
                 Assert.Equal(1, CInt(Ui.Member(F, "cboFix_PersonType_ID").SelectedValue))
-                Assert.NotEqual(-1, CInt(Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedIndex))
+                Assert.Equal(CInt(Enums.Fix_PersonRemainderType.PersonOE), CInt(Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedValue))
             End Sub)
     End Sub
 
@@ -161,7 +170,8 @@ Public Class JobsBaseInfo1Tests
     ''' <summary>
     ''' V4 goods: a good saved with its Iran code beside its barcode, found in the list, then a
     ''' second measure unit (a box of ten) given to it through the good's measure-unit list, whose
-    ''' unit picker shows its select button apart from its clear button.
+    ''' unit picker (in English) shows its select button apart from its clear button, and whose
+    ''' pick list shows its select and exit buttons.
     ''' </summary>
     <Fact>
     Public Sub GoodSavedWithItsCodesAndASecondMeasureUnit()
@@ -185,11 +195,20 @@ Public Class JobsBaseInfo1Tests
             Assert.Equal({"Rice"}, Column(S, "RowName"))
             Assert.Equal({"1001"}, Column(S, "RowCode"))
             Assert.Equal({"IR-5"}, Column(S, "IranCode"))
+            Drive(Of ValroBex.FrmNewGood)(S, "Edit", Sub(F)
+                                                         Assert.Equal(1.0, CDbl(Ui.Member(F, "ucfMain_MeasureUnit_ID").ReturnId))
+                                                         Assert.Equal(1000D, CDec(Ui.Member(F, "ucmPurchasePrice").Value))
+                                                         Assert.Contains("IR-5", Column(F, "RowCode"))
+                                                     End Sub)
             Ui.Press(S, "btnGoodMeasureUnit_Click")
             Using U = Application.OpenForms.OfType(Of ValroBex.FrmSelectGoodMeasureUnit)().Last()
                 Drive(Of ValroBex.FrmNewGoodMeasureUnit)(U, "Add", Sub(F)
                                                                        Dim Picker As Control = Ui.Member(F, "ucfMeasureUnit_ID")
                                                                        Assert.False(CType(Ui.Member(Picker, "btnSelect"), Control).Bounds.IntersectsWith(CType(Ui.Member(Picker, "btnClear"), Control).Bounds))
+                                                                       Using K As New MelriRia.FrmForienKeySelector With {.CurrentLanguage = MelriRia.Enums.Language.English}
+                                                                           Dim R As Control = Ui.Member(K, "btnReturn"), X As Control = Ui.Member(K, "btnExit")
+                                                                           Assert.True(K.ClientRectangle.Contains(R.Bounds) AndAlso K.ClientRectangle.Contains(X.Bounds) AndAlso Not R.Bounds.IntersectsWith(X.Bounds))
+                                                                       End Using
                                                                        Ui.Member(F, "ucfMeasureUnit_ID").ID = Box
                                                                        SetText(F, "txtTransformRatio", "10")
                                                                        Ui.Member(F, "ucmPurchasePrice").Value = 10000D
@@ -255,6 +274,83 @@ Public Class JobsBaseInfo1Tests
             Assert.Equal(2, Delete(P).Count)
             Assert.Equal(0, Grid(P).RowCount)
             Assert.Equal(0, New SR_DatabaseLayer.Salesroom.ProductionFormula().Select_ProductionFormula(Id("Bread"), "").Rows.Count)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The rules a good rests on: a sale price under the purchase price is saved only when the
+    ''' user confirms it; a second measure unit needs a ratio over one, may not be the main unit
+    ''' and is given to a good once.
+    ''' </summary>
+    <Fact>
+    Public Sub GoodPricesAndSecondUnitsAreChecked()
+        Dim G As New SR_DatabaseLayer.Salesroom.Good
+        Dim Goods = Function() G.Select_All(2, "").Rows.Count
+        Using F As New ValroBex.FrmNewGood
+            F.Show()
+            SetText(F, "txtRowCode", "1001")
+            SetText(F, "txtRowName", "Rice")
+            Ui.Member(F, "ucfMain_MeasureUnit_ID").ID = 1
+            Ui.Member(F, "ucfDefault_MeasureUnit_ID").ID = 1
+            Ui.Member(F, "ucmPurchasePrice").Value = 2000D
+            Ui.Member(F, "ucmSalePrice").Value = 1500D
+            Assert.Single(Ui.Press(F, "btnSaveAndNew_Click", "No"))
+            Assert.Equal(0, Goods())
+            Assert.Single(Ui.Press(F, "btnSaveAndNew_Click", "Yes"))
+            Assert.Equal(1, Goods())
+        End Using
+        Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
+        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(0, "AND RowName = 'Box'").Rows(0)("RowID"))
+        Dim Units = Function() New SR_DatabaseLayer.Salesroom.GoodMeasureUnit().Select_All(2, "").Rows.Count
+        Dim Try_ = Function(Unit As Long, Ratio As String) As List(Of String)
+                       Using F As New ValroBex.FrmNewGoodMeasureUnit
+                           F.Good_ID = CLng(G.Select_All(2, "").Rows(0)("RowID"))
+                           F.Show()
+                           Ui.Member(F, "ucfMeasureUnit_ID").ID = Unit
+                           SetText(F, "txtTransformRatio", Ratio)
+                           Return Ui.Press(F, "btnSaveAndNew_Click")
+                       End Using
+                   End Function
+        Assert.Single(Try_(Box, "1"))
+        Assert.Single(Try_(1, "10"))
+        Assert.Equal(0, Units())
+        Assert.Empty(Try_(Box, "10"))
+        Assert.Equal(1, Units())
+        Assert.Single(Try_(Box, "12"))
+        Assert.Equal(1, Units())
+    End Sub
+
+    ''' <summary>V7: a warehouse made inactive in its edit form leaves the list of active ones and shows among the inactive.</summary>
+    <Fact>
+    Public Sub WarehouseMadeInactiveMovesToTheInactiveList()
+        Using S As New ValroBex.FrmSelectWarehouse
+            S.Show()
+            Drive(Of ValroBex.FrmNewWarehouse)(S, "Add", Sub(F)
+                                                             SetText(F, "txtRowName", "Store B")
+                                                             Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                         End Sub)
+            Pick(S, "Store B")
+            Drive(Of ValroBex.FrmNewWarehouse)(S, "Edit", Sub(F)
+                                                              Ui.Member(F, "chkIsActive").Checked = False
+                                                              Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                          End Sub)
+            Assert.DoesNotContain("Store B", Column(S, "RowName"))
+            Dim Active As ComboBox = Ui.Member(S, "cboIsActive_Warehouse")
+            Active.SelectedIndex = 1
+            Assert.Equal({"Store B"}, Column(S, "RowName"))
+            Active.SelectedIndex = 0
+        End Using
+    End Sub
+
+    ''' <summary>V6: the measure unit the system defines is not deleted; the user is told so.</summary>
+    <Fact>
+    Public Sub MeasureUnitOfTheSystemIsNotDeleted()
+        Using S As New ValroBex.FrmSelectMeasureUnit
+            S.Show()
+            Dim Seed As Integer = Grid(S).RowCount
+            Pick(S, "عدد")
+            Assert.Single(Delete(S))
+            Assert.Equal(Seed, Grid(S).RowCount)
         End Using
     End Sub
 
