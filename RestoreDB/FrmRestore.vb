@@ -21,7 +21,7 @@ Public Class FrmRestore
         End If
         If Msg.Question("اطلاعات فعلی با اطلاعات نسخه پشتیبان جایگزین خواهد شد" & vbCrLf & "آیا از ادامه عملیات مطمئن هستید", "تایید بازیابی نسخه پشتیبان") <> MsgBoxResult.Yes Then Exit Sub
         Cursor = Cursors.WaitCursor
-        Dim Done As Boolean = RestoreDataBase(txtPath.Text)
+        Dim Done As Boolean = RestoreDataBase()
         Cursor = Cursors.Default
         If Not Done Then Exit Sub
         Msg.Info("عملیات بازیابی نسخه پشتیبان با موفقیت انجام شد", "توجه")
@@ -38,16 +38,16 @@ Public Class FrmRestore
     End Sub
 
     ''' <summary>
-    ''' Replaces FendebexPOSDB with the backup file. It runs on the server's master database (the
-    ''' program's connection string with its catalog changed), since a database in use cannot be
-    ''' replaced. A failure is shown and gives False.
+    ''' Replaces FendebexPOSDB with the backup file named in txtPath. It runs on the server's master
+    ''' database (the program's connection string with its catalog changed), since a database in use
+    ''' cannot be replaced. A failure is shown and gives False.
     ''' </summary>
-    Public Function RestoreDataBase(ByVal BackUpPath As String) As Boolean
+    Private Function RestoreDataBase() As Boolean
         Try
             Dim Cn As New SqlConnectionStringBuilder(PublicVariables.CnString) With {.InitialCatalog = "master"}
             Using Cnn As New SqlConnection(Cn.ConnectionString), Cmd As New SqlCommand("RESTORE DATABASE FendebexPOSDB FROM DISK = @BackUpPath WITH REPLACE", Cnn)
                 Cmd.CommandTimeout = 2000
-                Cmd.Parameters.AddWithValue("@BackUpPath", BackUpPath)
+                Cmd.Parameters.AddWithValue("@BackUpPath", txtPath.Text)
                 Cnn.Open()
                 Cmd.ExecuteNonQuery()
             End Using
