@@ -156,6 +156,10 @@ Public Class MelriRiaTests
         Assert.Equal(-1250000D, m.Value)
         m.Value = 98765.5D
         Assert.Equal("98,765.5", txt.Text)
+        ' what is typed on entering the box replaces the amount shown, so no 0 stays in front of it
+        GetType(MelriRia.ucMoney).GetMethod("txtMoney_Enter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m, {txt, EventArgs.Empty})
+        txt.SelectedText = "2"
+        Assert.Equal(2D, m.Value)
     End Sub
 
 End Class
