@@ -99,6 +99,8 @@ Public NotInheritable Class JanusGridEX
 
 #Region " The table "
 
+    ' One value a name and type: the grid toolbar's reports (MelriRia.FrmTblFastReports) keep theirs here too.
+
     Private Shared Function Run(ByVal CnString As String, ByVal Sql As String, ByVal SchemaName As String, ByVal SchemaType As String, Optional ByVal SchemaValue As String = Nothing) As Object
         Using cn As New SqlConnection(CnString), cmd As New SqlCommand(Sql, cn)
             cmd.Parameters.AddWithValue("@SchemaName", SchemaName)
@@ -109,16 +111,16 @@ Public NotInheritable Class JanusGridEX
         End Using
     End Function
 
-    Private Shared Sub Save_Schema(ByVal CnString As String, ByVal SchemaName As String, ByVal SchemaType As String, ByVal SchemaValue As String)
+    Public Shared Sub Save_Schema(ByVal CnString As String, ByVal SchemaName As String, ByVal SchemaType As String, ByVal SchemaValue As String)
         Delete_Schema(CnString, SchemaName, SchemaType)
         Run(CnString, "INSERT INTO GridEXSchema (SchemaName, SchemaType, SchemaValue) VALUES (@SchemaName, @SchemaType, @SchemaValue)", SchemaName, SchemaType, SchemaValue)
     End Sub
 
-    Private Shared Sub Delete_Schema(ByVal CnString As String, ByVal SchemaName As String, ByVal SchemaType As String)
+    Public Shared Sub Delete_Schema(ByVal CnString As String, ByVal SchemaName As String, ByVal SchemaType As String)
         Run(CnString, "DELETE FROM GridEXSchema WHERE SchemaName = @SchemaName AND SchemaType = @SchemaType", SchemaName, SchemaType)
     End Sub
 
-    Private Shared Function Read_Schema(ByVal CnString As String, ByVal SchemaName As String, ByVal SchemaType As String) As String
+    Public Shared Function Read_Schema(ByVal CnString As String, ByVal SchemaName As String, ByVal SchemaType As String) As String
         Return AmirValidation.GetStringValue(Run(CnString, "SELECT SchemaValue FROM GridEXSchema WHERE SchemaName = @SchemaName AND SchemaType = @SchemaType", SchemaName, SchemaType))
     End Function
 

@@ -47,12 +47,11 @@ Public Class FrmTblFastReports
         Fill_List()
     End Sub
 
-    Private Function Run(ByVal Sql As String, ByVal Name_ As String, Optional ByVal Value_ As String = Nothing) As DataTable
+    Private Function Run(ByVal Sql As String, ByVal Name_ As String) As DataTable
         Dim Dt As New DataTable
         Using Da As New SqlDataAdapter(Sql, ConnectionString)
             Da.SelectCommand.Parameters.AddWithValue("@Name", Name_)
             Da.SelectCommand.Parameters.AddWithValue("@Type", Type_)
-            If Value_ IsNot Nothing Then Da.SelectCommand.Parameters.AddWithValue("@Value", Value_)
             Da.Fill(Dt)
         End Using
         Return Dt
@@ -70,8 +69,8 @@ Public Class FrmTblFastReports
     Private Function Load_Report(ByVal Name_ As String) As FastReport.Report
         Dim Rep As New FastReport.Report
         If Name_ <> "" Then
-            Dim Dt = Run("SELECT SchemaValue FROM GridEXSchema WHERE SchemaName = @Name AND SchemaType = @Type", UniqName & "|" & Name_)
-            If Dt.Rows.Count > 0 Then Rep.Load(New IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(AmirLibrary.AmirValidation.GetStringValue(Dt.Rows(0)(0)))))
+            Dim Definition = AmirLibrary.JanusGridEX.Read_Schema(ConnectionString, UniqName & "|" & Name_, Type_)
+            If Definition <> "" Then Rep.Load(New IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(Definition)))
         End If
         Rep.RegisterData(ReportData_, "Data")
         If ReportParameters_ IsNot Nothing AndAlso ReportParameters_.Count > 0 Then
@@ -87,8 +86,7 @@ Public Class FrmTblFastReports
         Rep.Design()
         Dim S As New IO.MemoryStream
         Rep.Save(S)
-        Run("DELETE FROM GridEXSchema WHERE SchemaName = @Name AND SchemaType = @Type", UniqName & "|" & Name_)
-        Run("INSERT INTO GridEXSchema (SchemaName, SchemaType, SchemaValue) VALUES (@Name, @Type, @Value)", UniqName & "|" & Name_, System.Text.Encoding.UTF8.GetString(S.ToArray))
+        AmirLibrary.JanusGridEX.Save_Schema(ConnectionString, UniqName & "|" & Name_, Type_, System.Text.Encoding.UTF8.GetString(S.ToArray))
         Fill_List()
         lstReports.SelectedItem = Name_
     End Sub
@@ -110,7 +108,7 @@ Public Class FrmTblFastReports
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDelete.Click
         If lstReports.SelectedIndex < 0 Then Exit Sub
         If AmirLibrary.Msg.Delete("گزارش " & CStr(lstReports.SelectedItem) & " حذف شود؟", "تایید عملیات") <> MsgBoxResult.Yes Then Exit Sub
-        Run("DELETE FROM GridEXSchema WHERE SchemaName = @Name AND SchemaType = @Type", UniqName & "|" & CStr(lstReports.SelectedItem))
+        AmirLibrary.JanusGridEX.Delete_Schema(ConnectionString, UniqName & "|" & CStr(lstReports.SelectedItem), Type_)
         Fill_List()
     End Sub
 
