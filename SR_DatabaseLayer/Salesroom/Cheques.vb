@@ -96,15 +96,71 @@ Namespace Salesroom
 
     End Class
 
-    ''' <summary>The status lines of the cheques received: the person, bank account or coffer a status names.</summary>
-    Public Class ChequeRecD
+    ''' <summary>
+    ''' The status lines of a cheque (received or paid): one line a change of status, the last one the
+    ''' cheque's status now. Deleted lines are logged in DeletedRecords under the table's number.
+    ''' </summary>
+    Public MustInherit Class ChequeStatusLines
         Inherits DocObject
 
+        Private ReadOnly Table_, Header_, Status_ As String
+        Private ReadOnly LogNo_ As Integer
+
+        Protected Sub New(ByVal Table As String, ByVal Header As String, ByVal Status As String, ByVal LogNo As Integer)
+            Table_ = Table : Header_ = Header : Status_ = Status : LogNo_ = LogNo
+        End Sub
+
+        Protected Sub New(ByVal Table As String, ByVal Header As String, ByVal Status As String, ByVal LogNo As Integer, ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
+            MyBase.New(Tr, Cn)
+            Table_ = Table : Header_ = Header : Status_ = Status : LogNo_ = LogNo
+        End Sub
+
+        ''' <summary>The date of a cheque's first line, the receipt, follows the cheque's date.</summary>
+        Public Function Update_FirstStatus(ByVal Cheque_ID As Long, ByVal FDate As String) As Boolean
+            Return Run("Update_FirstStatus", "UPDATE " & Table_ & " SET FDate = @F WHERE RowID = (SELECT MIN(RowID) FROM " & Table_ & " WHERE " & Header_ & " = @ID)", "@F", FDate, "@ID", Cheque_ID)
+        End Function
+
+        ''' <summary>Deletes every line of a cheque.</summary>
+        Public Function Delete_2(ByVal Cheque_ID As Long) As Boolean
+            Try
+                DeleteLogged(Table_, LogNo_, Header_, Cheque_ID)
+                Return True
+            Catch
+                Return Fail(Table_ & ".Delete_2")
+            End Try
+        End Function
+
+        ''' <summary>Undoes a cheque's last change of status: deletes its last line.</summary>
+        Public Function Delete_3(ByVal Cheque_ID As Long) As Boolean
+            Try
+                DeleteLogged(Table_, LogNo_, "RowID", Get_MaxRowID(Cheque_ID))
+                Return True
+            Catch
+                Return Fail(Table_ & ".Delete_3")
+            End Try
+        End Function
+
+        Public Function Get_MaxRowID(ByVal Cheque_ID As Long) As Long
+            Return CLng(Number("SELECT MAX(RowID) FROM " & Table_ & " WHERE " & Header_ & " = @ID", -1, "@ID", Cheque_ID))
+        End Function
+
+        ''' <summary>The status of a cheque's last line.</summary>
+        Protected Function Get_LastStatus(ByVal Cheque_ID As Long) As Integer
+            Return CInt(Number("SELECT " & Status_ & " FROM " & Table_ & " WHERE RowID = (SELECT MAX(RowID) FROM " & Table_ & " WHERE " & Header_ & " = @ID)", -1, "@ID", Cheque_ID))
+        End Function
+
+    End Class
+
+    ''' <summary>The status lines of the cheques received: the person, bank account or coffer a status names.</summary>
+    Public Class ChequeRecD
+        Inherits ChequeStatusLines
+
         Public Sub New()
+            MyBase.New("ChequeRecD", "ChequeRecH_ID", "Fix_ChequeRecStatus_ID", 8)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
-            MyBase.New(Tr, Cn)
+            MyBase.New("ChequeRecD", "ChequeRecH_ID", "Fix_ChequeRecStatus_ID", 8, Tr, Cn)
         End Sub
 
         Public Function Insert_(ByVal ChequeRecH_ID As Long, ByVal Fix_ChequeRecStatus_ID As Integer, ByVal Person_ID As Long, ByVal BankAccount_ID As Long,
@@ -118,38 +174,9 @@ Namespace Salesroom
             End Try
         End Function
 
-        ''' <summary>The date of a cheque's first line, the receipt, follows the cheque's date.</summary>
-        Public Function Update_FirstStatus(ByVal ChequeRecH_ID As Long, ByVal FDate As String) As Boolean
-            Return Run("Update_FirstStatus", "UPDATE ChequeRecD SET FDate = @F WHERE RowID = (SELECT MIN(RowID) FROM ChequeRecD WHERE ChequeRecH_ID = @ID)", "@F", FDate, "@ID", ChequeRecH_ID)
-        End Function
-
-        ''' <summary>Deletes every line of a cheque.</summary>
-        Public Function Delete_2(ByVal ChequeRecH_ID As Long) As Boolean
-            Try
-                DeleteLogged("ChequeRecD", 8, "ChequeRecH_ID", ChequeRecH_ID)
-                Return True
-            Catch
-                Return Fail("ChequeRecD.Delete_2")
-            End Try
-        End Function
-
-        ''' <summary>Undoes a cheque's last change of status: deletes its last line.</summary>
-        Public Function Delete_3(ByVal ChequeRecH_ID As Long) As Boolean
-            Try
-                DeleteLogged("ChequeRecD", 8, "RowID", Get_MaxRowID(ChequeRecH_ID))
-                Return True
-            Catch
-                Return Fail("ChequeRecD.Delete_3")
-            End Try
-        End Function
-
-        Public Function Get_MaxRowID(ByVal ChequeRecH_ID As Long) As Long
-            Return CLng(Number("SELECT MAX(RowID) FROM ChequeRecD WHERE ChequeRecH_ID = @ID", -1, "@ID", ChequeRecH_ID))
-        End Function
-
         ''' <summary>The status of a cheque's last line.</summary>
         Public Function Get_Fix_ChequeRecStatus_ID(ByVal ChequeRecH_ID As Long) As Integer
-            Return CInt(Number("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecD WHERE RowID = (SELECT MAX(RowID) FROM ChequeRecD WHERE ChequeRecH_ID = @ID)", -1, "@ID", ChequeRecH_ID))
+            Return Get_LastStatus(ChequeRecH_ID)
         End Function
 
         Public Function Select_By_RowID(ByVal RowID As Long) As DataTable
@@ -250,13 +277,14 @@ Namespace Salesroom
 
     ''' <summary>The status lines of the cheques paid.</summary>
     Public Class ChequePayD
-        Inherits DocObject
+        Inherits ChequeStatusLines
 
         Public Sub New()
+            MyBase.New("ChequePayD", "ChequePayH_ID", "Fix_ChequePayStatus_ID", 6)
         End Sub
 
         Public Sub New(ByVal Tr As SqlTransaction, ByVal Cn As SqlConnection)
-            MyBase.New(Tr, Cn)
+            MyBase.New("ChequePayD", "ChequePayH_ID", "Fix_ChequePayStatus_ID", 6, Tr, Cn)
         End Sub
 
         Public Function Insert_(ByVal ChequePayH_ID As Long, ByVal Fix_ChequePayStatus_ID As Integer, ByVal FDate As String, ByVal RowDesc As String, ByVal UniqueIdentifier As Object) As Boolean
@@ -268,34 +296,8 @@ Namespace Salesroom
             End Try
         End Function
 
-        Public Function Update_FirstStatus(ByVal ChequePayH_ID As Long, ByVal FDate As String) As Boolean
-            Return Run("Update_FirstStatus", "UPDATE ChequePayD SET FDate = @F WHERE RowID = (SELECT MIN(RowID) FROM ChequePayD WHERE ChequePayH_ID = @ID)", "@F", FDate, "@ID", ChequePayH_ID)
-        End Function
-
-        Public Function Delete_2(ByVal ChequePayH_ID As Long) As Boolean
-            Try
-                DeleteLogged("ChequePayD", 6, "ChequePayH_ID", ChequePayH_ID)
-                Return True
-            Catch
-                Return Fail("ChequePayD.Delete_2")
-            End Try
-        End Function
-
-        Public Function Delete_3(ByVal ChequePayH_ID As Long) As Boolean
-            Try
-                DeleteLogged("ChequePayD", 6, "RowID", Get_MaxRowID(ChequePayH_ID))
-                Return True
-            Catch
-                Return Fail("ChequePayD.Delete_3")
-            End Try
-        End Function
-
-        Public Function Get_MaxRowID(ByVal ChequePayH_ID As Long) As Long
-            Return CLng(Number("SELECT MAX(RowID) FROM ChequePayD WHERE ChequePayH_ID = @ID", -1, "@ID", ChequePayH_ID))
-        End Function
-
         Public Function Get_Fix_ChequePayStatus_ID(ByVal ChequePayH_ID As Long) As Integer
-            Return CInt(Number("SELECT Fix_ChequePayStatus_ID FROM ChequePayD WHERE RowID = (SELECT MAX(RowID) FROM ChequePayD WHERE ChequePayH_ID = @ID)", -1, "@ID", ChequePayH_ID))
+            Return Get_LastStatus(ChequePayH_ID)
         End Function
 
         Public Function Select_All(ByVal ChequePayH_ID As Long, ByVal Where As String) As DataTable
