@@ -268,6 +268,28 @@ Public Class JobsChequesTests
         Assert.Equal(CInt(Enums.Fix_ChequeRecStatus.Cashed), CInt(Scalar("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecH")))
     End Sub
 
+    ''' <summary>
+    ''' V32: a deposited cheque cashed from the bank and undone in the list of cashed cheques is back
+    ''' in the deposited list, and can be cashed from the bank again.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequeCashedFromTheBankIsUndoneBackToTheDeposited()
+        Assert.Empty(ReceiveCheque("777005", Open(Of FrmSelectChequeRecH)()))
+        Dim H = CLng(Scalar("SELECT RowID FROM ChequeRecH"))
+        Dim Deposit = Open(Of FrmNewChequeRecD_4)(Sub(x) x.ChequeRecH_ID_ = H)
+        CType(Ui.Member(Deposit, "ucfBankAccount"), MelriRia.ucFKSelector).ID = Bank
+        Assert.Empty(Said(Deposit, "btnSaveAndClose_Click"))
+        Dim CashFromBank = Function()
+                               Dim F = Open(Of FrmNewChequeRecD_5)(Sub(x) x.ChequeRecH_ID_ = H)
+                               CType(Ui.Member(F, "ucfBankAccount"), MelriRia.ucFKSelector).ID = Bank
+                               Return Said(F, "btnSaveAndClose_Click")
+                           End Function
+        Assert.Empty(CashFromBank())
+        Ui.Press(Open(Of FrmSelectChequeRecH_2)(), "CancelLastOperation_Click", "Yes")
+        Assert.Equal(1, Rows(Open(Of FrmSelectChequeRecH_4)()))
+        Assert.Empty(CashFromBank())
+    End Sub
+
     ''' <summary>What the person owes by the accounting documents (debit less credit).</summary>
     Private Shared Function Owes(ByVal P As Long) As Decimal
         Return CDec(DatabaseHelper.ExecuteScalar(Nothing, Nothing, "SELECT ISNULL(SUM(BedPrice - BesPrice), 0) FROM DocD WHERE Fix_Acc2Type_ID = 1 AND Acc2RowID = @P", "@P", P))

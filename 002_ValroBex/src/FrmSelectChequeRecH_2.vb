@@ -414,8 +414,8 @@ Public Class FrmSelectChequeRecH_2
                 Select Case Fix_ChequeRecStatus_ID
                     Case SR_Common.Enums.Fix_ChequeRecStatus.Paid '2
                         '(2001-A0-04) 2- For this action(907) Update Fix_ChequeRecStatus_ID in ChequeRecH
-                        'result: change to CollectStat = SR_Common.Enums.Fix_ChequeRecStatus.OpenedChequePayable
-                        If Not ws_H.Update_Fix_ChequeRecStatus_ID(ChequeRecH_ID, SR_Common.Enums.Fix_ChequeRecStatus.OpenedChequePayable) Then
+                        'result: back to the status of the line now last (in hand or deposited)
+                        If Not ws_H.Update_Fix_ChequeRecStatus_ID(ChequeRecH_ID, ws_D.Get_Fix_ChequeRecStatus_ID(ChequeRecH_ID)) Then
                             State = False
                         End If
                         If Not State Then
