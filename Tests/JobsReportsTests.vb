@@ -262,6 +262,26 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
+    ''' <summary>V50–V52: View on the last row of the sale lines of goods, the purchase lines of services and good A's cardex shows that row's invoice.</summary>
+    <Fact>
+    Public Sub InvoiceDetailsAndCardexViewTheRowsInvoice()
+        Dim Goods = Open(Of ValroBex.FrmReportGoodInvoicesDetails)(), Services = Open(Of ValroBex.FrmReportServiceInvoicesDetails)(), Cardex = Open(Of ValroBex.FrmReportGoodCardex)()
+        Ui.Member(Goods, "cboFix_WhDocType2_ID").SelectedValue = CInt(Enums.Fix_WhDocType2.Sale)
+        Ui.Member(Services, "cboFix_WhDocType2_ID").SelectedValue = CInt(Enums.Fix_WhDocType2.Purchase)
+        Ui.Member(Cardex, "ucfGood").ID = GoodA
+        Ui.Member(Cardex, "cboWarehouse_ID").SelectedValue = Warehouse
+        For Each F In New Form() {Goods, Services, Cardex}
+            Using F
+                Search(F)
+                Ui.Member(F, "GridEX1").MoveLast()
+                Assert.Empty(Ui.Press(F, "UcGridToolBar1_View_Click"))
+                Using Invoice = Application.OpenForms.OfType(Of ValroBex.FrmNewWhDoc)().Single()
+                    Assert.Equal(If(F Is Services, "1,100", "150"), Ui.Member(Invoice, "txtPayablePrice").Text)
+                End Using
+            End Using
+        Next
+    End Sub
+
     ''' <summary>V52–V55: good A's movements, its stock of 6 and its worth, and A at or below its order point of 8.</summary>
     <Fact>
     Public Sub StockReportsFollowTheGoodsMovements()

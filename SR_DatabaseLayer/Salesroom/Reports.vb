@@ -14,8 +14,8 @@ Namespace Salesroom
 
         Private Const Invoices As String = "(H.Fix_WhDocType2_ID = @T OR (@T <= 0 AND H.Fix_WhDocType2_ID IN (SELECT RowID FROM Fix_WhDocType2 WHERE IsInvoice = 1)))"
 
-        ''' <summary>Invoice lines with their document, person, good and units.</summary>
-        Private Const Lines As String = "SELECT D.RowID, D.WhDocH_ID, D.Good_ID, H.FDate, H.DocNo, H.Fix_WhDocType1_ID, H.Fix_WhDocType2_ID, F2.RowName AS Fix_WhDocType2_ID_N," &
+        ''' <summary>Invoice lines with their document (its RowID as theirs, which the report windows view), person, good and units.</summary>
+        Private Const Lines As String = "SELECT D.WhDocH_ID AS RowID, D.WhDocH_ID, D.Good_ID, H.FDate, H.DocNo, H.Fix_WhDocType1_ID, H.Fix_WhDocType2_ID, F2.RowName AS Fix_WhDocType2_ID_N," &
             " F2.RowName AS InvoiceType, H.Person_ID, P.RowCode AS Person_ID_C, P.RowName AS Person_ID_N, G.RowCode AS Good_ID_C, G.RowName AS Good_ID_N, G.Fix_GoodType_ID," &
             " D.InputValue + D.OutputValue AS Quantity, D.CalculatedInputValue + D.CalculatedOutputValue AS CalculatedQuantity, MU.RowName AS MeasureUnit_ID_N," &
             " MU2.RowName AS Main_MeasureUnit_ID_N, D.UnitPrice, D.DiscountPercent, D.DiscountPrice, D.TaxPercent, D.TaxPrice, D.TotalPrice, D.PurchaseTotalPrice, D.RowDesc" &
@@ -114,9 +114,9 @@ Namespace Salesroom
             Return ChequeRec(FDate1, FDate2, Person_ID, Where)
         End Function
 
-        ''' <summary>The movements of a good in a warehouse from FDate1 to FDate2.</summary>
+        ''' <summary>The movements of a good in a warehouse from FDate1 to FDate2, each with its document's RowID as its own.</summary>
         Public Function GoodCardex(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Good_ID As Long, ByVal Warehouse_ID As Long, ByVal Where As String) As DataTable
-            Return Report("SELECT D.RowID, D.WhDocH_ID, H.FDate, H.DocNo, H.Fix_WhDocType1_ID, H.Fix_WhDocType2_ID, F2.RowName AS Fix_WhDocType2_ID_N, D.CalculatedInputValue," &
+            Return Report("SELECT D.WhDocH_ID AS RowID, D.WhDocH_ID, H.FDate, H.DocNo, H.Fix_WhDocType1_ID, H.Fix_WhDocType2_ID, F2.RowName AS Fix_WhDocType2_ID_N, D.CalculatedInputValue," &
                           " D.CalculatedOutputValue, MU.RowName AS Main_MeasureUnit_ID_N, W.RowName AS WarehouseName FROM WhDocD D INNER JOIN WhDocH H ON H.RowID = D.WhDocH_ID" &
                           " LEFT JOIN Fix_WhDocType2 F2 ON F2.RowID = H.Fix_WhDocType2_ID LEFT JOIN MeasureUnit MU ON MU.RowID = D.Main_MeasureUnit_ID LEFT JOIN Warehouse W ON W.RowID = H.Warehouse_ID" &
                           " WHERE D.Good_ID = @G AND (H.Warehouse_ID = @W OR @W = -1) AND H.FDate BETWEEN @F1 AND @F2", Where & " ORDER BY FDate, WhDocH_ID, RowID",
