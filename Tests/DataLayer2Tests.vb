@@ -181,10 +181,10 @@ Public Class DataLayer2Tests
         Dim Book = R.AccountBook(Day1, Day2, Enums.Fix_Acc2Type.Person, Person, "")
         Assert.Equal("2000,950,2000", Rows(Book, "Remainder"))
         Assert.Equal("بستانکار", Book.Rows(2)("RemainderType"))
-        ' Debits equal credits: 2000 + 1050 + 1050 each side.
+        ' The balances balance: the purchases' 2000 and the coffer's 1050 against the person's 2000 and the sales' 1050.
         Dim Sheet = R.BalanceSheet_2("")
-        Assert.Equal(4100D, CDec(Sheet.Compute("SUM(BedPrice)", "")))
-        Assert.Equal(4100D, CDec(Sheet.Compute("SUM(BesPrice)", "")))
+        Assert.Equal(3050D, CDec(Sheet.Compute("SUM(BedPrice)", "")))
+        Assert.Equal(3050D, CDec(Sheet.Compute("SUM(BesPrice)", "")))
         Assert.Equal("1050", Rows(R.BalanceSheet_1_Acc2(Day1, Day2, Enums.Fix_Acc2Type.Coffer, ""), "BedPrice"))
     End Sub
 

@@ -325,7 +325,10 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V59: the first-level sheets, of the dates given or of all, balance; the second-level one of the persons gives each person's.</summary>
+    ''' <summary>
+    ''' V59: the sheets 1, of the dates given or of all, give each account's debits and credits; the
+    ''' sheets 2 its balance, the larger side less the smaller: P1, debited 850 and credited 2350, 1500 credit.
+    ''' </summary>
     <Fact>
     Public Sub BalanceSheetsBalance()
         Const Sheet As String = "صندوق,اسناد دریافتنی,اسناد پرداختنی,اشخاص,خرید,فروش:750,500,0,1000,1100,0:0,0,400,2350,0,600"
@@ -338,13 +341,13 @@ Public Class JobsReportsTests
         End Using
         Using F = Open(Of ValroBex.FrmReportBalanceSheet_2)()
             Search(F)
-            Assert.Equal(Sheet, Column(F, "Fix_Acc1_ID_N") & ":" & Column(F, "BedPrice") & ":" & Column(F, "BesPrice"))
+            Assert.Equal("صندوق,اسناد دریافتنی,اسناد پرداختنی,اشخاص,خرید,فروش:750,500,0,0,1100,0:0,0,400,1350,0,600", Column(F, "Fix_Acc1_ID_N") & ":" & Column(F, "BedPrice") & ":" & Column(F, "BesPrice"))
         End Using
         For Each F As Form In New Form() {Open(Of ValroBex.FrmReportBalanceSheet_1_Acc2)(), Open(Of ValroBex.FrmReportBalanceSheet_2_Acc2)()}
             Using F
                 Ui.Member(F, "cboFix_Acc2Type").SelectedValue = Enums.Fix_Acc2Type.Person
                 Search(F)
-                Assert.Equal("P1,P2:850,150:2350,0", Column(F, "Acc2RowID_C") & ":" & Column(F, "BedPrice") & ":" & Column(F, "BesPrice"))
+                Assert.Equal(If(TypeOf F Is ValroBex.FrmReportBalanceSheet_2_Acc2, "P1,P2:0,150:1500,0", "P1,P2:850,150:2350,0"), Column(F, "Acc2RowID_C") & ":" & Column(F, "BedPrice") & ":" & Column(F, "BesPrice"))
             End Using
         Next
     End Sub

@@ -45,34 +45,39 @@ Namespace Salesroom
             Return Dt
         End Function
 
-        ''' <summary>The debits and credits of each first-level account, of documents dated FDate1 to FDate2 (DateCondition empty: of all documents).</summary>
-        Private Function BalanceAcc1(ByVal DateCondition As String, ByVal Where As String, ByVal ParamArray Params() As Object) As DataTable
-            Return Report("SELECT A.RowID, A.RowName AS Fix_Acc1_ID_N, SUM(D.BedPrice) AS BedPrice, SUM(D.BesPrice) AS BesPrice FROM DocD D INNER JOIN DocH H ON H.RowID = D.DocH_ID" &
+        ''' <summary>The debit and credit columns of a balance sheet: each side's turnover, or the balance (the larger side less the smaller, on that side).</summary>
+        Private Const Turnover As String = "SUM(D.BedPrice) AS BedPrice, SUM(D.BesPrice) AS BesPrice"
+        Private Const Balance As String = "CASE WHEN SUM(D.BedPrice) > SUM(D.BesPrice) THEN SUM(D.BedPrice) - SUM(D.BesPrice) ELSE 0 END AS BedPrice," &
+            " CASE WHEN SUM(D.BesPrice) > SUM(D.BedPrice) THEN SUM(D.BesPrice) - SUM(D.BedPrice) ELSE 0 END AS BesPrice"
+
+        ''' <summary>The debits and credits (Sides: Turnover or Balance) of each first-level account, of documents dated FDate1 to FDate2 (DateCondition empty: of all documents).</summary>
+        Private Function BalanceAcc1(ByVal Sides As String, ByVal DateCondition As String, ByVal Where As String, ByVal ParamArray Params() As Object) As DataTable
+            Return Report("SELECT A.RowID, A.RowName AS Fix_Acc1_ID_N, " & Sides & " FROM DocD D INNER JOIN DocH H ON H.RowID = D.DocH_ID" &
                           " INNER JOIN Fix_Acc1 A ON A.RowID = D.Fix_Acc1_ID WHERE (1 = 1) " & DateCondition & " GROUP BY A.RowID, A.RowName", Where, Params)
         End Function
 
         Public Function BalanceSheet_1(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Where As String) As DataTable
-            Return BalanceAcc1(" AND H.FDate BETWEEN @F1 AND @F2", Where, "@F1", FDate1, "@F2", FDate2)
+            Return BalanceAcc1(Turnover, " AND H.FDate BETWEEN @F1 AND @F2", Where, "@F1", FDate1, "@F2", FDate2)
         End Function
 
         Public Function BalanceSheet_2(ByVal Where As String) As DataTable
-            Return BalanceAcc1("", Where)
+            Return BalanceAcc1(Balance, "", Where)
         End Function
 
-        ''' <summary>The debits and credits of each second-level account of a type.</summary>
-        Private Function BalanceAcc2(ByVal Fix_Acc2Type_ID As Integer, ByVal DateCondition As String, ByVal Where As String, ByVal ParamArray Params() As Object) As DataTable
+        ''' <summary>The debits and credits (Sides: Turnover or Balance) of each second-level account of a type.</summary>
+        Private Function BalanceAcc2(ByVal Sides As String, ByVal Fix_Acc2Type_ID As Integer, ByVal DateCondition As String, ByVal Where As String, ByVal ParamArray Params() As Object) As DataTable
             Dim P As New List(Of Object)(Params) : P.AddRange(New Object() {"@T", Fix_Acc2Type_ID})
             Return Report("SELECT D.Acc2RowID AS RowID, D.Fix_Acc2Type_ID AS Acc2Type, " & Acc2("RowCode", "D.Fix_Acc2Type_ID", "D.Acc2RowID") & " AS Acc2RowID_C, " &
-                          Acc2("RowName", "D.Fix_Acc2Type_ID", "D.Acc2RowID") & " AS Acc2RowID_N, SUM(D.BedPrice) AS BedPrice, SUM(D.BesPrice) AS BesPrice" &
+                          Acc2("RowName", "D.Fix_Acc2Type_ID", "D.Acc2RowID") & " AS Acc2RowID_N, " & Sides &
                           " FROM DocD D INNER JOIN DocH H ON H.RowID = D.DocH_ID WHERE D.Fix_Acc2Type_ID = @T " & DateCondition & " GROUP BY D.Fix_Acc2Type_ID, D.Acc2RowID", Where, P.ToArray())
         End Function
 
         Public Function BalanceSheet_1_Acc2(ByVal FDate1 As String, ByVal FDate2 As String, ByVal Fix_Acc2Type_ID As Integer, ByVal Where As String) As DataTable
-            Return BalanceAcc2(Fix_Acc2Type_ID, " AND H.FDate BETWEEN @F1 AND @F2", Where, "@F1", FDate1, "@F2", FDate2)
+            Return BalanceAcc2(Turnover, Fix_Acc2Type_ID, " AND H.FDate BETWEEN @F1 AND @F2", Where, "@F1", FDate1, "@F2", FDate2)
         End Function
 
         Public Function BalanceSheet_2_Acc2(ByVal Fix_Acc2Type_ID As Integer, ByVal Where As String) As DataTable
-            Return BalanceAcc2(Fix_Acc2Type_ID, "", Where)
+            Return BalanceAcc2(Balance, Fix_Acc2Type_ID, "", Where)
         End Function
 
         ''' <summary>The persons whose remainder is debtor (Sign 1) or creditor (Sign -1), with the remainder.</summary>
