@@ -137,6 +137,24 @@ Public Class JobsBaseInfo1Tests
             End Sub)
     End Sub
 
+    ''' <summary>V2 persons: after save-and-new of a debtor, the next person, with no balance, is saved as having no remainder.</summary>
+    <Fact>
+    Public Sub PersonAfterADebtorSavedAndNewHasNoRemainder()
+        Using S As New ValroBex.FrmSelectPerson
+            S.Show()
+            Drive(Of ValroBex.FrmNewPerson)(S, "Add", Sub(F)
+                                                          SetText(F, "txtRowName", "Debtor")
+                                                          Ui.Member(F, "ucmRemainderTot").Value = 100D
+                                                          Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedValue = 1
+                                                          Assert.Empty(Ui.Press(F, "btnSaveAndNew_Click"))
+                                                          SetText(F, "txtRowName", "Clear")
+                                                          Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                      End Sub)
+        End Using
+        Dim Saved = SR_DatabaseLayer.DatabaseHelper.GetDataTable(Nothing, Nothing, "SELECT Fix_PersonRemainderType_ID FROM Person WHERE RowName IN ('Debtor', 'Clear') ORDER BY RowID")
+        Assert.Equal({1, CInt(Enums.Fix_PersonRemainderType.PersonOE)}, Saved.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))))
+    End Sub
+
     ''' <summary>V3 person categories.</summary>
     <Fact>
     Public Sub PersonCategoriesRound()

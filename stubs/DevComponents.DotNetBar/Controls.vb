@@ -327,7 +327,7 @@ Namespace DevComponents.DotNetBar.Controls
             End Get
             Set(value As Object)
                 MyBase.SelectedValue = value
-                If SelectedIndex >= 0 OrElse ValueMember = "" OrElse Not IsNumeric(value) Then Exit Property
+                If ValueMember = "" OrElse Not IsNumeric(value) Then Exit Property
                 For i = 0 To Items.Count - 1
                     Dim v = FilterItemOnProperty(Items(i), ValueMember)
                     If IsNumeric(v) AndAlso CDec(v) = CDec(value) Then SelectedIndex = i : Exit For
