@@ -263,6 +263,23 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
+    ''' <summary>V5 good categories: new from a category's list of children makes a child of it.</summary>
+    <Fact>
+    Public Sub GoodCategoryMadeFromTheChildrenListIsAChild()
+        Dim C As New SR_DatabaseLayer.Salesroom.GoodCategory
+        Assert.True(C.Insert_(-1, "1", "Food", ""))
+        Dim Food As Long = CLng(C.Select_All_(2, -1, "").Rows(0)("RowID"))
+        Using S As New ValroBex.FrmSelectGoodCategory With {.GoodCategory_ID_ = Food}
+            S.Show()
+            Drive(Of ValroBex.FrmNewGoodCategory)(S, "Add", Sub(F)
+                                                                Assert.Equal("Food", CType(Ui.Member(F, "ucfGoodCategory"), MelriRia.ucFKSelector).ReturnDesc)
+                                                                SetText(F, "txtRowName", "Rice")
+                                                                Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                            End Sub)
+            Assert.Equal({"Rice"}, Column(S, "RowName"))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' V9 production formulas: a product's formula entered through the products list (new opens
     ''' the product's formula list, whose new takes a primary good and its amount) makes it a

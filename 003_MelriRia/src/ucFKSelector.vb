@@ -107,7 +107,7 @@ Public Class ucFKSelector
     ''' <summary>Loads the first row whose Field_ (FieldId or FieldCode) equals Value_ within WhereClause.</summary>
     Private Sub Search(ByVal Field_ As String, ByVal Value_ As Object)
         Dim Sql As String = "SELECT " & FieldId & ", " & FieldCode & ", " & FieldDesc & " FROM " & TableName & " WHERE " & Field_ & " = @Value"
-        If Trim(WhereClause) <> "" Then Sql &= " AND " & WhereClause
+        If Not String.IsNullOrWhiteSpace(WhereClause) Then Sql &= " AND " & WhereClause
         Dim Dt As New DataTable
         Using Da As New SqlDataAdapter(Sql, ConnectionString)
             Da.SelectCommand.Parameters.AddWithValue("@Value", Value_)
