@@ -305,7 +305,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V59: the first-level sheets, of the dates given or of all, balance; the second-level one of the persons gives each person's.</summary>
+    ''' <summary>V59: the first-level sheets, of the dates given or of all, balance; the second-level one of the persons gives each person's, its search bar (in Arabic) laid out as designed.</summary>
     <Fact>
     Public Sub BalanceSheetsBalance()
         Const Sheet As String = "صندوق,اسناد دریافتنی,اسناد پرداختنی,اشخاص,خرید,فروش:750,500,0,1000,1100,0:0,0,400,2350,0,600"
@@ -322,6 +322,8 @@ Public Class JobsReportsTests
         End Using
         For Each F As Form In New Form() {Open(Of ValroBex.FrmReportBalanceSheet_1_Acc2)(), Open(Of ValroBex.FrmReportBalanceSheet_2_Acc2)()}
             Using F
+                Dim Bar = CType(Ui.Member(Ui.Member(F, "ucWhere1"), "PanelBackGround"), Control).Controls.Cast(Of Control)().Where(Function(c) c.Visible).Select(Function(c) c.Bounds).ToList()
+                Assert.True(Bar.All(Function(a) Bar.Where(Function(b) a.IntersectsWith(b)).Count() = 1), "the search bar's controls stand apart")
                 Ui.Member(F, "cboFix_Acc2Type").SelectedValue = Enums.Fix_Acc2Type.Person
                 Search(F)
                 Assert.Equal("P1,P2:850,150:2350,0", Column(F, "Acc2RowID_C") & ":" & Column(F, "BedPrice") & ":" & Column(F, "BesPrice"))

@@ -19,10 +19,17 @@ Public Class ucWhereBuilder
      txtSearch2_Left_Location As Point, btnSearch_Left_Location As Point
 
 
-    ''' <summary>The search box's size from the designer, which each condition change gives it back.</summary>
+    ''' <summary>The search box's size from the designer, which each condition change gives it back; the designer's places are the right-to-left ones, and the left-to-right ones mirror them.</summary>
     Public Sub New()
         InitializeComponent()
         txtSearch1_DefaultSize = txtSearch1.Size
+        Dim W As Integer = PanelBackGround.ClientSize.Width
+        cboFields_Right_Location = cboFields.Location : cboFields_Left_Location = New Point(W - cboFields.Right, cboFields.Top)
+        cboCondition_Right_Location = cboCondition.Location : cboCondition_Left_Location = New Point(W - cboCondition.Right, cboCondition.Top)
+        chkSearch_Right_Location = chkSearch.Location : chkSearch_Left_Location = New Point(W - chkSearch.Right, chkSearch.Top)
+        txtSearch1_Right_Location = txtSearch1.Location : txtSearch1_Left_Location = New Point(W - txtSearch1.Right, txtSearch1.Top)
+        txtSearch2_Right_Location = txtSearch2.Location : txtSearch2_Left_Location = New Point(W - txtSearch2.Right, txtSearch2.Top)
+        btnSearch_Right_Location = btnSearch.Location : btnSearch_Left_Location = New Point(W - btnSearch.Right, btnSearch.Top)
     End Sub
 
 #Region "Propertie"
