@@ -137,6 +137,24 @@ Public Class JobsBaseInfo1Tests
             End Sub)
     End Sub
 
+    ''' <summary>V2 persons: after save-and-new of a debtor, the next person, with no balance, is saved as having no remainder.</summary>
+    <Fact>
+    Public Sub PersonAfterADebtorSavedAndNewHasNoRemainder()
+        Using S As New ValroBex.FrmSelectPerson
+            S.Show()
+            Drive(Of ValroBex.FrmNewPerson)(S, "Add", Sub(F)
+                                                          SetText(F, "txtRowName", "Debtor")
+                                                          Ui.Member(F, "ucmRemainderTot").Value = 100D
+                                                          Ui.Member(F, "cboFix_PersonRemainderType_ID").SelectedValue = 1
+                                                          Assert.Empty(Ui.Press(F, "btnSaveAndNew_Click"))
+                                                          SetText(F, "txtRowName", "Clear")
+                                                          Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                      End Sub)
+        End Using
+        Dim Saved = SR_DatabaseLayer.DatabaseHelper.GetDataTable(Nothing, Nothing, "SELECT Fix_PersonRemainderType_ID FROM Person WHERE RowName IN ('Debtor', 'Clear') ORDER BY RowID")
+        Assert.Equal({1, CInt(Enums.Fix_PersonRemainderType.PersonOE)}, Saved.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))))
+    End Sub
+
     ''' <summary>V3 person categories.</summary>
     <Fact>
     Public Sub PersonCategoriesRound()
@@ -242,6 +260,23 @@ Public Class JobsBaseInfo1Tests
             Using L = Application.OpenForms.OfType(Of ValroBex.FrmSelectGoodCategory)().Last()
                 Assert.Equal({"Rice"}, Column(L, "RowName"))
             End Using
+        End Using
+    End Sub
+
+    ''' <summary>V5 good categories: new from a category's list of children makes a child of it.</summary>
+    <Fact>
+    Public Sub GoodCategoryMadeFromTheChildrenListIsAChild()
+        Dim C As New SR_DatabaseLayer.Salesroom.GoodCategory
+        Assert.True(C.Insert_(-1, "1", "Food", ""))
+        Dim Food As Long = CLng(C.Select_All_(2, -1, "").Rows(0)("RowID"))
+        Using S As New ValroBex.FrmSelectGoodCategory With {.GoodCategory_ID_ = Food}
+            S.Show()
+            Drive(Of ValroBex.FrmNewGoodCategory)(S, "Add", Sub(F)
+                                                                Assert.Equal("Food", CType(Ui.Member(F, "ucfGoodCategory"), MelriRia.ucFKSelector).ReturnDesc)
+                                                                SetText(F, "txtRowName", "Rice")
+                                                                Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click"))
+                                                            End Sub)
+            Assert.Equal({"Rice"}, Column(S, "RowName"))
         End Using
     End Sub
 

@@ -327,7 +327,8 @@ Public Class JobsReportsTests
 
     ''' <summary>
     ''' V59: the sheets 1, of the dates given or of all, give each account's debits and credits; the
-    ''' sheets 2 its balance, the larger side less the smaller: P1, debited 850 and credited 2350, 1500 credit.
+    ''' sheets 2 its balance, the larger side less the smaller: P1, debited 850 and credited 2350, 1500 credit; the
+    ''' search bar of the second-level ones (in Arabic) laid out as designed.
     ''' </summary>
     <Fact>
     Public Sub BalanceSheetsBalance()
@@ -345,6 +346,8 @@ Public Class JobsReportsTests
         End Using
         For Each F As Form In New Form() {Open(Of ValroBex.FrmReportBalanceSheet_1_Acc2)(), Open(Of ValroBex.FrmReportBalanceSheet_2_Acc2)()}
             Using F
+                Dim Bar = CType(Ui.Member(Ui.Member(F, "ucWhere1"), "PanelBackGround"), Control).Controls.Cast(Of Control)().Where(Function(c) c.Visible).Select(Function(c) c.Bounds).ToList()
+                Assert.True(Bar.All(Function(a) Bar.Where(Function(b) a.IntersectsWith(b)).Count() = 1), "the search bar's controls stand apart")
                 Ui.Member(F, "cboFix_Acc2Type").SelectedValue = Enums.Fix_Acc2Type.Person
                 Search(F)
                 Assert.Equal(If(TypeOf F Is ValroBex.FrmReportBalanceSheet_2_Acc2, "P1,P2:0,150:1500,0", "P1,P2:850,150:2350,0"), Column(F, "Acc2RowID_C") & ":" & Column(F, "BedPrice") & ":" & Column(F, "BesPrice"))
