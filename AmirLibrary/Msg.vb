@@ -10,21 +10,32 @@ Public NotInheritable Class Msg
         Return Information.Err
     End Function
 
+    ''' <summary>
+    ''' The message box; called off the UI thread, it is shown on the thread of the newest open form,
+    ''' since under Mono one shown on another thread may never appear and can keep the program from
+    ''' ending.
+    ''' </summary>
+    Private Shared Function Box(ByVal Text As String, ByVal Style As MsgBoxStyle, ByVal Title As String) As MsgBoxResult
+        Dim F = Application.OpenForms.Cast(Of Form)().LastOrDefault()
+        If F IsNot Nothing AndAlso F.InvokeRequired Then Return CType(F.Invoke(New Func(Of String, MsgBoxStyle, String, MsgBoxResult)(AddressOf Box), Text, Style, Title), MsgBoxResult)
+        Return MsgBox(Text, Style, Title)
+    End Function
+
     Public Shared Function Err(ByVal Text As String, ByVal Title As String) As MsgBoxResult
-        Return MsgBox(Text, MsgBoxStyle.Critical Or Rtl, Title)
+        Return Box(Text, MsgBoxStyle.Critical Or Rtl, Title)
     End Function
 
     Public Shared Function Info(ByVal Text As String, ByVal Title As String) As MsgBoxResult
-        Return MsgBox(Text, MsgBoxStyle.Information Or Rtl, Title)
+        Return Box(Text, MsgBoxStyle.Information Or Rtl, Title)
     End Function
 
     Public Shared Function Question(ByVal Text As String, ByVal Title As String) As MsgBoxResult
-        Return MsgBox(Text, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or Rtl, Title)
+        Return Box(Text, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or Rtl, Title)
     End Function
 
     ''' <summary>No is the default button, so a hasty Enter deletes nothing.</summary>
     Public Shared Function Delete(ByVal Text As String, ByVal Title As String) As MsgBoxResult
-        Return MsgBox(Text, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or Rtl, Title)
+        Return Box(Text, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or Rtl, Title)
     End Function
 
     Public Shared Function ErrMsg(ByVal Text As String) As MsgBoxResult

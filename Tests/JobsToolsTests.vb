@@ -54,20 +54,23 @@ Public Class JobsToolsTests
         CType(Ui.Member(F, Name), Control).Text = Text
     End Sub
 
-    ''' <summary>Runs Work answering the message boxes it shows as Ui.Press does; their captions and texts.</summary>
-    Private Shared Function Answering(ByVal Work As Action, Optional ByVal Answer As String = "") As List(Of String)
+    ''' <summary>
+    ''' Runs Work answering the message boxes it shows as Ui.Press does; their captions and texts (Work
+    ''' sees them come), a box shown on another thread than the test's marked so.
+    ''' </summary>
+    Private Shared Function Answering(ByVal Work As Action(Of List(Of String)), Optional ByVal Answer As String = "") As List(Of String)
         Dim Shown As New List(Of String)
         Dim Before = Application.OpenForms.Cast(Of Form)().ToList()
         Using T As New Timer With {.Interval = 50}
             AddHandler T.Tick, Sub()
                                    For Each M As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not Before.Contains(x) AndAlso x.Modal).ToList()
-                                       Shown.Add(M.Text & ": " & String.Join(" ", M.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                       Shown.Add(If(M.InvokeRequired, "(another thread) ", "") & M.Text & ": " & String.Join(" ", M.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
                                        Dim B = M.Controls.OfType(Of Button)().FirstOrDefault(Function(x) Answer <> "" AndAlso x.Text.Contains(Answer))
                                        If B IsNot Nothing Then B.PerformClick() Else M.Close()
                                    Next
                                End Sub
             T.Start()
-            Work()
+            Work(Shown)
         End Using
         Return Shown
     End Function
@@ -261,8 +264,9 @@ Public Class JobsToolsTests
     End Sub
 
     ''' <summary>
-    ''' V67, FrmBackUp: no folder chosen is refused; the backup writes the program's database
-    ''' (FendebexPOSDB, by its name) to the file the form names.
+    ''' V67, FrmBackUp: no folder chosen is refused; the backup, on a thread of its own, writes the
+    ''' program's database (FendebexPOSDB, by its name) to a file in the chosen folder and its success
+    ''' message shows on the window's thread.
     ''' </summary>
     <Fact>
     Public Sub BackupRefusesNoFolderAndWritesTheBackupFile()
@@ -275,12 +279,18 @@ Public Class JobsToolsTests
         Ui.UseDatabase(TestServer.ConnectionStringFor("FendebexPOSDB"))
         Try
             Using F As New ValroBex.FrmBackUp
+                F.Show()
                 SetText(F, "txtPath", "")
                 Assert.Equal({"خطا"}, Caption(Ui.Press(F, "btnOK_Click")))
-                Dim Target = Path.Combine(Folder, "Test.bak")
-                GetType(ValroBex.FrmBackUp).GetField("strBackUpPath", Ui.Flags).SetValue(F, Target)
-                Assert.Equal({"توجه"}, Caption(Ui.Press(F, "BackUpDataBase")))
-                Assert.True(File.Exists(Target) AndAlso New FileInfo(Target).Length > 0)
+                SetText(F, "txtPath", Folder)
+                Dim Till = Date.Now.AddSeconds(20)
+                Assert.Equal({"توجه"}, Caption(Answering(Sub(Shown)
+                                                            Ui.Press(F, "btnOK_Click")
+                                                            While Shown.Count = 0 AndAlso Date.Now < Till
+                                                                Application.DoEvents()
+                                                            End While
+                                                        End Sub)))
+                Assert.True(New FileInfo(Directory.GetFiles(Folder, "*.bak").Single()).Length > 0)
             End Using
         Finally
             Ui.UseDatabase(TestServer.MasterConnectionString)
