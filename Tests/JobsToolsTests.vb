@@ -367,9 +367,12 @@ Public Class JobsToolsTests
         End Try
     End Sub
 
-    ''' <summary>V75, GN_FrmMenu: the menu screen shows the menu tree; the desktop shows each command once, even when it loads again.</summary>
+    ''' <summary>
+    ''' V75, GN_FrmMenu: the menu screen shows the menu tree; the desktop opens once, maximised inside the
+    ''' main window, with a tile for each command, and a tile opens its window.
+    ''' </summary>
     <Fact>
-    Public Sub MenuScreenShowsTheTreeAndTheDesktopEachCommandOnce()
+    Public Sub MenuScreenShowsTheTreeAndTheDesktopTilesOpenTheirWindows()
         Using F As New ValroBex.GN_FrmMenu With {.Is_Desktop = False}
             Ui.Press(F, "ThisForm_Load")
             Dim Tree = CType(Ui.Member(F, "tvMenu"), TreeView)
@@ -377,12 +380,19 @@ Public Class JobsToolsTests
             Assert.Equal(4, Tree.Nodes(0).Nodes.Count)
         End Using
         Try
-            Using F As New ValroBex.GN_FrmMenu With {.Is_Desktop = True}
-                Ui.Press(F, "ThisForm_Load")
-                Ui.Press(F, "ThisForm_Load")
-                Dim Tiles = CType(Ui.Member(F, "lvDesktop"), ListView)
-                Assert.Equal({"فاکتور خرید", "فاکتور فروش", "برگشت از خرید", "برگشت از فروش"}, Tiles.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
-            End Using
+            Dim M = MainForm
+            M.Show()
+            Ui.Press(M, "tolDesktop_Click")
+            Ui.Press(M, "tolDesktop_Click")
+            Dim D = M.MdiChildren.OfType(Of ValroBex.GN_FrmMenu)().Single()
+            Assert.Equal(FormWindowState.Maximized, D.WindowState)
+            Dim Tiles = CType(Ui.Member(D, "lvDesktop"), ListView)
+            Assert.Equal({"فاکتور خرید", "فاکتور فروش", "برگشت از خرید", "برگشت از فروش"}, Tiles.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+            Tiles.Items(0).Selected = True
+            Ui.Press(D, "lvDesktop_ItemActivate")
+            Dim W = Application.OpenForms.OfType(Of ValroBex.FrmNewWhDoc)().Single()
+            Assert.Equal(Enums.Fix_WhDocType2.WhReceipt_BuyFromCustomer, W.Fix_WhDocType2_)
+            W.Close()
         Finally
             MainForm = Nothing
         End Try

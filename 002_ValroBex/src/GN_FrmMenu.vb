@@ -13,16 +13,18 @@ Public Class GN_FrmMenu
 
     Private dt_ As New DataTable
 
+    ' The desktop becomes a maximised child of the main window before it first shows.
+    Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+        If value AndAlso Is_Desktop AndAlso Me.MdiParent Is Nothing Then Me.MdiParent = My.Forms.FrmMain : Me.WindowState = FormWindowState.Maximized
+        MyBase.SetVisibleCore(value)
+    End Sub
+
     Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ' Becoming a child of the main window below loads the form once more: fill it once only.
-            If dt_.Rows.Count > 0 Then Exit Sub
             Dim da As New SqlClient.SqlDataAdapter("SELECT RowID, Parent_ID, RowName, Function_RowID FROM GN_Menue ORDER BY OrderNo, RowID", PublicVariables.CnString)
             da.Fill(dt_)
             If Is_Desktop Then
                 Me.Text = "میز کار"
-                Me.MdiParent = My.Forms.FrmMain
-                Me.WindowState = FormWindowState.Maximized
                 tvMenu.Visible = False
                 lvDesktop.Visible = True
                 Fill_Desktop(GN_Menue_ID_ROOT)
