@@ -102,6 +102,20 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
+    ''' V20, FrmNewWhDoc's shortcut help button: the help window has a line for each key the form acts
+    ''' on and each reserved barcode.
+    ''' </summary>
+    <Fact>
+    Public Sub ShortcutHelpTellsEachKeyAndReservedBarcode()
+        Dim F = NewWhDoc(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.Purchase)
+        Ui.Press(F, "btnHelp_Click")
+        Dim Lines = Application.OpenForms.OfType(Of ValroBex.FrmHelp)().Single().HelpText.Split({vbCrLf}, StringSplitOptions.None)
+        For Each K In {"Esc", "F3", "F4", "F5", "F6", "F7", "F8", "F10", "F11", "F12", "Home", "End", "100000000000000000000000001", "100000000000000000000000002", "100000000000000000000000003"}
+            Assert.Contains(Lines, Function(l) l.StartsWith(K & " : "))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' V25, an invoice opened for edit as its list opens it: a quantity typed as "3+" on its line
     ''' replaces the line and the stock; the cash and card-reader settle forms then record the
     ''' amounts paid.
