@@ -501,8 +501,12 @@ Namespace DevComponents.DotNetBar
                 If ShowWindowIcons AndAlso child.Icon IsNot Nothing Then b.Image = child.Icon.ToBitmap()
                 Dim w = child
                 AddHandler b.Click, Sub()
+                                        ' Mono keeps a minimised child's Bounds at its normal place, so a restore to that place
+                                        ' moves nothing and leaves it drawn as an icon; the place is put back after the click.
+                                        Dim place = w.Bounds
                                         w.Activate()
                                         OnClick(EventArgs.Empty)
+                                        If w.WindowState = FormWindowState.Normal AndAlso w.Size = SystemInformation.MinimizedWindowSize Then w.Bounds = place
                                     End Sub
                 r.Add(b)
             Next
