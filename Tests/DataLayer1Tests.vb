@@ -155,6 +155,17 @@ Public Class DataLayer1Tests
         Assert.Equal(-1L, P.Get_RowID("1"))
     End Sub
 
+    ''' <summary>V2: a person deleted (as his list deletes, in a transaction) takes the accounting document of his opening remainder with him.</summary>
+    <Fact>
+    Public Sub PersonDeletedTakesHisOpeningRemainderDocument()
+        Assert.True(New Person().Insert_(1, RowCode:="1", RowName:="علی", RemainderTot:=1000D))
+        Dim ID = New Person().Get_RowID("1")
+        Assert.True(InTransaction(Function(Tr, Cn) New Accounting.AutoDoc(Tr, Cn).PersonRemainder(ID)))
+        Assert.Equal(2, CInt(DatabaseHelper.ExecuteScalar(Nothing, Nothing, "SELECT COUNT(*) FROM DocD")))
+        Assert.True(InTransaction(Function(Tr, Cn) New Person(Tr, Cn).Delete_(ID)))
+        Assert.Equal(0, CInt(DatabaseHelper.ExecuteScalar(Nothing, Nothing, "SELECT (SELECT COUNT(*) FROM DocH) + (SELECT COUNT(*) FROM DocD)")))
+    End Sub
+
     ''' <summary>V4, V9: a good with its codes, a packaging unit with its own price, and a product made from it; found by any of its codes.</summary>
     <Fact>
     Public Sub GoodWithUnitsCodesAndFormula()

@@ -47,6 +47,11 @@ Namespace Salesroom
                        "IsActive", IsActive, "DiscountGroupPerson_ID", DiscountGroupPerson_ID)
         End Function
 
+        ''' <summary>Deletes a person with the accounting document of his opening remainder.</summary>
+        Public Shadows Function Delete_(ByVal RowID As Int64) As Boolean
+            Return MyBase.Delete_(RowID) AndAlso New Accounting.DocH(Tr, Cn).Delete_2(9, RowID)
+        End Function
+
         Public Function Get_New_RowCode() As Int64
             Return NewRowCode("")
         End Function
