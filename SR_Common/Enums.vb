@@ -394,6 +394,7 @@ Namespace Enums
         برگشت_از_سفارش_تامین_کننده = PurchaseReturn
         WhDoc_PreSellFactor = PurchaseReturn
         فاکتور_پیش_فروش = PurchaseReturn
+        OtherInvoice = PurchaseReturn
         Input_OmoorTolidi_Zaye = 23
         Consignment = Input_OmoorTolidi_Zaye
         ConsumptionInvoice = Input_OmoorTolidi_Zaye
@@ -404,8 +405,7 @@ Namespace Enums
         ComputationDecrease = 26
         WarehouseComputationPaymentDocH = ComputationDecrease
         ' kinds the forms name but the program has no rows for
-        OtherInvoice = 31
-        برگشت_کالایی_که_در_اسناد_مونده
+        برگشت_کالایی_که_در_اسناد_مونده = 32
         افتتاحی_انبار
         TransferOutFromWarehouse
         ConversionInvoice

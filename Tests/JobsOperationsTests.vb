@@ -134,6 +134,26 @@ Public Class JobsOperationsTests
         Assert.Equal(500D, CDec(Sql("SELECT SUM(SettlePrice) FROM WhDocHBankAccount WHERE WhDocH_ID = @I", "@I", Id)))
     End Sub
 
+    ''' <summary>V25: a purchase return of 4 edited down to 3 re-posts its accounting document: the person is debited 3,000.</summary>
+    <Fact>
+    Public Sub EditedPurchaseReturnPostsItsNewAmount()
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = NewWhDoc(Enums.Fix_WhDocType1.Output, Enums.Fix_WhDocType2.PurchaseReturn)
+        CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+        Scan(F, "200")
+        CObj(Ui.Member(F, "GridEX1")).MoveFirst()
+        Scan(F, "4+")
+        Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(4000D, CDec(Sql("SELECT SUM(BedPrice) FROM DocD WHERE Fix_Acc1_ID = 5")))
+        Dim E As New ValroBex.FrmNewWhDoc With {.FormMode_ = Enums.FrmNewEditModes.Edit, .Fix_WhDocType1_ID_ = Enums.Fix_WhDocType1.Output,
+                                                .Fix_WhDocType2_ = Enums.Fix_WhDocType2.PurchaseReturn, .RowID_ = CLng(Sql("SELECT RowID FROM WhDocH"))}
+        Open(E)
+        CObj(Ui.Member(E, "GridEX1")).MoveFirst()
+        Scan(E, "3+")
+        Assert.Empty(Ui.Press(E, "btnSaveAndClose_Click", "Yes"))
+        Assert.Equal(3000D, CDec(Sql("SELECT SUM(BedPrice) FROM DocD WHERE Fix_Acc1_ID = 5")))
+    End Sub
+
     ''' <summary>
     ''' V26, an invoice closed unsaved stays as a cancelled draft with its line; the draft list
     ''' restores it into a new invoice of its kind and direction (a purchase return goes out, as a
