@@ -316,7 +316,8 @@ CREATE TABLE ChequePayH (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, FinancialYear_I
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);
-CREATE TABLE ChequePayD (RowID BIGINT IDENTITY(1,1) PRIMARY KEY, ChequePayH_ID BIGINT NOT NULL REFERENCES ChequePayH(RowID), Fix_ChequePayStatus_ID INT, FDate NVARCHAR(10), RowDesc NVARCHAR(500),
+-- A cheque's issue and its passes file accounting documents of one type by ChequePayH / ChequePayD RowID: the two id series never meet.
+CREATE TABLE ChequePayD (RowID BIGINT IDENTITY(1000000001,1) PRIMARY KEY, ChequePayH_ID BIGINT NOT NULL REFERENCES ChequePayH(RowID), Fix_ChequePayStatus_ID INT, FDate NVARCHAR(10), RowDesc NVARCHAR(500),
   IsActive BIT NOT NULL DEFAULT 1, DefinedBySystem BIT NOT NULL DEFAULT 0, InsertedBy BIGINT, UpdatedBy BIGINT,
   FDateInsert NVARCHAR(10), FTimeInsert NVARCHAR(8), FDateUpdate NVARCHAR(10), FTimeUpdate NVARCHAR(8), InsertServerDateTime DATETIME,
   UpdateServerDateTime DATETIME, RowUpdateVersion INT, UniqueIdentifierValue NVARCHAR(36), Branch_ID BIGINT, IsSend BIT);

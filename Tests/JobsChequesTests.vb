@@ -166,6 +166,23 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
+    ''' V31, V34: a cheque issued after another is passed keeps the pass's accounting document, and
+    ''' deleting it from the list takes only its own.
+    ''' </summary>
+    <Fact>
+    Public Sub ChequesPaidKeepEachTheirOwnDocument()
+        Dim List = Open(Of FrmSelectChequePayH)()
+        Assert.Empty(PayCheque(5001, 1000, List))
+        Ui.Press(List, "btnPassCheque_Click")
+        Assert.Empty(Said(Shown(Of FrmNewChequePayD_1)(), "btnSaveAndClose_Click"))
+        Assert.Empty(PayCheque(5002, 2000, List))
+        Assert.Equal(3, CInt(Scalar("SELECT COUNT(*) FROM DocH WHERE Fix_DocHType_ID = 6")))
+        Ui.Press(List, "btnSelectAll_Click")
+        Ui.Press(List, "UcGridToolBar1_Delete_Click", "Yes")
+        Assert.Equal(2000D, CDec(Scalar("SELECT SUM(BedPrice) FROM DocD")))
+    End Sub
+
+    ''' <summary>
     ''' V31: a cheque paid deleted from the list (answered yes) goes with its status line and its
     ''' accounting document, and its cheque book page is offered again; answered no, nothing goes.
     ''' </summary>

@@ -365,7 +365,7 @@ Public Module TSql
         Dim defs = SplitTop(t.GetRange(open + 1, close - open - 1), ",")
         Dim identCol = defs.FirstOrDefault(Function(d) d.Any(Function(x) x.Upper = "IDENTITY"))
         Dim pkCols = defs.Where(Function(d) d.Any(Function(x) x.Upper = "PRIMARY")).ToList()
-        Dim out As New List(Of TSqlToken)
+        Dim out As New List(Of TSqlToken), seed As Long = 1
         For Each d In defs
             Dim isTableConstraint = d(0).Upper = "CONSTRAINT" OrElse d(0).Upper = "PRIMARY" OrElse d(0).Upper = "FOREIGN" OrElse d(0).Upper = "UNIQUE" OrElse d(0).Upper = "CHECK"
             If identCol IsNot Nothing AndAlso isTableConstraint AndAlso pkCols.Count = 1 AndAlso pkCols(0) Is d AndAlso IsKeyOf(d, identCol(0).Name) Then Continue For
@@ -375,7 +375,7 @@ Public Module TSql
                 Dim x = d(k)
                 Dim u = x.Upper
                 If u = "IDENTITY" Then
-                    If k + 1 < d.Count AndAlso d(k + 1).Text = "(" Then k = CloseOf(d, k + 1)
+                    If k + 1 < d.Count AndAlso d(k + 1).Text = "(" Then Long.TryParse(d(k + 2).Text, seed) : k = CloseOf(d, k + 1)
                     If Not isTableConstraint AndAlso (pkCols.Count = 0 OrElse pkCols.Contains(d) OrElse (pkCols.Count = 1 AndAlso IsKeyOf(pkCols(0), d(0).Name))) Then
                         col(1) = W("INTEGER")
                         col.RemoveRange(2, col.Count - 2)
@@ -413,6 +413,8 @@ Public Module TSql
         t.RemoveRange(open + 1, t.Count - open - 1)
         t.AddRange(out)
         t.Add(P(")"))
+        ' IDENTITY(seed, ...): the first row's id is seed
+        If seed > 1 Then t.AddRange({P(";"), W("INSERT"), W("INTO"), W("sqlite_sequence"), W("VALUES"), P("("), S(t(2).Name), P(","), W((seed - 1).ToString()), P(")")})
     End Sub
 
     ''' <summary>Whether a PRIMARY KEY (...) table constraint keys on this one column alone.</summary>
