@@ -17,7 +17,8 @@ case "${1:-}" in
     build
     out=$(mktemp)
     set +e
-    xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
+    # the runner has been seen to hang in its fonts library on exit after its summary: it is stopped then
+    timeout -k 10 1800 xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
       "$ROOT/bin/Tests/Tests.dll" -noappdomain 2>&1 | tee "$out"
     set -e
     sum() { grep -oP "$1: \K[0-9]+" "$out" | tail -1 || echo 0; }
