@@ -100,7 +100,7 @@ Public Class FrmAttach
             ErrMsg = ErrMsg & "پوشه مربوط به فایلهای پایگاه داده در مسیر برنامه یافت نشد" & ControlChars.NewLine
             ErrMsg = ErrMsg & ControlChars.NewLine
             ErrMsg = ErrMsg & "Can not find Database directory in application startup path." & ControlChars.NewLine
-            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
 
@@ -111,7 +111,7 @@ Public Class FrmAttach
             ErrMsg = ErrMsg & "فایل اصلی پایگاه داده در مسیر برنامه یافت نشد" & ControlChars.NewLine
             ErrMsg = ErrMsg & ControlChars.NewLine
             ErrMsg = ErrMsg & "Can not find Database MDF file in application startup path." & ControlChars.NewLine
-            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
 
@@ -121,7 +121,7 @@ Public Class FrmAttach
             ErrMsg = ErrMsg & "فایل تراکنش پایگاه داده در مسیر برنامه یافت نشد" & ControlChars.NewLine
             ErrMsg = ErrMsg & ControlChars.NewLine
             ErrMsg = ErrMsg & "Can not find Database LDF file in application startup path." & ControlChars.NewLine
-            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
 
@@ -131,7 +131,7 @@ Public Class FrmAttach
             ErrMsg = ErrMsg & "فایل مربوط به رشته اتصال به پایگاه داده در مسیر برنامه یافت نشد" & ControlChars.NewLine
             ErrMsg = ErrMsg & ControlChars.NewLine
             ErrMsg = ErrMsg & "Can not find Connection string to Master database file, in application startup path." & ControlChars.NewLine
-            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
 
@@ -141,7 +141,7 @@ Public Class FrmAttach
     Private Function Open_Connection_MasterDB() As Boolean
         Dim result As Boolean = False
         Try
-            Dim SqlStr As String = File.ReadAllText("CnStringMasterDB.txt")
+            Dim SqlStr As String = File.ReadAllText(Path.Combine(Application.StartupPath, "CnStringMasterDB.txt"))
             Cn_Master_.ConnectionString = SqlStr
             ' The attach's Finally closes the connection, so a later click can assign a new
             ' connection string and reopen it.
@@ -157,7 +157,7 @@ Public Class FrmAttach
             ErrMsg = ErrMsg & ControlChars.NewLine
             ErrMsg = ErrMsg & "Can not open a connection to Master database." & ControlChars.NewLine
             ErrMsg = ErrMsg & ex.Message & ControlChars.NewLine
-            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
         Finally
 
         End Try
@@ -168,7 +168,7 @@ Public Class FrmAttach
         ' Failures here are ignored, and connection problems surface later in
         ' Open_Connection_MasterDB.
         Try
-            Dim DbConnectionString As String = IO.File.ReadAllText("CnStringMasterDB.txt")
+            Dim DbConnectionString As String = IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "CnStringMasterDB.txt"))
             Dim ServerInstanceName As String = Common.Get_ServerInstanceName_From_ConnectionString(DbConnectionString)
             ' With no instance name in the connection file, no start is attempted.
             If ServerInstanceName.Trim() = "" Then Exit Sub
@@ -214,7 +214,7 @@ Public Class FrmAttach
             ErrMsg = ErrMsg & ControlChars.NewLine
             ErrMsg = ErrMsg & "Attaching database file to Sql Server is failed." & ControlChars.NewLine
             ErrMsg = ErrMsg & ex.Message & ControlChars.NewLine
-            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
         Finally
             ' Set in Finally so the progress tick unlocks the form whether the attach succeeds or
             ' fails. It is set before the success box, so the UI unlocks while that box is still
