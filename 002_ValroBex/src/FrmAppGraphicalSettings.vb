@@ -60,7 +60,9 @@ Public Class FrmAppGraphicalSettings
         Try
             ' An empty or unreadable path throws; the error is logged and the preview keeps its
             ' previous image. Image.FromFile keeps the file locked while the image is in use.
+            Dim oldPreviewImage As Image = picBackGrndPreview.BackgroundImage
             picBackGrndPreview.BackgroundImage = Image.FromFile(txtBackGrndPicpath.Text)
+            If oldPreviewImage IsNot Nothing Then oldPreviewImage.Dispose()
             picBackGrndPreview.BackgroundImageLayout = ImageLayout.Stretch
         Catch ex As Exception
             LastErrorDesc_ = Err.Description
@@ -169,12 +171,16 @@ Public Class FrmAppGraphicalSettings
                 ' The list index is assigned as the colour table value, so the list order must
                 ' follow that enum's order.
                 FrmMain.RibbonControl1.Office2007ColorTable = cboOffice2007colorTable.SelectedIndex
+                Dim oldMainBackImage As Image = FrmMain.BackgroundImage
                 FrmMain.BackgroundImage = Image.FromFile(My.Settings.BackGrnImgPath)
+                If oldMainBackImage IsNot Nothing Then oldMainBackImage.Dispose()
                 ' The stored index is used directly as an ImageLayout value, so the layout list
                 ' order must match that enum.
                 FrmMain.BackgroundImageLayout = My.Settings.BackGrnImgLayout
             Catch ex As Exception
+                Dim failedMainBackImage As Image = FrmMain.BackgroundImage
                 FrmMain.BackgroundImage = Nothing
+                If failedMainBackImage IsNot Nothing Then failedMainBackImage.Dispose()
                 LastErrorDesc_ = Err.Description
                 ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub Save_Data()", Err.Description)
             End Try
