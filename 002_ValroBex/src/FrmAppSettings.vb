@@ -138,6 +138,7 @@ Public Class FrmAppSettings
         Catch ex As Exception
             PublicVariables.LastErrorDesc_ = Err.Description
             SR_Common.ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function Validating_() As Boolean", Err.Description)
+            Return False
         End Try
         Return True
     End Function
