@@ -281,6 +281,10 @@ Public Class FrmChangePassword
 
         Catch ex As Exception
             'To Avoid App Termination
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & _
+                        "Function Update_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' Closing the connection discards a transaction that was begun but not committed. If
             ' Open failed, Trans_ is still Nothing here.
