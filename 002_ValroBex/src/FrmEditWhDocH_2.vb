@@ -214,6 +214,9 @@ Public Class FrmEditWhDocH_2
             Next
 
         Catch ex As Exception
+            Error_ = True
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub btnDelete_Click(...) Handles btnDelete.Click", Err.Description)
 
         Finally
             If Error_ = False Then
