@@ -132,6 +132,9 @@ Public Class FrmEditWhDocH_3
             End If
 
         Catch ex As Exception
+            HasError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub btnDelete_Click(...) Handles btnDelete.Click", Err.Description)
         Finally
             If HasError = False Then
                 Tr.Commit()
@@ -356,6 +359,10 @@ Public Class FrmEditWhDocH_3
                 Return False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
+            Return False
         Finally
             Cn.Close()
             Tr = Nothing
