@@ -26,6 +26,7 @@ Public Class FrmLock
         Catch ex As Exception
             PublicVariables.LastErrorDesc_ = Err.Description
             ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub This_FormClosed(...) Handles Me.FormClosed", Err.Description)
+            e.Cancel = True
         End Try
 
     End Sub
