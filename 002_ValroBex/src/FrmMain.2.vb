@@ -739,8 +739,8 @@ Partial Public Class FrmMain
         ' Only a No result cancels here. Every other result from Msg.Question goes on to start the
         ' restore.
         If Msg.Question("جهت بازیابی نسخه پشتیبان نرم افزار بسته خواهد شد" & vbCrLf & "آیا از ادامه عملیات مطمئن هستید", "تایید بازیابی نسخه پشتیبان") = MsgBoxResult.No Then Exit Sub
-        ' If RestoreDB.exe cannot be started, the exception is caught and ignored, End is never
-        ' reached, and the program keeps running with no message to the user.
+        ' If RestoreDB.exe cannot be started, the exception is caught, End is never reached, and
+        ' the program keeps running after showing the error to the user.
         Try
             ' End stops the whole process right after RestoreDB.exe has been started, as the
             ' confirmation text promised. Closing handlers of open windows do not run, so any
@@ -748,6 +748,7 @@ Partial Public Class FrmMain
             Process.Start("RestoreDB.exe")
             End
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
 
         End Try
 
@@ -775,9 +776,10 @@ Partial Public Class FrmMain
     Private Sub mnuPrintReservedBarcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintReservedBarcode.Click
         Try
             ' The arguments are passed as they stand. Any error while building or printing the
-            ' report is swallowed, so the user gets no feedback if printing fails.
+            ' report is shown to the user in a message.
             Fix_Reports.Print_ReservedBarcode(-1, Fix_Reports.FixedReports.بارکدهای_رزرو_شده, "")
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
 
         End Try
     End Sub
