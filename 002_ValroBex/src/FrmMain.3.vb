@@ -19,10 +19,13 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub tolOnScreenKeyboard_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tolOnScreenKeyboard.Click
-        ' A launch failure is swallowed, so nothing is shown to the user.
+        ' A launch failure is logged and shown to the user.
         Try
             System.Diagnostics.Process.Start("osk.exe")
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, "ValroBex\Public Class FrmMain\Private Sub tolOnScreenKeyboard_Click()", Err.Description)
+            ClsGeneral.MsgLastError()
         End Try
     End Sub
 
@@ -30,7 +33,9 @@ Partial Public Class FrmMain
         Try
             System.Diagnostics.Process.Start("magnify.exe")
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, "ValroBex\Public Class FrmMain\Private Sub tolMagnifier_Click()", Err.Description)
+            ClsGeneral.MsgLastError()
         End Try
     End Sub
 
@@ -50,10 +55,11 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub tolLock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolLock.Click
-        Dim frm As New FrmLock
-        frm.LoadProductSettings()
-        ' ShowDialog blocks this window until the lock form closes.
-        frm.ShowDialog()
+        Using frm As New FrmLock
+            frm.LoadProductSettings()
+            ' ShowDialog blocks this window until the lock form closes.
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub tolMenues_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues.Click
