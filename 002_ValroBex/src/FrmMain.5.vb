@@ -22,9 +22,9 @@ Partial Public Class FrmMain
                     DockBar.Hide()
                     tolShowDockBar.Visible = False
                     Bar2.Visible = False
+                    MdiWindowListItem2 = New DevComponents.DotNetBar.MdiWindowListItem
                     MdiWindowListItem2.Name = "MdiWindowListItem2"
                     MdiWindowListItem2.ShowWindowIcons = True
-                    MdiWindowListItem2 = New DevComponents.DotNetBar.MdiWindowListItem
                     Bar3.Items.Add(MdiWindowListItem2)
 
                     ' The Melvetia toolbar uses a 24x24 image size for each of these buttons,
