@@ -330,6 +330,9 @@ Public Class FrmNewBankAccount
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Function UPDATE_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             sqlConn_.Close()
             sqlTrans_ = Nothing
