@@ -289,6 +289,9 @@ Public Class FrmNewChequeBook
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             Trn = Nothing
@@ -358,6 +361,9 @@ Public Class FrmNewChequeBook
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             Trn = Nothing
