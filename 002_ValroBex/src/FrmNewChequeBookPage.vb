@@ -160,6 +160,9 @@ Public Class FrmNewChequeBookPage
                 OK = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             ' Runs on every path, so the connection is closed even after a rollback or an
             ' exception.
