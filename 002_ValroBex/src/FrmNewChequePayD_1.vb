@@ -282,6 +282,10 @@ Public Class FrmNewChequePayD_1
 			End If
 
 		Catch ex As Exception
+			LastErrorDesc_ = Err.Description
+			ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+			ClsGeneral.MsgLastError()
+			result_ = False
 
 		Finally
 
