@@ -297,6 +297,10 @@ Public Class FrmNewChequePayD_1_Batch
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function INSERT_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
+            FunRet = False
         Finally
             SQLCnnection.Close()
             TR = Nothing
@@ -318,16 +322,17 @@ Public Class FrmNewChequePayD_1_Batch
                 dt = Cls.Select_By_RowID(ChequePayH_ID_(i))
                 If dt.Rows.Count > 0 Then
                     GridEX1.AddItem()
+                    Dim r As Integer = GridEX1.RowCount - 1
                     With GridEX1
-                        .GetRow(i).BeginEdit()
+                        .GetRow(r).BeginEdit()
 
-                        .GetRow(i).Cells("RowID").Value = ChequePayH_ID_(i)
+                        .GetRow(r).Cells("RowID").Value = ChequePayH_ID_(i)
                         ' The price is shown with thousands separators, for example 1234567
                         ' becomes "1,234,567".
-                        .GetRow(i).Cells("ChequePrice").Value = GetNumericValue(dt.Rows(0)("ChequePrice"), 0).ToString("#,##0")
-                        .GetRow(i).Cells("PageSerial").Value = GetStringValue(dt.Rows(0)("PageSerial"), "")
+                        .GetRow(r).Cells("ChequePrice").Value = GetNumericValue(dt.Rows(0)("ChequePrice"), 0).ToString("#,##0")
+                        .GetRow(r).Cells("PageSerial").Value = GetStringValue(dt.Rows(0)("PageSerial"), "")
 
-                        .GetRow(i).EndEdit()
+                        .GetRow(r).EndEdit()
                     End With
 
 
