@@ -343,9 +343,12 @@ Public Class FrmNewChequePayH
 
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
-            ' Runs on success, failure and exception. An exception skips both Commit and the
-            ' message and leaves IsSucceeded False, so SaveData stops before closing or clearing.
+            ' Runs on success, failure and exception. An exception skips Commit, is logged and
+            ' shown, and leaves IsSucceeded False, so SaveData stops before closing or clearing.
             cn_.Close()
             sqlTrans = Nothing
             cn_.Dispose()
@@ -420,6 +423,9 @@ Public Class FrmNewChequePayH
 
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             cn_.Close()
             sqlTrans = Nothing
