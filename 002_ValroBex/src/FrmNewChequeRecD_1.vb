@@ -193,6 +193,11 @@ Public Class FrmNewChequeRecD_1
                 ReturnV = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ _
+             & "Private Function INSERT_()" _
+             , Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             cn_.Close()
             tr = Nothing
