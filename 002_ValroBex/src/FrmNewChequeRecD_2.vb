@@ -181,6 +181,9 @@ Public Class FrmNewChequeRecD_2
                 IsInsert = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = [Err].Description
+            WriteLog([Err].Number.ToString, ClassFullName_ & "Private Function INSERT_()", [Err].Description)
+            ClsGeneral.MsgLastError()
         Finally
             cn.Close()
             ChequeRecDTrs = Nothing
