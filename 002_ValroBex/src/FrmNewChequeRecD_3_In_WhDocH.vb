@@ -231,7 +231,9 @@ Public Class FrmNewChequeRecD_3_In_WhDocH
                 tr.Rollback() : ClsGeneral.MsgLastError() : INSERT_IS_SUCCESS = False
             End If
         Catch Ex_Msg As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description                                '' SET THE LAST ERROR.
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ + "Private Function " + "INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' This runs on every path, so the connection is released even when a step throws.
             cn.Close() : tr = Nothing : cn.Dispose()
