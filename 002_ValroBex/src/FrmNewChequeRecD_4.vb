@@ -194,9 +194,12 @@ Public Class FrmNewChequeRecD_4
                 IsInsertSccessed = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
-            ' If an exception is thrown before the commit, the function returns False without a
-            ' message. Closing the connection drops the uncommitted transaction.
+            ' If an exception is thrown before the commit, the function returns False after the
+            ' error is logged and shown. Closing the connection drops the uncommitted transaction.
             cn.Close()
             tr = Nothing
             cn.Dispose()
