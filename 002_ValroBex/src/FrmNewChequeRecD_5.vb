@@ -211,7 +211,10 @@ Public Class FrmNewChequeRecD_5
             End If
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
+            myRes_ = False
         Finally
             ' Runs on success, failure and exception alike.
             Cn_.Close()
