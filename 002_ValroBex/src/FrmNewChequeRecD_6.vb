@@ -187,6 +187,9 @@ Public Class FrmNewChequeRecD_6
                 bResult_ = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ + "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' The connection is closed and disposed on every path, including after an exception.
             Edit_Cn.Close()
