@@ -180,6 +180,9 @@ Public Class FrmNewChequeRecD_7
       End If
 
     Catch Exp As Exception
+      LastErrorDesc_ = Err.Description
+      ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ + "Private Function INSERT_()", Err.Description)
+      ClsGeneral.MsgLastError()
     Finally
       cn1.Close()
       tr1 = Nothing
