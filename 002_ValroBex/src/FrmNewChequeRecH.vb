@@ -206,10 +206,11 @@ Public Class FrmNewChequeRecH
             Return False
         End If
 
-        ' Zero is accepted; only text that is not numeric or is negative is rejected. MaxLength 15
+        ' Zero is accepted; only text that is not a whole number or is negative is rejected. MaxLength 15
         ' keeps the value inside Int64: 999,999,999,999,999 is far below the Int64 limit of about
         ' 9.2 × 10^18.
-        If Not IsNumeric(txtPageSerial.Text) Then
+        Dim PageSerial_ As Int64
+        If Not Int64.TryParse(txtPageSerial.Text, PageSerial_) Then
             Msg.Err("شماره چک صحیح نمی باشد", "خطا")
             txtPageSerial.Focus()
             Return False
@@ -338,6 +339,9 @@ Public Class FrmNewChequeRecH
             '=================================================================================================================================================================================
 
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' Closing the connection while its transaction is still open rolls that transaction
             ' back. This covers the exception path as well.
@@ -405,6 +409,9 @@ Public Class FrmNewChequeRecH
 
 
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             cn.Close()
             Trans = Nothing
