@@ -202,7 +202,7 @@ Public Class FrmNewCodingSystems
 #Region " INSERT / UPDATE / DELETE "
     ''' <summary>
     ''' Returns True only after a commit. INSERT_ is set to False first, so an exception caught by
-    ''' the empty Catch returns False without a message, and the transaction is never committed.
+    ''' the Catch is logged and shown, returns False, and the transaction is never committed.
     ''' </summary>
     Private Function INSERT_() As Boolean
         INSERT_ = False
@@ -225,7 +225,9 @@ Public Class FrmNewCodingSystems
             End If
 
         Catch ex As Exception
-
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             tr = Nothing
@@ -258,7 +260,9 @@ Public Class FrmNewCodingSystems
             End If
 
         Catch ex As Exception
-
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             tr = Nothing
