@@ -155,7 +155,7 @@ Public Class FrmNewCoffer
         Dim success_ As Boolean = True
         Dim TR As SqlClient.SqlTransaction = Nothing
 
-        ' An exception skips both Commit and the message and leaves IsInserted_ False. SaveData
+        ' An exception skips Commit, is logged and shown, and leaves IsInserted_ False. SaveData
         ' then stops without closing or clearing the form.
         Try
             CN.Open()
@@ -175,6 +175,9 @@ Public Class FrmNewCoffer
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' The connection is closed and disposed on every path, whether the insert committed,
             ' rolled back or threw.
@@ -211,6 +214,9 @@ Public Class FrmNewCoffer
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             CN.Close()
             TR = Nothing
