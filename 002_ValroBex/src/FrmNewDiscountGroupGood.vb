@@ -245,6 +245,9 @@ Public Class FrmNewDiscountGroupGood
         Catch ex As Exception
             ' Any exception ends the try with Flag still False, so SaveData neither clears nor
             ' closes the form.
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
             Exit Try
         Finally
             ' This runs on success and on failure, so the connection is always closed and disposed
@@ -280,6 +283,9 @@ Public Class FrmNewDiscountGroupGood
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
             Exit Try
         Finally
             Cn.Close()
