@@ -172,6 +172,9 @@ Public Class FrmNewDiscountGroupPerson
                 Result_ = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' Runs on success, failure and exception alike, so the connection is released on every
             ' path.
@@ -202,6 +205,9 @@ Public Class FrmNewDiscountGroupPerson
                 Result_ = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             Tr = Nothing
