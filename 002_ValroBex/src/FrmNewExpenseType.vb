@@ -175,7 +175,7 @@ Public Class FrmNewExpenseType
     End Function
 
     ''' <summary>
-    ''' Returns False on a failed Insert_ or on any exception, which the empty Catch swallows.
+    ''' Returns False on a failed Insert_ or on any exception, which the Catch logs and reports.
     ''' Commit happens only when Insert_ succeeds.
     ''' </summary>
     Private Function INSERT_() As Boolean
@@ -198,7 +198,11 @@ Public Class FrmNewExpenseType
                 ClsGeneral.MsgLastError()
                 blResult = False
             End If
-        Catch
+        Catch ex As Exception
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "" & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
+            blResult = False
         Finally
             ' Closing the connection without a commit leaves the transaction uncommitted,
             ' including on the exception path.
@@ -231,7 +235,11 @@ Public Class FrmNewExpenseType
                 ClsGeneral.MsgLastError()
                 blResult = False
             End If
-        Catch
+        Catch ex As Exception
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "" & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
+            blResult = False
         Finally
             CnMain_.Close()
             SqlTrn_ = Nothing
