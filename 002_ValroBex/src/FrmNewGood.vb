@@ -189,15 +189,20 @@ Public Class FrmNewGood
 
     Private Sub btnSelectPicture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                        Handles btnSelectPicture.Click
-        Dim _OpenFileDialog As New System.Windows.Forms.OpenFileDialog()
-        With _OpenFileDialog
-            .Filter = "*.jpg|*.jpg"
-            .ShowDialog()
-            ' A cancelled dialog leaves FileName empty, so the current picture is kept.
-            If (.FileName.Trim.Length > 0) Then
-                PictureBox1.Image = System.Drawing.Bitmap.FromFile(.FileName)
-            End If
-        End With
+        Using _OpenFileDialog As New System.Windows.Forms.OpenFileDialog()
+            With _OpenFileDialog
+                .Filter = "*.jpg|*.jpg"
+                .ShowDialog()
+                ' A cancelled dialog leaves FileName empty, so the current picture is kept.
+                If (.FileName.Trim.Length > 0) Then
+                    Dim _OldImage As System.Drawing.Image = PictureBox1.Image
+                    Using _FileImage As System.Drawing.Image = System.Drawing.Bitmap.FromFile(.FileName)
+                        PictureBox1.Image = New System.Drawing.Bitmap(_FileImage)
+                    End Using
+                    If _OldImage IsNot Nothing Then _OldImage.Dispose()
+                End If
+            End With
+        End Using
     End Sub
 
     Private Sub btnImageViaWebCam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -623,9 +628,13 @@ Public Class FrmNewGood
                 _Result = False
             End If
         Catch ex As Exception
-
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, _
+                     ClassFullName_ & "Private Function INSERT_()", _
+                     Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
-            ' Runs on every path, including the swallowed exception. An exception leaves _Result
+            ' Runs on every path, including the exception path. An exception leaves _Result
             ' False. Closing the connection rolls back a transaction that was never committed.
             _SqlConnection.Close()
             _ServerTransaction = Nothing
@@ -711,7 +720,11 @@ Public Class FrmNewGood
                 _Result = False
             End If
         Catch ex As Exception
-
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, _
+                     ClassFullName_ & "Private Function UPDATE_()", _
+                     Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             _SqlConnection.Close()
             _ServerTransaction = Nothing
