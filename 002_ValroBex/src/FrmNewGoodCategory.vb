@@ -223,7 +223,9 @@ Public Class FrmNewGoodCategory
             End If
 
         Catch ex As Exception
-
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' SqlConnection.Close may be called on a connection that never opened, so this also
             ' runs when Open failed.
@@ -254,7 +256,9 @@ Public Class FrmNewGoodCategory
             End If
 
         Catch ex As Exception
-
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             Trn = Nothing
