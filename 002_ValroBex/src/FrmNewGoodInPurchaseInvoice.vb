@@ -284,6 +284,7 @@ Public Class FrmNewGoodInPurchaseInvoice
                 Tr.Rollback()
                 ClsGeneral.MsgLastError()
                 Answer_ = False
+                Return Answer_
             End If
 
             ' ****************************************************************************
@@ -318,7 +319,10 @@ Public Class FrmNewGoodInPurchaseInvoice
             ' ****************************************************************************
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & _
+            "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' Runs on every path, so the connection is closed and disposed even when an exception
             ' was swallowed above.
