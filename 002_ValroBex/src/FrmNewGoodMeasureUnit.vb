@@ -421,6 +421,9 @@ Public Class FrmNewGoodMeasureUnit
                 Res = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog([Err].Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             SqlConnection.Close()
             Transaction = Nothing
@@ -483,6 +486,9 @@ Public Class FrmNewGoodMeasureUnit
                 Res = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog([Err].Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             SqlConnection.Close()
             Transaction = Nothing
