@@ -226,7 +226,9 @@ Public Class FrmNewGoodNumPad
             End If
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_() As Boolean", Err.Description)
+            Call ClsGeneral.MsgLastError()
         Finally
             cn.Close()
             MyTrans_ = Nothing
@@ -262,7 +264,9 @@ Public Class FrmNewGoodNumPad
             End If
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_() As Boolean", Err.Description)
+            Call ClsGeneral.MsgLastError()
         Finally
             cn.Close()
             MyTrans_ = Nothing
