@@ -201,6 +201,11 @@ Public Class FrmNewGoodNumPadCategory
                 IsSuccessfull_ = False
             End If
         Catch ex As Exception
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, "ValroBex\" & _
+                  "Public Class FrmNewGoodNumPadCategory\" & _
+                  "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' Closing the connection ends any transaction that was never committed.
             cn.Close()
@@ -231,6 +236,11 @@ Public Class FrmNewGoodNumPadCategory
                 IsSuccessfull_ = False
             End If
         Catch ex As Exception
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, "ValroBex\" & _
+                  "Public Class FrmNewGoodNumPadCategory\" & _
+                  "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             cn.Close()
             trn = Nothing
