@@ -165,7 +165,9 @@ Public Class FrmNewInvoiceDecrease
                 res = False
             End If
         Catch ex As Exception
-
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            Call ClsGeneral.MsgLastError()
         Finally
             ' This runs after a commit, a rollback or an exception alike.
             cn.Close()
@@ -196,7 +198,9 @@ Public Class FrmNewInvoiceDecrease
                 res = False
             End If
         Catch ex As Exception
-
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            Call ClsGeneral.MsgLastError()
         Finally
             cn.Close()
             trn = Nothing
