@@ -162,6 +162,9 @@ Public Class FrmNewInvoiceIncrease
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' Tr may never have been assigned if Open failed. It is only set to Nothing here,
             ' never used.
@@ -185,6 +188,9 @@ Public Class FrmNewInvoiceIncrease
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close() : Tr = Nothing : Cn.Dispose()
         End Try
