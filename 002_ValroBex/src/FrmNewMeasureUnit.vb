@@ -173,6 +173,9 @@ Public Class FrmNewMeasureUnit
                 IsOK_ = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' If an exception is thrown before Commit, the transaction is still open here; closing
             ' the connection rolls it back, and IsOK_ stays False so SaveData stops with the input
@@ -201,6 +204,9 @@ Public Class FrmNewMeasureUnit
                 IsOK_ = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             cn_.Close()
             tr_ = Nothing
