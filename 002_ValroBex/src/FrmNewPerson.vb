@@ -125,7 +125,9 @@ Public Class FrmNewPerson
             .ShowDialog()
             If .FileName.Trim.Length > 0 Then
                 ' Image.FromFile keeps the file open for as long as the image is in use.
+                Dim OldImage_ As Image = PictureBox1.Image
                 PictureBox1.Image = System.Drawing.Image.FromFile(.FileName)
+                If OldImage_ IsNot Nothing Then OldImage_.Dispose()
             End If
         End With
     End Sub
@@ -144,7 +146,9 @@ Public Class FrmNewPerson
     End Sub
 
     Private Sub btnRemovePicture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemovePicture.Click
+        Dim OldImage_ As Image = PictureBox1.Image
         PictureBox1.Image = Nothing
+        If OldImage_ IsNot Nothing Then OldImage_.Dispose()
     End Sub
 
     ''' <summary>
@@ -345,6 +349,9 @@ Public Class FrmNewPerson
                 INSERT_CORRECT = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
 
         Finally
             cn.Close()
@@ -424,6 +431,9 @@ Public Class FrmNewPerson
                 UPDATE_CORRECT = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
 
         Finally
             cn.Close()
