@@ -182,6 +182,9 @@ Public Class FrmNewPersonCategory
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ + "Private Function INSERT_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' The Finally block closes and disposes the connection on every path, including
             ' exceptions.
@@ -214,6 +217,9 @@ Public Class FrmNewPersonCategory
             End If
 
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ + "Private Function UPDATE_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn_.Close()
             Tr_ = Nothing
