@@ -242,6 +242,9 @@ Public Class FrmNewRoles
             End If
 
         Catch excError As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
 
         Finally
 
@@ -287,6 +290,9 @@ Public Class FrmNewRoles
             End If
 
         Catch
+            PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
 
         Finally
 
