@@ -260,7 +260,11 @@ Public Class FrmNewServices
                 ClsGeneral.MsgLastError()
                 _Result = False
             End If
-        Catch
+        Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
+            _Result = False
         Finally
             ' Runs on every path, so the connection is closed whether the save committed, rolled
             ' back or threw.
@@ -302,7 +306,11 @@ Public Class FrmNewServices
                 ClsGeneral.MsgLastError()
                 _Result = False
             End If
-        Catch
+        Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
+            _Result = False
         Finally
             CN.Close()
             SQLTrans = Nothing
