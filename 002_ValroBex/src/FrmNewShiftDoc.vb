@@ -745,6 +745,7 @@ Public Class FrmNewShiftDoc
 
 
         Catch ex As Exception
+            INSERT_ = False
             Msg.Err(ex.Message, "خطا")
         Finally
             ' The function name is the result variable, so this reads the outcome of the last
@@ -832,6 +833,7 @@ Labl_Exit:
             If TB_WhDocD.Update_Stock_In_GoodWarehouse_After_Insert_WhDoc(RowID_WhDocH_Out, Enums.Fix_WhDocType1.Output) = False Then UPDATE_ = False : GoTo Labl_Exit
 
         Catch ex As Exception
+            UPDATE_ = False
             AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If UPDATE_ = True Then
