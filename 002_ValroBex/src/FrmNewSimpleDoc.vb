@@ -307,7 +307,9 @@ SkipPreventNegateBankAccount:
 
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ + "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' Runs on every path, including after an exception, so the connection is closed and
             ' released either way.
@@ -393,7 +395,9 @@ SkipPreventNegateBankAccount:
 
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ + "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             tr = Nothing
