@@ -240,6 +240,10 @@ Public Class FrmNewTaxGroupGood
                 End If
 
             Catch ex As Exception
+                LastErrorDesc_ = Err.Description
+                ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+                ClsGeneral.MsgLastError()
+                ResultValue = False
 
             Finally
                 ' Close runs even when Commit or Rollback was never reached. Using then disposes
@@ -285,6 +289,10 @@ Public Class FrmNewTaxGroupGood
                 End If
 
             Catch ex As Exception
+                LastErrorDesc_ = Err.Description
+                ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+                ClsGeneral.MsgLastError()
+                ResultValue = False
 
             Finally
                 Conn.Close()
