@@ -311,7 +311,9 @@ Public Class FrmNewUserInfo
                 res_Boolean = False
             End If
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function INSERT_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' This runs on every path, including after an exception, so the connection is always
             ' released.
@@ -348,7 +350,9 @@ Public Class FrmNewUserInfo
                 res_Boolean = False
             End If
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Function UPDATE_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             CN.Close()
             TR = Nothing
