@@ -702,6 +702,7 @@ Public Class FrmNewWarehouseComputationDoc
             End If
 
         Catch ex As Exception
+            Return_ = False
             Msg.Err(ex.Message, "خطا")
         Finally
             If Return_ = True Then
@@ -814,6 +815,7 @@ Public Class FrmNewWarehouseComputationDoc
                 Exit Try
             End If
         Catch ex As Exception
+            Return_ = False
             Msg.Err(ex.Message, "خطا")
         Finally
             If Return_ = True Then
@@ -1027,6 +1029,7 @@ Public Class FrmNewWarehouseComputationDoc
         txtRowDesc.Text = ""
         If FormMode_ = FrmNewEditModes.New_ Then
             Show_NewDocNo()
+            cboWarehouse_ID.Enabled = True
         End If
         txtSearchBarcode.Focus()
     End Sub
@@ -1474,6 +1477,7 @@ Public Class FrmNewWarehouseComputationDoc
             End If
 
         Catch ex As SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try
@@ -1790,6 +1794,7 @@ Public Class FrmNewWarehouseComputationDoc
             cmd.ExecuteNonQuery()
             return_ = True
         Catch ex As SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try
