@@ -408,11 +408,11 @@ Partial Public Class FrmNewWhDoc
 
     ''' <summary>
     ''' TableName_ is placed into the SQL text as written, so callers must pass a fixed table name.
-    ''' Returns -1 when no row matches. On a SqlException the initial value 1 is returned.
+    ''' Returns -1 when no row matches. On a SqlException -1 is returned as well.
     ''' </summary>
     Private Function Get_RowID_By_UniqueIdentifierValue(ByVal TableName_ As String, _
                                                          ByVal UniqueIdentifierValue_ As String) As Long
-        Dim ReturnValue As Long = 1
+        Dim ReturnValue As Long = -1
 
         Dim sSQLCmd As New SqlClient.SqlCommand
 
@@ -485,9 +485,9 @@ Partial Public Class FrmNewWhDoc
 
         Dim ReturnValue As Boolean = False
         Dim sSQLCmd As New SqlClient.SqlCommand
+        Dim sSQLCmd1 As New SqlClient.SqlCommand
         Try
 
-            Dim sSQLCmd1 As New SqlClient.SqlCommand
             Dim ColumnNames(0) As Object
             ColumnNames(0) = "InternalSort"
 
@@ -543,6 +543,7 @@ Partial Public Class FrmNewWhDoc
 
                             ' Build_Update_Command returns a new command each time, so @RowID is
                             ' added to an empty parameter list.
+                            sSQLCmd.Dispose()
                             sSQLCmd = Build_Update_Command("#WhDocD", ColumnNames, ColumnValues, _
                                                                        "(RowID = @RowID)")
                             With sSQLCmd
@@ -568,6 +569,7 @@ Partial Public Class FrmNewWhDoc
         Catch ex As SqlClient.SqlException
             ErrSql(GetFarsiException(ex))
         Finally
+            sSQLCmd1.Dispose()
             sSQLCmd.Dispose()
         End Try
 
