@@ -219,6 +219,7 @@ Partial Public Class FrmNewWhDoc
             cmd.Dispose()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
 
@@ -542,6 +543,7 @@ Partial Public Class FrmNewWhDoc
             cmd.Dispose()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
 
