@@ -330,8 +330,8 @@ Partial Public Class FrmNewWhDoc
                                  GetNumericValue(dt.Rows(0).Item("TaxPercent"), -1), _
                                  GetNumericValue(dt.Rows(0).Item("TaxPrice"), -1), _
                                      GetStringValue(dt.Rows(0).Item("RowDesc"), ""), _
-                               CDec(GetStringValue(dt.Rows(0).Item("SaleUnitPrice"), "")), _
-                                 CDec(GetStringValue(dt.Rows(0).Item("QuantityInUnitPrice"), "")) _
+                               CDec(GetNumericValue(dt.Rows(0).Item("SaleUnitPrice"), -1)), _
+                                 CDec(GetNumericValue(dt.Rows(0).Item("QuantityInUnitPrice"), -1)) _
                                  ) Then
             Run = False
           End If
