@@ -57,10 +57,11 @@ Partial Public Class FrmNewWhDoc
             If cn_Temp.State = ConnectionState.Open Then
                 If FormMode_ = FrmNewEditModes.NEW Then
                     If WhDocHTemp_ID_ > 0 Then
+                        Dim trx As SqlTransaction = Nothing
                         Try
                             ' Cancelling and deleting share one transaction, so they are committed
                             ' together.
-                            Dim trx As SqlTransaction = cn_Temp.BeginTransaction
+                            trx = cn_Temp.BeginTransaction
                             Dim q As New SR_DatabaseLayer.Temporary.WhDocHTemp(trx, cn_Temp)
                             ' The current header values are written before the Cancel mark is set,
                             ' inside the same transaction.
@@ -72,7 +73,14 @@ Partial Public Class FrmNewWhDoc
                             trx.Commit()
                             q = Nothing
                         Catch ex As Exception
-
+                            PublicVariables.LastErrorDesc_ = Err.Description
+                            ErrorLog.WriteLog(Err.Number.ToString, "ValroBex\Public Class FrmNewWhDoc\Private Sub ThisForm_FormClosing(...) Handles Me.FormClosing", Err.Description)
+                            If trx IsNot Nothing Then
+                                Try
+                                    trx.Rollback()
+                                Catch
+                                End Try
+                            End If
                         Finally
 
                         End Try
