@@ -29,6 +29,7 @@ Partial Public Class FrmNewWhDoc
         ' that handler exits because the box is losing focus.
         If discountpercent > 100 Then
             discountpercent = 100
+            txtDiscountPrice.Text = ((GetNumericValue(txtTotalPrice.Text, 0) * discountpercent) / 100).ToString("#,##0")
         End If
         sender.text = discountpercent
     End Sub
@@ -383,7 +384,7 @@ Partial Public Class FrmNewWhDoc
                 ' suffix leaves at least one character for the number. For example, "2500++" sets
                 ' the unit price of the current row to 2500.
                 If txtSearchBarcode.Text.Trim.Length >= 3 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 2) = "++" Then
-                    Dim UnitPrice As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 2), -1)
+                    Dim UnitPrice As Decimal = GetNumericValue(txtSearchBarcode.Text.Trim.Substring(0, txtSearchBarcode.Text.Trim.Length - 2), -1)
 
                     If UnitPrice > -1 Then
                         GridEX1.CurrentRow.Cells("UnitPrice").Value = UnitPrice
@@ -399,7 +400,7 @@ Partial Public Class FrmNewWhDoc
                 ' succeeds. Otherwise it stays and reaches the later checks and the barcode
                 ' lookup.
                 If txtSearchBarcode.Text.Trim.Length >= 2 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 1) = "+" Then
-                    Dim Quantity As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 1), -1)
+                    Dim Quantity As Decimal = GetNumericValue(txtSearchBarcode.Text.Trim.Substring(0, txtSearchBarcode.Text.Trim.Length - 1), -1)
 
                     If Quantity > -1 Then
                         GridEX1.CurrentRow.Cells("Quantity").Value = Quantity
@@ -415,7 +416,7 @@ Partial Public Class FrmNewWhDoc
                 ' For example, "10//" sets the current row's discount amount to 10. Checked before
                 ' the single "/" suffix below so that "//" is not read as a percent.
                 If txtSearchBarcode.Text.Trim.Length >= 3 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 2) = "//" Then
-                    Dim DiscountPrice As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 2), -1)
+                    Dim DiscountPrice As Decimal = GetNumericValue(txtSearchBarcode.Text.Trim.Substring(0, txtSearchBarcode.Text.Trim.Length - 2), -1)
 
                     If DiscountPrice > -1 Then
                         GridEX1.CurrentRow.Cells("DiscountPrice").Value = DiscountPrice
@@ -429,7 +430,7 @@ Partial Public Class FrmNewWhDoc
 
                 ' For example, "5/" sets the current row's discount percent to 5.
                 If txtSearchBarcode.Text.Trim.Length >= 2 AndAlso GridEX1.RowCount > 0 AndAlso Not (IsNothing(GridEX1.CurrentRow)) AndAlso GridEX1.CurrentRow.RowIndex >= 0 AndAlso Strings.Right(txtSearchBarcode.Text.Trim, 1) = "/" Then
-                    Dim DiscountPercent As Decimal = GetNumericValue(txtSearchBarcode.Text.Substring(0, txtSearchBarcode.Text.Trim.Length - 1), -1)
+                    Dim DiscountPercent As Decimal = GetNumericValue(txtSearchBarcode.Text.Trim.Substring(0, txtSearchBarcode.Text.Trim.Length - 1), -1)
 
 
                     If DiscountPercent > -1 Then
@@ -596,6 +597,7 @@ Partial Public Class FrmNewWhDoc
 
             Msg.Info("تغییرات با موفقیت ذخیره شد", "توجه")
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
 
     End Sub
@@ -628,6 +630,7 @@ Partial Public Class FrmNewWhDoc
 
             Msg.Info("تنظیمات پیش فرض با موفقیت بازیابی شد" & vbCrLf & "جهت مشاهده وضعیت جدید فرم را یکبار ببندید", "توجه")
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
 
     End Sub
