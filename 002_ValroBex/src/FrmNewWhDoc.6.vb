@@ -12,7 +12,7 @@ Partial Public Class FrmNewWhDoc
         Dim DiscountType As Fix_DiscountType = Fix_DiscountType.NotDefined
         ' Percent is chosen only when the discount percent is above zero; otherwise the type stays
         ' NotDefined.
-        If txtDiscountPercent.Text > 0 Then
+        If AmirValidation.Validating.GetNumericValue(txtDiscountPercent.Text, 0D) > 0 Then
             DiscountType = Fix_DiscountType.Percent
         End If
         ' Falls back to -1 when the user setting has no numeric coffer.
