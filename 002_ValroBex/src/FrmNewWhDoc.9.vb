@@ -66,6 +66,7 @@ Partial Public Class FrmNewWhDoc
             cmd.Dispose()
             da.Dispose()
         End Try
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
 #End Region
@@ -215,6 +216,8 @@ Partial Public Class FrmNewWhDoc
 
                                                 tran_.Commit()
 
+                                            Else
+                                                tran_.Rollback()
                                             End If
                                         End With
 
