@@ -146,9 +146,15 @@ Public Class FrmNewWhDocHInvoiceDecrease
             Next
 
         Catch ex As Exception
+            HasError_ = True
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number, "" & _
+                                            ClassFullName_ & _
+                                            "Private Sub btnDelete_Click(...) Handles btnDelete.Click", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
-            ' An exception in the loop leaves HasError_ False, so any deletes made before it are
-            ' committed. The grid is refilled only when at least one row went.
+            ' An exception in the loop sets HasError_, so any deletes made before it are
+            ' rolled back. The grid is refilled only when at least one row went.
             If HasError_ = False Then
                 Tran_.Commit()
                 If DeleteCount_ > 0 Then
