@@ -90,6 +90,7 @@ Public Class FrmPrintInvoice
             Me.Close()
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
@@ -114,6 +115,7 @@ Public Class FrmPrintInvoice
 
             Fill_Combo()
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
