@@ -198,17 +198,19 @@ Public Class FrmReportBalanceSheet_1
         Try
             With dt_
                 With .Columns
-                    ' dt_ is the same table the grid was just bound to, so removing the column and
-                    ' changing captions also changes the grid's source. Remove throws if RowID is
-                    ' missing, and the captions and toolbar tables are then left unset.
-                    .Remove("RowID")
+                    ' dt_ is the same table the grid was just bound to, so changing captions also
+                    ' changes the grid's source. RowID is removed only from a copy used by the
+                    ' toolbar. Remove throws if RowID is missing, and the toolbar tables are then
+                    ' left unset.
                     .Item("Fix_Acc1_ID_N").Caption = "نام حساب کل"
                     .Item("BedPrice").Caption = "گردش بدهکار"
                     .Item("BesPrice").Caption = "گردش بستانکار"
                 End With
-                UcGridToolBar1.DataTableFastReport = dt_
+                Dim dtReport As DataTable = dt_.Copy()
+                dtReport.Columns.Remove("RowID")
+                UcGridToolBar1.DataTableFastReport = dtReport
                 UcGridToolBar1.DataTableFastReportParams = Me.ReportParameters()
-                UcGridToolBar1.DataTableChart = dt_
+                UcGridToolBar1.DataTableChart = dtReport
             End With
         Catch ex As Exception
             PublicVariables.LastErrorDesc_ = Err.Description
