@@ -274,9 +274,9 @@ Public Class FrmReportCashBalance
             forcasting_days_ = 1
             dtfrom_ = CType(AmirLibrary.FarsiDate.En_Date(ucFDate_ForcastingFrom.Value), DateTime)
             dtUntil_ = CType(AmirLibrary.FarsiDate.En_Date(ucFDate_ForcastingTo.Value), DateTime)
-            ' DateDiff counts the days between the two dates and does not include both ends. From
-            ' the 1st to the 10th gives 9, and the same date twice gives 0.
-            forcasting_days_ = DateDiff(DateInterval.Day, dtfrom_, dtUntil_)
+            ' DateDiff counts the days between the two dates, and one is added so both ends are
+            ' included, matching the summed range. From the 1st to the 10th gives 10, and the same date twice gives 1.
+            forcasting_days_ = DateDiff(DateInterval.Day, dtfrom_, dtUntil_) + 1
             ' Clamping to 1 keeps the division below from dividing by zero. It also stops a
             ' negative average when To is before From. Example: 9,000,000 of sales over 9 days
             ' gives 1,000,000 a day.
@@ -291,9 +291,9 @@ Public Class FrmReportCashBalance
 
             dtUntil_ = CType(AmirLibrary.FarsiDate.En_Date(ucFDate_ForcastingUntil.Value), DateTime)
 
-            ' Counted from Date.Now, which includes the time of day, so the span runs from the
-            ' present moment and not from a chosen base date.
-            forcasting_days__ = DateDiff(DateInterval.Day, Date.Now, dtUntil_)
+            ' Counted from Date.Today, the start of the current day, so the time of day does not
+            ' shorten the span.
+            forcasting_days__ = DateDiff(DateInterval.Day, Date.Today, dtUntil_)
             ' An Until date in the past or today still forecasts one day's sales; it never
             ' forecasts zero or negative days.
             If forcasting_days__ <= 0 Then forcasting_days__ = 1
