@@ -128,7 +128,7 @@ Public Class FrmReportGoodInvoicesDetails
     Private Sub GridEX1_RowDoubleClick(ByVal sender As Object, _
                                        ByVal e As Janus.Windows.GridEX.RowActionEventArgs) _
                                        Handles GridEX1.RowDoubleClick
-        UcGridToolBar1_Edit_Click()
+        UcGridToolBar1_View_Click()
     End Sub
     Private Sub GridEX1_ColumnButtonClick(ByVal sender As Object, _
                                           ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs) _
