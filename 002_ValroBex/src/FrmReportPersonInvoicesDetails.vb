@@ -96,7 +96,7 @@ Public Class FrmReportPersonInvoicesDetails
         End Select
     End Sub
     Private Sub GridEX1_RowDoubleClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX1.RowDoubleClick
-        Me.UcGridToolBar1_Edit_Click()
+        Me.UcGridToolBar1_View_Click()
     End Sub
     Private Sub GridEX1_ColumnButtonClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEX1.ColumnButtonClick
     End Sub
