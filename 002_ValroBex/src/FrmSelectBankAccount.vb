@@ -405,10 +405,12 @@ Public Class FrmSelectBankAccount
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
-
+            IsError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             ' All selected rows go in one transaction. The commit happens only when no delete
-            ' reported failure, and the grid is reloaded only if at least one row went.
+            ' failed or threw, and the grid is reloaded only if at least one row went.
             If IsError = False Then
                 tr.Commit()
                 If DeletedRowCount > 0 Then
