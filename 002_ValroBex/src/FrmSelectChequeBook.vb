@@ -464,6 +464,11 @@ Public Class FrmSelectChequeBook
             Next
 
         Catch ex As Exception
+            hasError = True
+            LastErrorDesc_ = Err.Description
+            Call WriteLog(Err.Number.ToString, ClassFullName_ & _
+                "Private Sub DeleteRecord()", _
+                Err.Description)
         Finally
 
             If hasError = False Then
