@@ -318,6 +318,7 @@ Public Class FrmSelectChequeBookPage
             .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
             ' The page form opens modally. CalledForm_ gives it a reference back to this list.
             .ShowDialog()
+            .Dispose()
 
         End With
 
@@ -332,6 +333,7 @@ Public Class FrmSelectChequeBookPage
             .FormMode_ = SR_Common.Enums.FrmNewEditModes.View
             .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
             .ShowDialog()
+            .Dispose()
 
         End With
 
