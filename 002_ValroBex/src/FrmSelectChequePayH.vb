@@ -544,6 +544,10 @@ Public Class FrmSelectChequePayH
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            HasError_ = True
+            Message = ex.Message
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             ' Commit happens only when every row passed all three deletes. Fill_Grid runs only
             ' when at least one row was removed.
