@@ -453,6 +453,10 @@ Public Class FrmSelectChequePayH_Archive
                 result = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function CancelLastOperation()", Err.Description)
+            AmirLibrary.Msg.Err(Err.Description, "خطا")
+            result = False
         Finally
             CN.Close()
             tr = Nothing
@@ -478,6 +482,10 @@ Public Class FrmSelectChequePayH_Archive
             Obj = Nothing
             dt.Dispose()
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function Validating_CancelLastOperation()", Err.Description)
+            AmirLibrary.Msg.Err(Err.Description, "خطا")
+            Return False
         End Try
         Return True
     End Function
