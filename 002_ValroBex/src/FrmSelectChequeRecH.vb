@@ -563,7 +563,7 @@ Public Class FrmSelectChequeRecH
 
                 'Delete Detail Records
                 If odbcD.Delete_2(RowID_) = False Then
-                    ' Only this failure sets a message. Failures in the DocH or header delete roll
+                    ' Of the failed delete results, only this one sets a message. Failures in the DocH or header delete roll
                     ' back without one.
                     IsDeleteError = True
                     GridEX1.MoveTo(item.GetRow)
@@ -595,6 +595,9 @@ Public Class FrmSelectChequeRecH
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            IsDeleteError = True
+            LastErrorDesc_ = ex.Message
+            err = ex.Message
         Finally
             ' The count is shown and the grid reloaded only after a commit that removed at least
             ' one record.
