@@ -466,6 +466,10 @@ Public Class FrmSelectChequeRecH_2
                 ret = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function CancelLastOperation()", Err.Description)
+            AmirLibrary.Msg.Err(Err.Description, "خطا")
+            ret = False
         Finally
             cn.Close()
             tr = Nothing
@@ -487,7 +491,10 @@ Public Class FrmSelectChequeRecH_2
             End If
             ws_D = Nothing
         Catch ex As Exception
-            'nothing
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function Validating_CancelLastOperation(...)", Err.Description)
+            AmirLibrary.Msg.Err(Err.Description, "خطا")
+            Return False
         End Try
         Return True
     End Function
