@@ -567,6 +567,10 @@ Public Class FrmSelectChequeRecH_4
                 result = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function CancelLastOperation()", Err.Description)
+            Err(ex.Message, "خطا")
+            result = False
         Finally
             cn.Close()
             tr = Nothing
@@ -588,7 +592,7 @@ Public Class FrmSelectChequeRecH_4
             Cheque_Fix_ChequeRecStatus_ID_Current = objChequeRecD.Get_Fix_ChequeRecStatus_ID(ChequeRecH_ID_)
 
             ' An empty status cell becomes -1, which counts as a mismatch unless the database call
-            ' also yields -1. Any exception in this function is swallowed and it returns True.
+            ' also yields -1. Any exception in this function is logged and it returns False.
             If Cheque_Fix_ChequeRecStatus_ID_FromGrid <> Cheque_Fix_ChequeRecStatus_ID_Current Then
                 Err("وضعیت چک توسط کاربر دیگری تغییر یافته است " & ControlChars.NewLine & "ادامه عملیات ممکن نیست", "خطا")
 
@@ -599,6 +603,10 @@ Public Class FrmSelectChequeRecH_4
             objChequeRecD = Nothing
 
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function Validating_CancelLastOperation(...)", Err.Description)
+            Err(ex.Message, "خطا")
+            Return False
         End Try
         Return True
     End Function
