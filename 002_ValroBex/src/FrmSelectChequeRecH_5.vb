@@ -600,6 +600,9 @@ Public Class FrmSelectChequeRecH_5
 
         Catch ex As Exception
             ''''''''''''''''''''''''''''''''''''
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function CancelLastOperation()", Err.Description)
+            AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             ' The connection is closed whether the work committed, rolled back or threw. When an
             ' exception is thrown, Result stays False.
@@ -633,7 +636,10 @@ Public Class FrmSelectChequeRecH_5
             obj = Nothing
 
         Catch ex As Exception
-
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function Validating_CancelLastOperation(...)", Err.Description)
+            AmirLibrary.Msg.Err(ex.Message, "خطا")
+            Return False
         End Try
         Return True
     End Function
