@@ -356,7 +356,9 @@ Public Class FrmSelectCodingSystems
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
-
+            IsError_ = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If Not IsError_ Then
                 tr.Commit()
