@@ -336,7 +336,9 @@ Public Class FrmSelectCoffer
             Next
 
         Catch ex As Exception
-
+            IsError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If Not IsError Then
                 transaction.Commit()
