@@ -373,6 +373,9 @@ Public Class FrmSelectDiscountGroupGood
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            ErrorExists = True
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             ' Fill_Grid runs only after Commit, so the grid is reloaded from committed data.
             If Not ErrorExists Then
