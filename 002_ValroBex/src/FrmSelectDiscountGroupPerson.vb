@@ -346,6 +346,9 @@ Public Class FrmSelectDiscountGroupPerson
 
             Next
         Catch ex As Exception
+            ErrorOccured = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If ErrorOccured = False Then
                 tr.Commit()
