@@ -428,7 +428,9 @@ Public Class FrmSelectExpenseType
             Next
 
         Catch ex As Exception
-
+            ExitDueToError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            Call ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If Not ExitDueToError Then
                 tr.Commit()
