@@ -444,7 +444,9 @@ Public Class FrmSelectGood
 
             Next
         Catch ex As Exception
-
+            IsDeleteError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If (Not (IsDeleteError)) Then
                 myTrans.Commit()
