@@ -493,6 +493,9 @@ Public Class FrmSelectGoodCategory
 
 Deleted:
         Catch ex As Exception
+            hasError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
             ' The grid is reloaded and a count is shown only after a commit, so the list never
