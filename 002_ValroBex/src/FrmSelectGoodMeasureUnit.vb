@@ -486,6 +486,9 @@ Public Class FrmSelectGoodMeasureUnit
             Next
 
         Catch ex As Exception
+            IsRollBack = True
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If IsRollBack = False Then
                 Tran.Commit()
