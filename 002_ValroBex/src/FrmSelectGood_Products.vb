@@ -384,7 +384,12 @@ Public Class FrmSelectGood_Products
             Next
 
         Catch ex As Exception
-
+            HasError = True
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, _
+                              ClassFullName_ & _
+                              "Private Sub DeleteRecord()", _
+                              Err.Description)
         Finally
             If HasError = False Then
                 trans.Commit()
