@@ -384,9 +384,13 @@ Public Class FrmSelectInvoiceDecrease
             Next
             '
         Catch ex As Exception
+            ErrCheck = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ + "Private Sub DeleteRecord()", Err.Description)
         Finally
             ' Rows are only committed when no delete reported failure. The grid reloads only if at
             ' least one row went.
+            Try
             If ErrCheck = False Then
                 Trn.Commit()
                 If ErrorCount > 0 Then
@@ -397,12 +401,14 @@ Public Class FrmSelectInvoiceDecrease
                 Trn.Rollback()
                 ClsGeneral.MsgLastError()
             End If
+            Finally
             cn.Close()
             cn.Dispose()
             Trn.Dispose()
             myFinance = Nothing
             '
             ProgressBarItem1.Visible = False
+            End Try
         End Try
     End Sub
     Private Sub LoadSettings()
