@@ -395,6 +395,9 @@ Public Class FrmSelectInvoiceIncrease
             Next
 
         Catch ex As Exception
+            IsError = True
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If IsError = False Then
                 TR.Commit()
