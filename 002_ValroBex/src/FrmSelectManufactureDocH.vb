@@ -503,6 +503,10 @@ Public Class FrmSelectManufactureDocH
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            blnNo = True
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, _
+                              ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If Not blnNo Then
                 Tr.Commit()
