@@ -509,6 +509,9 @@ Public Class FrmSelectMeasureUnit
             Next
 
         Catch ex As Exception
+            IsDeleteError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             ' Commit needs no failed Delete_; the grid reloads only when at least one row went.
             If IsDeleteError = False Then
