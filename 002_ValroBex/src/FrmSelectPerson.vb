@@ -372,7 +372,9 @@ Public Class FrmSelectPerson
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
-
+            isErrorOccured = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If isErrorOccured = False Then
                 trsSave.Commit()
