@@ -386,7 +386,9 @@ Public Class FrmSelectPersonCategory
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
-
+            HasError = True
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString(), ClassFullName_ + "Private Sub DeleteRecord()", Err.Description)
         Finally
             If Not HasError Then
 
