@@ -410,10 +410,13 @@ Public Class FrmSelectProductionFormula
             Next
 
         Catch ex As Exception
+            IsRollBack = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
-            ' An exception inside the loop leaves IsRollBack False, so the deletes done before it
-            ' are committed.
+            ' An exception inside the loop sets IsRollBack, so the deletes done before it
+            ' are rolled back.
             If Not IsRollBack Then
 
                 dbTransaction.Commit()
