@@ -474,6 +474,9 @@ Public Class FrmSelectRoles
             Next
 
         Catch ex As Exception
+            Rollback = True
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
             If Not Rollback Then
