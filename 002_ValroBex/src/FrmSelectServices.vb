@@ -459,6 +459,9 @@ Public Class FrmSelectServices
             Next
 
         Catch ex As Exception
+            HasError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
             Exit Sub
         Finally
             '******************* 
