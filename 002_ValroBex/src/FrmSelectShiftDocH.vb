@@ -614,6 +614,9 @@ Public Class FrmSelectShiftDocH
 EndOfTry:
 
         Catch ex As Exception
+            errOccured = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
             If errOccured = False Then
