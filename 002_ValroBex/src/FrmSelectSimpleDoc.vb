@@ -1033,6 +1033,16 @@ Public Class FrmSelectSimpleDoc
 
         Catch ex As Exception
 
+            HasError_ = True
+
+            SR_Common.PublicVariables.LastErrorDesc_ = Microsoft.VisualBasic.Err.Description
+
+            SR_Common.ErrorLog.WriteLog _
+            ( Microsoft.VisualBasic.Err.Number.ToString, _
+              ClassFullName_ & "Private Sub DeleteRecord()", _
+              Microsoft.VisualBasic.Err.Description _
+            )
+
         Finally
 
             ' Commit happens only when neither delete reported failure. The grid is reloaded only
