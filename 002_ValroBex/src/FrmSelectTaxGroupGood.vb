@@ -469,6 +469,9 @@ Public Class FrmSelectTaxGroupGood
             Next
 
         Catch ex As Exception
+            _RowIsFailed = True
+            SR_Common.PublicVariables.LastErrorDesc_ = Err.Description
+            SR_Common.ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
 
