@@ -465,7 +465,9 @@ Public Class FrmSelectWarehouseComputationDocH
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
-
+            HasErr = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If HasErr = False Then
                 tr.Commit()
