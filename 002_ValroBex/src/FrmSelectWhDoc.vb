@@ -862,6 +862,9 @@ Public Class FrmSelectWhDoc
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            FoundErr = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If Not FoundErr Then
                 Trn.Commit()
