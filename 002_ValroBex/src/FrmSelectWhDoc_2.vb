@@ -579,6 +579,9 @@ Public Class FrmSelectWhDoc_2
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            err = True
+            PublicVariables.LastErrorDesc_ = ex.Message
+            ErrorLog.WriteLog(Information.Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", ex.Message)
         Finally
             ' Commit happens only when no row reported failure. The grid is reloaded only when
             ' something was actually deleted.
