@@ -425,7 +425,9 @@ Public Class FrmTestSelectPerson
             Next
             '---------------------------------------------------------------------
         Catch ex As Exception
-
+            IsError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If IsError = False Then
                 trans.Commit()
