@@ -137,8 +137,16 @@ Public Class FrmTreeGoodCategory
     ''' </summary>
     Private Sub btnFillTreeView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFillTreeView.Click
         btnFillTreeView.Enabled = False
-        Me.Fill_TreeView()
-        btnFillTreeView.Enabled = True
+        Try
+            Me.Fill_TreeView()
+        Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            Call ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & _
+                   "Private Sub btnFillTreeView_Click(...) Handles btnFillTreeView.Click", Err.Description)
+        Finally
+            ProgressBarItem1.Visible = False
+            btnFillTreeView.Enabled = True
+        End Try
     End Sub
 
     Private Sub btnShowAccountTreeForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowAccountTreeForm.Click
@@ -200,7 +208,9 @@ Public Class FrmTreeGoodCategory
 
             End Select
         Catch ex As Exception
-
+            LastErrorDesc_ = Err.Description
+            Call ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ & _
+                   "Private Sub btnShowAccountTreeForm_Click(...) Handles btnShowAccountTreeForm.Click", Err.Description)
         Finally
 
         End Try
