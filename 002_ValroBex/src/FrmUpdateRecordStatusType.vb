@@ -95,6 +95,7 @@ Public Class FrmUpdateRecordStatusType
         Msg.Info("عملیات قطعی کردن اسناد تا تاریخ انتخاب شده با موفقیت انجام شد", "توجه")
 
         If IsCloseAfterSave_ Then
+            Me.Close()
         Else
             CLEAR_DATA_()
         End If
@@ -300,6 +301,10 @@ Public Class FrmUpdateRecordStatusType
                 ReturnValue = False
             End If
         Catch ex As Exception
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString(), ClassFullName_ + _
+                "Private Function UPDATE_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' This runs on success, failure and exceptions alike. If Open, BeginTransaction or any
             ' step throws, ReturnValue is still False and no success message is shown.
