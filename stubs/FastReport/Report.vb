@@ -4,6 +4,7 @@
 Namespace FastReport
 
     Public Class Report
+        Inherits System.ComponentModel.Component
 
         ''' <summary>Data source name -> DataView, in the order registered (Nothing for a name only known from a loaded definition).</summary>
         Private ReadOnly Sources_ As New Specialized.OrderedDictionary

@@ -209,6 +209,7 @@ Public Class Fix_Reports
             ' Data is registered after Load, because loading a layout replaces the report's
             ' contents.
             Report_.Load(MemoryStream_)
+            If MemoryStream_ IsNot Nothing Then MemoryStream_.Dispose()
             Report_ = Fix_Reports.WhDoc_RegisterData(Report_, WhDocH_ID_, Where_)
             ' This repeats PrintCount times, and zero or less prints nothing. With preview on,
             ' each pass opens another preview instead of printing.
@@ -222,6 +223,7 @@ Public Class Fix_Reports
         Catch ex As Exception
             AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
+            Report_.Dispose()
 
         End Try
     End Sub
@@ -241,6 +243,7 @@ Public Class Fix_Reports
             Fix_Reports_ = Nothing
 
             Report_.Load(MemoryStream_)
+            If MemoryStream_ IsNot Nothing Then MemoryStream_.Dispose()
             Report_ = Fix_Reports.Good_RegisterData(Report_, RowID_, Where_)
 
             If PublicVariables.AppUserSettings_.InvoicePrintPreview = True Then
@@ -251,6 +254,7 @@ Public Class Fix_Reports
         Catch ex As Exception
             AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
+            Report_.Dispose()
 
         End Try
     End Sub
