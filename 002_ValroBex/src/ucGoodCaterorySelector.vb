@@ -22,7 +22,7 @@ Public Class ucGoodCaterorySelector
 
     Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
 
-        Dim fTree As New FrmTreeGoodCategory
+        Using fTree As New FrmTreeGoodCategory
 
         With fTree
             .IsShowMaximized = False
@@ -45,10 +45,11 @@ Public Class ucGoodCaterorySelector
                 Search_()
             End If
         End With
+        End Using
     End Sub
 
     Private Sub btnSelect2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect2.Click
-        Dim fLInk As New FrmReturnGoodCategory
+        Using fLInk As New FrmReturnGoodCategory
         With fLInk
             .IsShowMaximized = False
             .CanSelectAnyLevel = CanSelectAnyLevelValue
@@ -64,6 +65,7 @@ Public Class ucGoodCaterorySelector
                 Search_()
             End If
         End With
+        End Using
     End Sub
 
     Private Sub btnClearSelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearSelection.Click
