@@ -33,6 +33,8 @@ Public Class ucPrograssBar
         ' pending messages.
         RaiseEvent ProgressTick()
         Application.DoEvents()
+        ' A host that stopped the bar keeps the reset index for the next start.
+        If Not Timer1.Enabled Then Exit Sub
 
         ' Clearing all six cells first leaves at most one lit.
         ChangeAllLabelsBackColor(Color.Transparent)
