@@ -182,6 +182,7 @@ Public Class uc_GoodSelector
 
                         ' Up on the first row returns focus to the control that handed it over.
                         If Me.GridEX1.CurrentRow.Position = 0 Then
+                            If Me.ControlForGetFocusFromGridEX_ Is Nothing Then Me.ControlForGetFocusFromGridEX_ = txtSearch
                             Me.ControlForGetFocusFromGridEX_.Focus()
                         End If
                     End If
