@@ -345,7 +345,9 @@ Public Class uc_KalaShortKey
     Private Sub txtHandleKeyDown_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHandleKeyDown.LostFocus
         ' Focus leaving the key-catching box, for example from a click elsewhere, closes the panel
         ' the same way as the dot key.
-        ControlFocusedAfterUnVisible_.Focus()
+        If Not IsNothing(ControlFocusedAfterUnVisible_) Then
+            ControlFocusedAfterUnVisible_.Focus()
+        End If
         Me.Visible = False
     End Sub
 
