@@ -294,8 +294,8 @@ Public Class FrmForienKeySelector
 		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetArabic2(mStringSearch) & "%') " & vbCrLf
 		mQuery &= "or (" & FieldDescValue & " LIKE N'%" & AmirLibrary.AmirValidation.Validating.GetArabic3(mStringSearch) & "%')) " & vbCrLf
 
-		If WhereClauseValue.Trim <> String.Empty Then mQuery &= "AND " & WhereClauseValue & " " & vbCrLf
-		If OrderByFieldValue.Trim <> String.Empty Then
+		If Trim(WhereClauseValue) <> String.Empty Then mQuery &= "AND " & WhereClauseValue & " " & vbCrLf
+		If Trim(OrderByFieldValue) <> String.Empty Then
 			mQuery &= "ORDER BY " & OrderByFieldValue & " "
 			Select Case OrderByModeValue
 				Case OrderByClause.Asc
