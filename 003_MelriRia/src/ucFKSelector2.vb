@@ -233,7 +233,7 @@ Public Class ucFKSelector2
     ''' selection untouched, and on OK only ReturnId and ReturnDesc change, not ID.
     ''' </summary>
     Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
-        Dim f As New FrmForienKeySelector
+        Using f As New FrmForienKeySelector
         With f
             .CurrentLanguage = Me.CurrentLanguage_
             .ConnectionString = Me.ConnectionStringValue
@@ -249,17 +249,18 @@ Public Class ucFKSelector2
             .ShowDialog()
             If .DialogResult = Windows.Forms.DialogResult.OK Then
                 Me.ReturnIdValue = f.ReturnId
-                ' The event fires before ReturnDesc and the text box change, so handlers see the
-                ' new ReturnId with the previous description.
-                RaiseEvent selectedID_Changed()
+                ' The event fires after ReturnDesc and the text box change, so handlers see the
+                ' new ReturnId with its matching description.
                 Me.ReturnDescValue = .ReturnDesc
                 Me.txtDesc.Text = Me.ReturnDescValue
+                RaiseEvent selectedID_Changed()
                 If Me.LostFocusAfterSelectValue Then
                     ' SendKeys moves focus on as if Tab were pressed.
                     SendKeys.Send("{TAB}")
                 End If
             End If
         End With
+        End Using
 
     End Sub
 
