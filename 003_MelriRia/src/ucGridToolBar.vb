@@ -762,6 +762,8 @@ Public Class ucGridToolBar
             ' before printing.
             printPrev.SetBounds(OwenerFormValue.Left, OwenerFormValue.Top, OwenerFormValue.Width, OwenerFormValue.Height)
             printPrev.ShowDialog()
+            printPrev.Dispose()
+            printDoc.Dispose()
         Catch ex As Exception
             ' Any failure while building or showing the preview is reported with a Persian title,
             ' whatever the current language is.
