@@ -279,7 +279,7 @@ Public Class ucWhereBuilder
                 End With
             End If
         Next
-        If DefaultSearchField_.Trim = "" Then
+        If DefaultSearchField_ Is Nothing OrElse DefaultSearchField_.Trim = "" Then
             Me.cboFields.SelectedIndex = 0
         Else
             For idx As Integer = 0 To cboFields.Items.Count - 1
@@ -444,21 +444,21 @@ Public Class ucWhereBuilder
                             Case 4
                                 'Not Equal
                                 WhereClause_ = " and ((" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi2) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi3) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic2) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic3) & "' )) "
+                                    " and (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi) & "' ) " & _
+                                    " and (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi2) & "' ) " & _
+                                    " and (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi3) & "' ) " & _
+                                    " and (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic) & "' ) " & _
+                                    " and (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic2) & "' ) " & _
+                                    " and (" & DataMembers(cboFields.SelectedIndex) & " <> N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic3) & "' )) "
                             Case 5
                                 'Between
-                                WhereClause_ = " and ((" & DataMembers(cboFields.SelectedIndex) & " between '" & EscapeSqlText(txtSearch1.Text.Trim) & "' and '" & EscapeSqlText(txtSearch2.Text.Trim) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between '" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi) & "' and '" & EscapeSqlText(txtSearch2.Text.Trim.ToFarsi) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between '" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi2) & "' and '" & EscapeSqlText(txtSearch2.Text.Trim.ToFarsi2) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between '" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi3) & "' and '" & EscapeSqlText(txtSearch2.Text.Trim.ToFarsi3) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between '" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic) & "' and '" & EscapeSqlText(txtSearch2.Text.Trim.ToArabic) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between '" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic2) & "' and '" & EscapeSqlText(txtSearch2.Text.Trim.ToArabic2) & "' ) " & _
-                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between '" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic3) & "' and '" & EscapeSqlText(txtSearch2.Text.Trim.ToArabic3) & "' )) "
+                                WhereClause_ = " and ((" & DataMembers(cboFields.SelectedIndex) & " between N'" & EscapeSqlText(txtSearch1.Text.Trim) & "' and N'" & EscapeSqlText(txtSearch2.Text.Trim) & "' ) " & _
+                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi) & "' and N'" & EscapeSqlText(txtSearch2.Text.Trim.ToFarsi) & "' ) " & _
+                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi2) & "' and N'" & EscapeSqlText(txtSearch2.Text.Trim.ToFarsi2) & "' ) " & _
+                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between N'" & EscapeSqlText(txtSearch1.Text.Trim.ToFarsi3) & "' and N'" & EscapeSqlText(txtSearch2.Text.Trim.ToFarsi3) & "' ) " & _
+                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic) & "' and N'" & EscapeSqlText(txtSearch2.Text.Trim.ToArabic) & "' ) " & _
+                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic2) & "' and N'" & EscapeSqlText(txtSearch2.Text.Trim.ToArabic2) & "' ) " & _
+                                    " or (" & DataMembers(cboFields.SelectedIndex) & " between N'" & EscapeSqlText(txtSearch1.Text.Trim.ToArabic3) & "' and N'" & EscapeSqlText(txtSearch2.Text.Trim.ToArabic3) & "' )) "
                         End Select
                     Case "Int16", "Int32", "Int64", "UInt16", "UInt32", "UInt64", "Single", "Decimal", "Double", "Byte", "SByte"
                         ' Text that IsNumeric rejects leaves the value at -1, and that -1 is
