@@ -195,20 +195,20 @@ Public Class ucWhereBuilder2
                             WhereClause_ += " or (" & FieldName & " Like N'" & Value1.Trim.ToArabic3 & "' )) " + vbNewLine
                         Case "NotEquel"
                             WhereClause_ += " and ((" & FieldName & " <> N'" & Value1.Trim & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " <> N'" & Value1.Trim.ToFarsi & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " <> N'" & Value1.Trim.ToFarsi2 & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " <> N'" & Value1.Trim.ToFarsi3 & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " <> N'" & Value1.Trim.ToArabic & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " <> N'" & Value1.Trim.ToArabic2 & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " <> N'" & Value1.Trim.ToArabic3 & "' )) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " <> N'" & Value1.Trim.ToFarsi & "' ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " <> N'" & Value1.Trim.ToFarsi2 & "' ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " <> N'" & Value1.Trim.ToFarsi3 & "' ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " <> N'" & Value1.Trim.ToArabic & "' ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " <> N'" & Value1.Trim.ToArabic2 & "' ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " <> N'" & Value1.Trim.ToArabic3 & "' )) " + vbNewLine
                         Case "Between"
-                            WhereClause_ += " and ((" & FieldName & " between '" & Value1.Trim & "' and '" & Value2.Trim & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " between '" & Value1.Trim.ToFarsi & "' and '" & Value2.Trim.ToFarsi & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " between '" & Value1.Trim.ToFarsi2 & "' and '" & Value2.Trim.ToFarsi2 & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " between '" & Value1.Trim.ToFarsi3 & "' and '" & Value2.Trim.ToFarsi3 & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " between '" & Value1.Trim.ToArabic & "' and '" & Value2.Trim.ToArabic & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " between '" & Value1.Trim.ToArabic2 & "' and '" & Value2.Trim.ToArabic2 & "' ) " + vbNewLine
-                            WhereClause_ += " or (" & FieldName & " between '" & Value1.Trim.ToArabic3 & "' and '" & Value2.Trim.ToArabic3 & "' )) " + vbNewLine
+                            WhereClause_ += " and ((" & FieldName & " between N'" & Value1.Trim & "' and N'" & Value2.Trim & "' ) " + vbNewLine
+                            WhereClause_ += " or (" & FieldName & " between N'" & Value1.Trim.ToFarsi & "' and N'" & Value2.Trim.ToFarsi & "' ) " + vbNewLine
+                            WhereClause_ += " or (" & FieldName & " between N'" & Value1.Trim.ToFarsi2 & "' and N'" & Value2.Trim.ToFarsi2 & "' ) " + vbNewLine
+                            WhereClause_ += " or (" & FieldName & " between N'" & Value1.Trim.ToFarsi3 & "' and N'" & Value2.Trim.ToFarsi3 & "' ) " + vbNewLine
+                            WhereClause_ += " or (" & FieldName & " between N'" & Value1.Trim.ToArabic & "' and N'" & Value2.Trim.ToArabic & "' ) " + vbNewLine
+                            WhereClause_ += " or (" & FieldName & " between N'" & Value1.Trim.ToArabic2 & "' and N'" & Value2.Trim.ToArabic2 & "' ) " + vbNewLine
+                            WhereClause_ += " or (" & FieldName & " between N'" & Value1.Trim.ToArabic3 & "' and N'" & Value2.Trim.ToArabic3 & "' )) " + vbNewLine
                         Case "GraterThan"
                             WhereClause_ += " and ((" & FieldName & " > N'" & Value1.Trim & "' ) " + vbNewLine
                             WhereClause_ += " or (" & FieldName & " > N'" & Value1.Trim.ToFarsi & "' ) " + vbNewLine
@@ -259,15 +259,15 @@ Public Class ucWhereBuilder2
                             WhereClause_ += " or (" & SearchField & " Like N'%" & Value1.Trim.ToArabic2 & "%' ) " + vbNewLine
                             WhereClause_ += " or (" & SearchField & " Like N'%" & Value1.Trim.ToArabic3 & "%' )) " + vbNewLine
                         Case "Equel"
-                            WhereClause_ += " and (" & FieldName & " = " & val1.ToString & " ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " = " & val1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) " + vbNewLine
                         Case "NotEquel"
-                            WhereClause_ += " and (" & FieldName & " <> " & val1.ToString & " ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " <> " & val1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) " + vbNewLine
                         Case "Between"
-                            WhereClause_ += " and (" & FieldName & " between " & val1.ToString & " and " & val2.ToString & " ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " between " & val1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " and " & val2.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) " + vbNewLine
                         Case "GraterThan"
-                            WhereClause_ += " and (" & FieldName & " > " & val1.ToString & " ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " > " & val1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) " + vbNewLine
                         Case "LessThan"
-                            WhereClause_ += " and (" & FieldName & " < " & val1.ToString & " ) " + vbNewLine
+                            WhereClause_ += " and (" & FieldName & " < " & val1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) " + vbNewLine
                     End Select
                 Case "Boolean"
                     Select Case Condition
