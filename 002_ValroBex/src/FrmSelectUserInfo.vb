@@ -552,6 +552,9 @@ Public Class FrmSelectUserInfo
 
 
         Catch ex As Exception
+            Has_Error = True
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
 
