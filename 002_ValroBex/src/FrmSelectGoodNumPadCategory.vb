@@ -346,6 +346,9 @@ Public Class FrmSelectGoodNumPadCategory
                 End With
             Next
         Catch ex As Exception
+            Failed = True
+            LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             ' All deletions share one transaction. The first Delete_ that returns False stops the
             ' loop, makes that row current and rolls back every row deleted before it.
