@@ -363,6 +363,9 @@ Public Class FrmSelectWhDocHTemp
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            MustRollback = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
         Finally
             If Not MustRollback Then
                 trans.Commit()
