@@ -479,6 +479,9 @@ Public Class FrmSelectGoodNumPad
             Next
 
         Catch ex As Exception
+            HasError = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
             If HasError = False Then
