@@ -453,6 +453,9 @@ Public Class FrmSelectWarehouse
             Next
 
         Catch ex As Exception
+            ErrorHappened = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
             '*************************************************************************************
