@@ -1157,6 +1157,9 @@ Continue_:
                 End With
             Next
         Catch ex As Exception
+            IsError_ = True
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
 
         Finally
             If IsError_ = False Then
