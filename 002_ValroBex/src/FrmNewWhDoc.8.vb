@@ -218,6 +218,9 @@ Partial Public Class FrmNewWhDoc
 ' every delete made so far in this transaction.
 Except:
         Catch ex As Exception
+            IsRollBack = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, "ValroBex\Public Class FrmNewWhDoc\Private Sub DeleteRecord()", Err.Description)
 
         Finally
             ' Reaching Finally by Exit Sub, after the user declines the question, still commits
