@@ -171,6 +171,9 @@ Public Class FrmNewWhDocHInvoiceIncrease
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            CancelAll = True
+            PublicVariables.LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub btnDelete_Click(...) Handles btnDelete.Click", Err.Description)
         Finally
             If CancelAll = False Then
                 tr.Commit()
