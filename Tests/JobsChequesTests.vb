@@ -285,6 +285,14 @@ Public Class JobsChequesTests
         Assert.Equal(CInt(Enums.Fix_ChequeRecStatus.Cashed), CInt(Scalar("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecH")))
     End Sub
 
+    ''' <summary>V32 rule: a cheque number with a decimal point is refused, not saved rounded.</summary>
+    <Fact>
+    Public Sub ChequeReceivedNumberWithADecimalPointIsRefused()
+        Dim List = Open(Of FrmSelectChequeRecH)()
+        Assert.Contains("شماره چک صحیح نمی باشد", ReceiveCheque("777.5", List).Single())
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM ChequeRecH")))
+    End Sub
+
     ''' <summary>
     ''' V32: a deposited cheque cashed from the bank and undone in the list of cashed cheques is back
     ''' in the deposited list, and can be cashed from the bank again.
