@@ -79,7 +79,7 @@ Public Class FrmReportCheckRec
     End Sub
 
     Private Sub GridEX1_RowDoubleClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX1.RowDoubleClick
-        UcGridToolBar1_Edit_Click()
+        UcGridToolBar1_View_Click()
     End Sub
 
     Private Sub GridEX1_ColumnButtonClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEX1.ColumnButtonClick

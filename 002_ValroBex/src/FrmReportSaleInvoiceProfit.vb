@@ -91,7 +91,7 @@ Public Class FrmReportSaleInvoiceProfit
     End Sub
 
     Private Sub GridEX1_RowDoubleClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX1.RowDoubleClick
-        Call UcGridToolBar1_Edit_Click()
+        Call UcGridToolBar1_View_Click()
     End Sub
     Private Sub GridEX1_ColumnButtonClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEX1.ColumnButtonClick
     End Sub

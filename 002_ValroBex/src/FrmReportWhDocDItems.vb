@@ -111,7 +111,7 @@ Public Class FrmReportWhDocDItems
 
 
     Private Sub GridEX1_RowDoubleClick(sender As Object, e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX1.RowDoubleClick
-        UcGridToolBar1_Edit_Click()
+        UcGridToolBar1_View_Click()
     End Sub
 
     Private Sub GridEX1_ColumnButtonClick(sender As Object, e As Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEX1.ColumnButtonClick
