@@ -362,6 +362,7 @@ Public Class FrmSelectChequeBook
         With f
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -387,6 +388,7 @@ Public Class FrmSelectChequeBook
             .FormMode_ = FrmNewEditModes.EditMode
             .RowID_ = Convert.ToInt64(GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -410,6 +412,7 @@ Public Class FrmSelectChequeBook
             .FormMode_ = FrmNewEditModes.ViewMode
             .RowID_ = Convert.ToInt64(GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
