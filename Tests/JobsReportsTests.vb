@@ -282,6 +282,31 @@ Public Class JobsReportsTests
         Next
     End Sub
 
+    ''' <summary>V44–V47, V51, V53: a double-click on a report's row shows that row's invoice, cheque or good.</summary>
+    <Fact>
+    Public Sub DoubleClickOnAReportRowViewsIt()
+        Dim Services = Open(Of ValroBex.FrmReportServiceInvoicesDetails)(), Stock = Open(Of ValroBex.FrmReportStock)()
+        Ui.Member(Services, "cboFix_WhDocType2_ID").SelectedValue = CInt(Enums.Fix_WhDocType2.Purchase)
+        Ui.Member(Stock, "cboWarehouse_ID").SelectedValue = Warehouse
+        For Each Pair In New Tuple(Of Form, Type)() {
+                Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonInvoices)(), GetType(ValroBex.FrmNewWhDoc)),
+                Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonInvoicesDetails)(), GetType(ValroBex.FrmNewWhDoc)),
+                Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonCheckRecs)(), GetType(ValroBex.FrmNewChequeRecH)),
+                Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonCheckPays)(), GetType(ValroBex.FrmNewChequePayH)),
+                Tuple.Create(Of Form, Type)(Services, GetType(ValroBex.FrmNewWhDoc)),
+                Tuple.Create(Of Form, Type)(Stock, GetType(ValroBex.FrmNewGood))}
+            Using F = Pair.Item1
+                Search(F)
+                Dim G = Ui.Member(F, "GridEX1")
+                G.MoveLast()
+                G.GetType().GetMethod("OnCellDoubleClick", Ui.Flags).Invoke(G, {New DataGridViewCellEventArgs(0, G.CurrentRow.RowIndex)})
+                Using View = Application.OpenForms.Cast(Of Form)().Single(Function(x) x.GetType() Is Pair.Item2)
+                    Assert.Equal(CLng(G.CurrentRow.Cells("RowID").Value), CLng(Ui.Member(View, "RowID_")))
+                End Using
+            End Using
+        Next
+    End Sub
+
     ''' <summary>V52–V55: good A's movements, its stock of 6 and its worth, and A at or below its order point of 8.</summary>
     <Fact>
     Public Sub StockReportsFollowTheGoodsMovements()
