@@ -698,10 +698,10 @@ Partial Public Class FrmMain
 
     Private Sub mnuWebCam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWebCam.Click
         Try
-            ' Process.Start is given a bare file name, so Windows resolves it from the working
-            ' directory and the search path. If the program is missing or fails to start, the
+            ' Process.Start is given the file in the program's own folder, whatever the working
+            ' directory. If the program is missing or fails to start, the
             ' exception is swallowed and nothing is shown.
-            Process.Start("Capture_WinApp.exe")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "Capture_WinApp.exe"))
         Catch ex As Exception
 
         End Try
@@ -745,7 +745,7 @@ Partial Public Class FrmMain
             ' End stops the whole process right after RestoreDB.exe has been started, as the
             ' confirmation text promised. Closing handlers of open windows do not run, so any
             ' unsaved edits in them are lost.
-            Process.Start("RestoreDB.exe")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "RestoreDB.exe"))
             End
         Catch ex As Exception
             Msg.Err(ex.Message, "خطا")
