@@ -276,6 +276,7 @@ Public Class FrmNewBankAccount
         Catch ex As Exception
             PublicVariables.LastErrorDesc_ = Err.Description
             ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Function INSERT_() As Boolean", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             ' The connection is closed in every case, including after an exception thrown before
             ' the commit.
