@@ -173,6 +173,9 @@ Public Class FrmNewChequeRecD_3
                 IsInsertSccessed = False
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             cn.Close()
             tr = Nothing
