@@ -292,7 +292,9 @@ Public Class FrmNewProductionFormula
             End If
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             Tr = Nothing
@@ -334,7 +336,9 @@ Public Class FrmNewProductionFormula
             End If
 
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function UPDATE_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             Cn.Close()
             Tr = Nothing
