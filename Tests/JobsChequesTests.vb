@@ -165,6 +165,17 @@ Public Class JobsChequesTests
         Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM DocH WHERE Fix_DocHType_ID = 6")))
     End Sub
 
+    ''' <summary>V31: in the batch pass, a cheque id not found (the list gives -1 for a row it cannot read) adds no row, and the cheque after it fills its own row and is passed.</summary>
+    <Fact>
+    Public Sub BatchPassKeepsTheChequesAfterOneNotFoundInTheirRows()
+        Assert.Empty(PayCheque(5001, 1000, Nothing))
+        Dim Id = CLng(Scalar("SELECT RowID FROM ChequePayH"))
+        Dim Batch = Open(Of FrmNewChequePayD_1_Batch)(Sub(x) x.ChequePayH_ID_ = {-1L, Id})
+        Assert.Equal(1, Rows(Batch))
+        Assert.Empty(Said(Batch, "btnSaveAndClose_Click"))
+        Assert.Equal(2, CInt(Scalar("SELECT Fix_ChequePayStatus_ID FROM ChequePayH")))
+    End Sub
+
     ''' <summary>
     ''' V31, V34: a cheque issued after another is passed keeps the pass's accounting document, and
     ''' deleting it from the list takes only its own.
