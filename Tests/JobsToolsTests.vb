@@ -367,6 +367,24 @@ Public Class JobsToolsTests
         End Try
     End Sub
 
+    ''' <summary>V74, FrmMain in the Melvetia edition: the tool bar gets the window list and the edition's 24x24 buttons.</summary>
+    <Fact>
+    Public Sub MelvetiaEditionPutsTheWindowListOnTheToolBar()
+        Dim SavedProduct = PublicVariables.ProductName_, SavedSkin = MelriRia.Skin.DefaultSkin.ActiveSkinName
+        PublicVariables.ProductName_ = Enums.ProductName.Melvetia
+        Try
+            Using M As New ValroBex.FrmMain
+                M.LoadProductSettings()
+                Dim List = CType(Ui.Member(M, "Bar3"), DevComponents.DotNetBar.Bar).Items.OfType(Of DevComponents.DotNetBar.MdiWindowListItem)().Single()
+                Assert.True(List.ShowWindowIcons)
+                Assert.Equal(New Size(24, 24), CType(Ui.Member(M, "tolLock"), DevComponents.DotNetBar.ButtonItem).ImageFixedSize)
+            End Using
+        Finally
+            PublicVariables.ProductName_ = SavedProduct
+            MelriRia.Skin.DefaultSkin.ActiveSkinName = SavedSkin
+        End Try
+    End Sub
+
     ''' <summary>
     ''' V75, GN_FrmMenu: the menu screen shows the menu tree; the desktop opens once, maximised inside the
     ''' main window, with a tile for each command, and a tile opens its window.
