@@ -1160,7 +1160,7 @@ Continue_:
             IsError_ = True
             LastErrorDesc_ = Err.Description
             ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub DeleteRecord()", Err.Description)
-
+            ClsGeneral.MsgLastError()
         Finally
             If IsError_ = False Then
                 tran_.Commit()

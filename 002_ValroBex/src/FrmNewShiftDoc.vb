@@ -1262,6 +1262,8 @@ Labl_Exit:
             Next
 
         Catch ex As Exception
+            IsErrDelete = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             If IsErrDelete = False Then
                 Tran.Commit() : If DelCount > 0 Then

@@ -1229,7 +1229,8 @@ Public Class FrmNewWarehouseComputationDoc
             Next
 
         Catch ex As Exception
-            Exit Sub
+            IsError_ = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             If IsError_ = False Then
                 trans.Commit()

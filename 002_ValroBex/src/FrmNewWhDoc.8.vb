@@ -221,7 +221,7 @@ Except:
             IsRollBack = True
             PublicVariables.LastErrorDesc_ = Err.Description
             ErrorLog.WriteLog(Err.Number.ToString, "ValroBex\Public Class FrmNewWhDoc\Private Sub DeleteRecord()", Err.Description)
-
+            ClsGeneral.MsgLastError()
         Finally
             ' Reaching Finally by Exit Sub, after the user declines the question, still commits
             ' here, with no rows deleted. The same happens when no row is selected.

@@ -174,6 +174,7 @@ Public Class FrmNewWhDocHInvoiceIncrease
             CancelAll = True
             PublicVariables.LastErrorDesc_ = Err.Description
             ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Sub btnDelete_Click(...) Handles btnDelete.Click", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
             If CancelAll = False Then
                 tr.Commit()
