@@ -659,6 +659,7 @@ Continue_:
             End If
 
         Catch ex As Exception
+            result_ = False
             AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If result_ = True Then
@@ -777,6 +778,7 @@ Continue_:
             End If
             ' +}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}}
         Catch ex As Exception
+            result_ = False
             AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If result_ = True Then
