@@ -1391,6 +1391,7 @@ Public Class FrmNewWarehouseComputationDoc
             cmd.Dispose()
             da.Dispose()
         End Try
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
 
