@@ -116,6 +116,23 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
+    ''' V20, a price or quantity typed after spaces on the current line ("  2500++", "  250+") sets
+    ''' the whole number typed.
+    ''' </summary>
+    <Fact>
+    Public Sub SuffixCommandAfterSpacesReadsTheWholeNumber()
+        Dim F = NewWhDoc(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.Purchase)
+        Scan(F, "200")
+        Dim G = CObj(Ui.Member(F, "GridEX1"))
+        G.MoveFirst()
+        Scan(F, "  2500++")
+        G.MoveFirst()
+        Scan(F, "  250+")
+        Assert.Equal("2500:250", CDec(G.GetRow(0).Cells("UnitPrice").Value).ToString("0") & ":" & CDec(G.GetRow(0).Cells("Quantity").Value).ToString("0"))
+        F.Close()
+    End Sub
+
+    ''' <summary>
     ''' V25, an invoice opened for edit as its list opens it: a quantity typed as "3+" on its line
     ''' replaces the line and the stock; the cash and card-reader settle forms then record the
     ''' amounts paid.
@@ -241,6 +258,23 @@ Public Class JobsOperationsTests
         Assert.Equal(1D, Stock(1, 2))
     End Sub
 
+    ''' <summary>
+    ''' V29, a shift whose save fails midway (here its destination's number is beyond what a stock
+    ''' document keeps) leaves nothing saved and the stock as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub ShiftThatFailsMidwayLeavesNothingSaved()
+        Sql("INSERT INTO Warehouse (RowID, RowName) VALUES (40000, @N)", "@N", "Far")
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = Open(New ValroBex.FrmNewShiftDoc)
+        CObj(Ui.Member(F, "cboWarehouse_ID_To")).SelectedValue = 40000L
+        Scan(F, "200")
+        Ui.Press(F, "btnSaveAndClose_Click", "Yes")
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM ShiftDocH")))
+        Assert.Equal(10D, Stock(1, 1))
+        F.Close()
+    End Sub
+
     ''' <summary>V30, a stock-count document sets the stock to the quantity counted.</summary>
     <Fact>
     Public Sub StockCountSetsTheCountedStock()
@@ -250,6 +284,18 @@ Public Class JobsOperationsTests
         Assert.Empty(Ui.Press(F, "btnSaveAndClose_Click", "Yes"))
         Assert.Equal(1D, Stock(1, 1))
         Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM WarehouseComputationDocH")))
+    End Sub
+
+    ''' <summary>V30, after Save and New the next stock count can be of another warehouse again.</summary>
+    <Fact>
+    Public Sub StockCountSaveAndNewFreesTheWarehouse()
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Dim F = Open(New ValroBex.FrmNewWarehouseComputationDoc)
+        Scan(F, "200")
+        Assert.False(CType(Ui.Member(F, "cboWarehouse_ID"), Control).Enabled)
+        Assert.Empty(Ui.Press(F, "btnSaveAndNew_Click", "Yes"))
+        Assert.True(CType(Ui.Member(F, "cboWarehouse_ID"), Control).Enabled)
+        F.Close()
     End Sub
     ''' <summary>
     ''' V25, deleting a sale from the invoice list gives its goods back to the stock and takes its
