@@ -282,18 +282,24 @@ Public Class JobsReportsTests
         Next
     End Sub
 
-    ''' <summary>V44–V47, V51, V53: a double-click on a report's row shows that row's invoice, cheque or good.</summary>
+    ''' <summary>V44–V47, V50–V53: a double-click on a report's row shows that row's invoice, cheque or good.</summary>
     <Fact>
     Public Sub DoubleClickOnAReportRowViewsIt()
         Dim Services = Open(Of ValroBex.FrmReportServiceInvoicesDetails)(), Stock = Open(Of ValroBex.FrmReportStock)()
         Ui.Member(Services, "cboFix_WhDocType2_ID").SelectedValue = CInt(Enums.Fix_WhDocType2.Purchase)
         Ui.Member(Stock, "cboWarehouse_ID").SelectedValue = Warehouse
+        Dim Goods = Open(Of ValroBex.FrmReportGoodInvoicesDetails)(), Cardex = Open(Of ValroBex.FrmReportGoodCardex)()
+        Ui.Member(Goods, "cboFix_WhDocType2_ID").SelectedValue = CInt(Enums.Fix_WhDocType2.Sale)
+        Ui.Member(Cardex, "ucfGood").ID = GoodA
+        Ui.Member(Cardex, "cboWarehouse_ID").SelectedValue = Warehouse
         For Each Pair In New Tuple(Of Form, Type)() {
                 Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonInvoices)(), GetType(ValroBex.FrmNewWhDoc)),
                 Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonInvoicesDetails)(), GetType(ValroBex.FrmNewWhDoc)),
                 Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonCheckRecs)(), GetType(ValroBex.FrmNewChequeRecH)),
                 Tuple.Create(Of Form, Type)(Open(Of ValroBex.FrmReportPersonCheckPays)(), GetType(ValroBex.FrmNewChequePayH)),
                 Tuple.Create(Of Form, Type)(Services, GetType(ValroBex.FrmNewWhDoc)),
+                Tuple.Create(Of Form, Type)(Goods, GetType(ValroBex.FrmNewWhDoc)),
+                Tuple.Create(Of Form, Type)(Cardex, GetType(ValroBex.FrmNewWhDoc)),
                 Tuple.Create(Of Form, Type)(Stock, GetType(ValroBex.FrmNewGood))}
             Using F = Pair.Item1
                 Search(F)
@@ -390,6 +396,21 @@ Public Class JobsReportsTests
             Using Coffers
                 Assert.Equal("750", Column(Coffers, "BedPrice"))
             End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' V60's forecast: the 600 sold today, over the ten days ending today, is 60 a day, and the five
+    ''' days from today to the date forecast give 300.
+    ''' </summary>
+    <Fact>
+    Public Sub CashForecastCountsBothEndsAndWholeDays()
+        Using F = Open(Of ValroBex.FrmReportCashBalance)()
+            Ui.Member(F, "ucFDate_ForcastingFrom").Value = AmirLibrary.FarsiDate.strFarsiDate(Date.Today.AddDays(-9))
+            Ui.Member(F, "ucFDate_ForcastingTo").Value = Today
+            Ui.Member(F, "ucFDate_ForcastingUntil").Value = AmirLibrary.FarsiDate.strFarsiDate(Date.Today.AddDays(5))
+            Assert.Empty(Ui.Press(F, "btnDoForcasting_Click"))
+            Assert.Equal("60:5:300", Ui.Member(F, "txtAverageDailySail").Text & ":" & Ui.Member(F, "txtForcastingDays").Text & ":" & Ui.Member(F, "txtForcastingResults").Text)
         End Using
     End Sub
 
