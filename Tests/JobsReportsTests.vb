@@ -386,6 +386,18 @@ Public Class JobsReportsTests
         Next
     End Sub
 
+    ''' <summary>V59: a search again keeps on sheet 1 the account that was current.</summary>
+    <Fact>
+    Public Sub BalanceSheetSearchKeepsTheCurrentAccount()
+        Using F = Open(Of ValroBex.FrmReportBalanceSheet_1)()
+            Search(F)
+            Dim G = Ui.Member(F, "GridEX1")
+            G.MoveLast()
+            Search(F)
+            Assert.Equal("فروش", G.CurrentRow.Cells("Fix_Acc1_ID_N").Value)
+        End Using
+    End Sub
+
     ''' <summary>V60: the cash in the coffer (450 + 300) and in cheques received (500); its button lists the coffers.</summary>
     <Fact>
     Public Sub CashBalanceAddsCofferAndChequesInHand()
