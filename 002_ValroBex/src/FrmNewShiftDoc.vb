@@ -1508,6 +1508,7 @@ Labl_Exit:
             End With
 
         Catch ex As SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try
@@ -1832,6 +1833,7 @@ Labl_Exit:
             Insert_INTO_ShiftDocD_From_TempShiftDocD = True
 
         Catch ex As SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try

@@ -108,6 +108,7 @@ Partial Public Class FrmNewWhDoc
             Result = True
 
         Catch ex As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try
@@ -342,6 +343,7 @@ Partial Public Class FrmNewWhDoc
             If affectedRows > 0 Then Result = True
 
         Catch ex As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try
@@ -662,6 +664,7 @@ Partial Public Class FrmNewWhDoc
             If affectedRows > 0 Then Result = True
 
         Catch ex As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try

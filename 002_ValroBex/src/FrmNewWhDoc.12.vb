@@ -101,6 +101,7 @@ Partial Public Class FrmNewWhDoc
       ReturnValue = True
 
     Catch ex As SqlException
+      Msg.ErrSql(Msg.GetFarsiException(ex))
     Finally
       cmd = Nothing
     End Try
@@ -144,6 +145,7 @@ Partial Public Class FrmNewWhDoc
       cmd.ExecuteNonQuery()
       ReturnValue = True
     Catch ex As SqlException
+      Msg.ErrSql(Msg.GetFarsiException(ex))
     Finally
       cmd = Nothing
     End Try

@@ -288,6 +288,7 @@ Partial Public Class FrmNewWhDoc
             End If
 
         Catch ex As SqlClient.SqlException
+            ErrSql(GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try
