@@ -322,6 +322,24 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
+    ''' V25, an invoice printed from the invoice list while its report was never designed (no layout
+    ''' stored) opens the report's preview, not an error.
+    ''' </summary>
+    <Fact>
+    Public Sub InvoiceWithNoDesignedReportPrintsToItsPreview()
+        Dim F = NewWhDoc(Enums.Fix_WhDocType1.Input, Enums.Fix_WhDocType2.Purchase)
+        CObj(Ui.Member(F, "ucfPerson_ID")).ID = 1
+        Scan(F, "200")
+        Ui.Press(F, "btnSaveAndClose_Click", "Yes")
+        PublicVariables.AppUserSettings_.InvoicePrintPreview = True
+        PublicVariables.AppUserSettings_.PrintCount = 1
+        Dim L = Open(New ValroBex.FrmSelectWhDoc)
+        CObj(Ui.Member(L, "cboFix_WhDocType2_ID")).SelectedValue = Enums.Fix_WhDocType2.Purchase
+        CObj(Ui.Member(L, "GridEX1")).MoveFirst()
+        Assert.Equal({"پیش نمایش گزارش"}, Ui.Press(L, "btnPrint_A4_Click").Select(Function(m) m.Split(":"c)(0)))
+    End Sub
+
+    ''' <summary>
     ''' The sale checks of FrmNewWhDoc: with the stock check on, a sale of more than the stock is
     ''' refused with its message and nothing is saved; with it off, the same sale is saved.
     ''' </summary>
