@@ -274,12 +274,14 @@ Public Class Fix_Reports
             Fix_Reports_ = Nothing
 
             Report_.Load(MemoryStream_)
+            If MemoryStream_ IsNot Nothing Then MemoryStream_.Dispose()
             Report_ = Fix_Reports.ReservedBarcode_RegisterData(Report_, -1, Where_)
 
             Report_.Show()
         Catch ex As Exception
             AmirLibrary.Msg.Err(ex.Message, "خطا")
         Finally
+            Report_.Dispose()
 
         End Try
     End Sub
