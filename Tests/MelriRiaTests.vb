@@ -92,6 +92,18 @@ Public Class MelriRiaTests
         dlg.Dispose()
     End Sub
 
+    ' M2: the picker's dialog opened with no where clause and no order lists its table's rows.
+    <Fact>
+    Public Sub ForeignKeySelectorListsRowsWithNoWhereClauseOrOrder()
+        Dim mark = AddPersons({"9", "سارا امینی", 1})
+        Dim dlg As New MelriRia.FrmForienKeySelector With {.ShowInTaskbar = False, .ConnectionString = TestServer.ConnectionString, .TableName = "Person",
+            .FieldId = "RowID", .FieldCode = "RowCode", .FieldDesc = "RowName"}
+        dlg.Show()
+        dlg.Controls.Find("txtSearch", True)(0).Text = mark
+        Assert.Equal(1, CType(dlg.Controls.Find("GridEX1", True)(0), GridEX).RowCount)
+        dlg.Dispose()
+    End Sub
+
     ' M2, the picker with a code box: setting ID shows the row; an id with no row clears the selection.
     <Fact>
     Public Sub CodePickerShowsTheRowOfAnIdAndClearsForAMissingOne()
