@@ -263,6 +263,17 @@ Public Class JobsToolsTests
         Assert.Equal(1L, CLng(Scalar("SELECT Fix_RecordStatusType_ID FROM WhDocH WHERE FDate = '1400/07/01'")))
     End Sub
 
+    ''' <summary>V66, FrmUpdateRecordStatusType: save and close, once the documents are made final, closes the window.</summary>
+    <Fact>
+    Public Sub SaveAndCloseClosesTheFinalDocumentsWindow()
+        Using F As New ValroBex.FrmUpdateRecordStatusType
+            F.Show()
+            Ui.Member(F, "ucFDate").Value = "1400/06/01"
+            Assert.Equal({"توجه"}, Caption(Ui.Press(F, "btnSaveAndClose_Click")))
+            Assert.False(F.Visible)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' V67, FrmBackUp: no folder chosen is refused; the backup, on a thread of its own, writes the
     ''' program's database (FendebexPOSDB, by its name) to a file in the chosen folder and its success
