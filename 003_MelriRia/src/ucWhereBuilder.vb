@@ -474,16 +474,16 @@ Public Class ucWhereBuilder
                         Select Case cboCondition.SelectedIndex
                             Case 0
                                 'Equal
-                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " = " & Num_1.ToString & " ) "
+                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " = " & Num_1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) "
                             Case 1
                                 'Greater Than
-                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " > " & Num_1.ToString & " ) "
+                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " > " & Num_1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) "
                             Case 2
                                 'Less Than
-                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " < " & Num_1.ToString & " ) "
+                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " < " & Num_1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) "
                             Case 3
                                 'Between
-                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " between " & Num_1.ToString & " and " & Num_2.ToString & " ) "
+                                WhereClause_ = " and (" & DataMembers(cboFields.SelectedIndex) & " between " & Num_1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " and " & Num_2.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) "
                         End Select
                     Case "Boolean"
                         ' A VB True converts to -1 and Abs turns it into 1, while False stays 0. A
