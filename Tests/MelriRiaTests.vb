@@ -71,6 +71,50 @@ Public Class MelriRiaTests
         Assert.Equal({"رضا احمدی " & mark}, found.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
     End Sub
 
+    ''' <summary>The names of this test's persons that the where builder's one condition (on Field) picks.</summary>
+    Private Shared Function PersonsPicked(ByVal mark As String, ByVal Field As String, ByVal Condition As String, ByVal Value As String) As String()
+        Dim grid As New GridEX
+        Dim wb As New MelriRia.ucWhereBuilder2 With {.GridEX_Source = grid}
+        Dim f = Shown(grid, wb)
+        grid.DataSource = Table("SELECT RowID, RowName, RemainderTot FROM Person")
+        wb.UserControl_Load()
+        Dim conditions = CType(wb.Controls.Find("GridEX1", True)(0), GridEX)
+        For i = 0 To conditions.RowCount - 1
+            Dim r = conditions.GetRow(i)
+            If CStr(r.Cells("FieldName").Value) <> Field Then Continue For
+            r.BeginEdit()
+            r.Cells("Condition").Value = Condition : r.Cells("Value1").Value = Value
+            r.EndEdit()
+        Next
+        CType(wb.Controls.Find("btnSearch", True)(0), Button).PerformClick()
+        f.Dispose()
+        Return Table("SELECT RowName FROM Person WHERE RowName LIKE N'%" & mark & "' " & wb.WhereClause).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
+    End Function
+
+    ' M1: Not Equal leaves out the rows of that text, whatever its Persian or Arabic letter forms.
+    <Fact>
+    Public Sub WhereBuilderNotEqualLeavesOutThatText()
+        Dim mark = AddPersons({"1", "کریم", 1}, {"2", "رضا", 1})
+        Assert.Equal({"رضا " & mark}, PersonsPicked(mark, "RowName", "NotEquel", "کریم " & mark))
+    End Sub
+
+    ' M1: a fractional number typed where the decimal separator is not a dot picks the rows of that number.
+    <Fact>
+    Public Sub WhereBuilderFindsAFractionalNumberWithACommaSeparator()
+        Dim mark = AddPersons({"1", "کریم", 1}, {"2", "رضا", 1})
+        Using cn As New SqlConnection(TestServer.ConnectionString), cmd As New SqlCommand("UPDATE Person SET RemainderTot = 2.5 WHERE RowCode = @c", cn)
+            cmd.Parameters.AddWithValue("@c", mark & "1")
+            cn.Open() : cmd.ExecuteNonQuery()
+        End Using
+        Dim saved = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal({"کریم " & mark}, PersonsPicked(mark, "RemainderTot", "Equel", (2.5D).ToString()))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = saved
+        End Try
+    End Sub
+
     ' M2: the picker's dialog searches its table and returns the row picked.
     <Fact>
     Public Sub ForeignKeySelectorSearchesAndReturnsThePickedRow()
