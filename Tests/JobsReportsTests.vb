@@ -146,6 +146,15 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
+    ''' <summary>V44: the where builder's Not Equal leaves out the invoices of that kind.</summary>
+    <Fact>
+    Public Sub WhereBuilderNotEqualLeavesOutThatKind()
+        Using F = Open(Of ValroBex.FrmReportPersonInvoices)()
+            Search(F, "Fix_WhDocType2_ID_N", 4, "فاکتور خرید")
+            Assert.Equal("450,150", Column(F, "PayablePrice"))
+        End Using
+    End Sub
+
     ''' <summary>V48, V49: P2 owes the 150 of his credit sale; P1 is owed what he was credited less what he was debited.</summary>
     <Fact>
     Public Sub DebtorsAndCreditorsListThePersonsByTheirRemainder()
