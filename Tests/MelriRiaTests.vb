@@ -163,6 +163,26 @@ Public Class MelriRiaTests
         Assert.Equal(2, changed)
     End Sub
 
+    ' M2, the picker with a name box: a row picked in its dialog is already shown when the change is raised.
+    <Fact>
+    Public Sub NamePickerRaisesItsChangeWithThePickedName()
+        Dim mark = AddPersons({"6", "نرگس کاظمی", 1})
+        Dim p As New MelriRia.ucFKSelector2 With {.ConnectionString = TestServer.ConnectionString, .TableName = "Person", .FieldId = "RowID", .FieldDesc = "RowName", .WhereClause = "RowCode = '" & mark & "6'"}
+        Dim seen As String = Nothing
+        AddHandler p.selectedID_Changed, Sub() seen = p.ReturnDesc
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   For Each d In Application.OpenForms.OfType(Of MelriRia.FrmForienKeySelector)().ToList()
+                                       CType(d.Controls.Find("GridEX1", True)(0), GridEX).MoveTo(0)
+                                       CType(d.Controls.Find("btnReturn", True)(0), IButtonControl).PerformClick()
+                                   Next
+                               End Sub
+            t.Start()
+            p.GetType().GetMethod("btnSelect_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p, {Nothing, EventArgs.Empty})
+        End Using
+        Assert.Equal("نرگس کاظمی " & mark, seen)
+    End Sub
+
     ' M3: View is passed on to the owner form only when its grid has a current row.
     <Fact>
     Public Sub GridToolBarRaisesViewOnlyForARow()
