@@ -199,7 +199,8 @@ Public Class FrmNewChequeBook
             Return False
         End If
 
-        If Not IsNumeric(txtFrirsPageSerial.Text) Then
+        Dim FrirsPageSerial_ As Int64
+        If Not Int64.TryParse(txtFrirsPageSerial.Text, FrirsPageSerial_) Then
             Msg.Err("سریال صحیح نمی باشد", "خطا")
             txtFrirsPageSerial.Focus()
             Return False
@@ -212,7 +213,8 @@ Public Class FrmNewChequeBook
             Return False
         End If
 
-        If Not IsNumeric(txtPagesCount.Text) Then
+        Dim PagesCount_ As Integer
+        If Not Integer.TryParse(txtPagesCount.Text, PagesCount_) Then
             Msg.Err("تعداد برگه ها صحیح نمی باشد", "خطا")
             txtPagesCount.Focus()
             Return False
