@@ -332,6 +332,9 @@ Public Class FrmNewWhDocHInvoiceDecrease
                 Insert_Ok_ = True
             End If
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
         Finally
 
         End Try

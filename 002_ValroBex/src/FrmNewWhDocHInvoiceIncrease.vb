@@ -353,6 +353,9 @@ Public Class FrmNewWhDocHInvoiceIncrease
             End If
 
         Catch ex As Exception
+            LastErrorDesc_ = Err.Description
+            ErrorLog.WriteLog(Err.Number.ToString, ClassFullName_ & "Private Function INSERT_()", Err.Description)
+            ClsGeneral.MsgLastError()
 
         Finally
         End Try
