@@ -699,11 +699,12 @@ Partial Public Class FrmMain
     Private Sub mnuWebCam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWebCam.Click
         Try
             ' Process.Start is given the file in the program's own folder, whatever the working
-            ' directory. If the program is missing or fails to start, the
-            ' exception is swallowed and nothing is shown.
+            ' directory. If the program is missing or fails to start, the error is logged and shown.
             Process.Start(IO.Path.Combine(Application.StartupPath, "Capture_WinApp.exe"))
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, "ValroBex\Public Class FrmMain\Private Sub mnuWebCam_Click()", Err.Description)
+            ClsGeneral.MsgLastError()
         End Try
     End Sub
 
@@ -860,10 +861,12 @@ Partial Public Class FrmMain
     Private Sub tolCalculator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolCalculator.Click
         Try
             ' Calc.exe is resolved through the system search path. If it cannot be started, the
-            ' error is ignored.
+            ' error is logged and shown.
             Process.Start("Calc.exe")
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = Err.Description
+            WriteLog(Err.Number.ToString, "ValroBex\Public Class FrmMain\Private Sub tolCalculator_Click()", Err.Description)
+            ClsGeneral.MsgLastError()
         End Try
     End Sub
 
