@@ -349,10 +349,10 @@ Public Class FrmSelectChequeRecH
             ' Must run before the grid is rebound, while CurrentRow still points at the old data.
             Set_current_RowID()
 
-            Dim odbc1 As New SR_DatabaseLayer.Salesroom.ChequeRecH
+            Dim ChequeRecH_ As New SR_DatabaseLayer.Salesroom.ChequeRecH
             ' Only cheques with status Cheque_Not_Cashed inside the two Farsi dates are returned.
             ' WhereCondition_ is added to those conditions.
-            dt_ = odbc1.Select_All(UcFarsiDate1.Value, UcFarsiDate2.Value, SR_Common.Enums.Fix_ChequeRecStatus.Cheque_Not_Cashed, WhereCondition_)
+            dt_ = ChequeRecH_.Select_All(UcFarsiDate1.Value, UcFarsiDate2.Value, SR_Common.Enums.Fix_ChequeRecStatus.Cheque_Not_Cashed, WhereCondition_)
 
             GridEX1.DataSource = dt_
 
@@ -540,8 +540,8 @@ Public Class FrmSelectChequeRecH
         ' stays open while the dialog waits.
         con.Open()
         Dim trans As SqlClient.SqlTransaction = con.BeginTransaction
-        Dim odbc As New SR_DatabaseLayer.Salesroom.ChequeRecH(trans, con)
-        Dim odbcD As New SR_DatabaseLayer.Salesroom.ChequeRecD(trans, con)
+        Dim ChequeRecH_ As New SR_DatabaseLayer.Salesroom.ChequeRecH(trans, con)
+        Dim ChequeRecD_ As New SR_DatabaseLayer.Salesroom.ChequeRecD(trans, con)
 
         With ProgressBarItem1
             .Visible = True
@@ -562,7 +562,7 @@ Public Class FrmSelectChequeRecH
                 RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(item.GetRow.Cells.Item("RowID").Value, -1)
 
                 'Delete Detail Records
-                If odbcD.Delete_2(RowID_) = False Then
+                If ChequeRecD_.Delete_2(RowID_) = False Then
                     ' Of the failed delete results, only this one sets a message. Failures in the DocH or header delete roll
                     ' back without one.
                     IsDeleteError = True
@@ -574,14 +574,14 @@ Public Class FrmSelectChequeRecH
                 End If
 
                 'Delete Master Record
-                Dim odbcDocH As New SR_DatabaseLayer.Accounting.DocH(trans, con)
+                Dim DocH_ As New SR_DatabaseLayer.Accounting.DocH(trans, con)
                 ' Details go first, then the linked accounting document, then the header, all
                 ' inside the same transaction.
-                If odbcDocH.Delete_2(SR_Common.Enums.Fix_DocHType.OpenCloseCashBankBalance, RowID_) = False Then
+                If DocH_.Delete_2(SR_Common.Enums.Fix_DocHType.OpenCloseCashBankBalance, RowID_) = False Then
                     IsDeleteError = True
                     Exit Try
                 End If
-                If odbc.Delete_(RowID_) = True Then
+                If ChequeRecH_.Delete_(RowID_) = True Then
                     Count_DelredRecords += 1
                 Else
                     IsDeleteError = True
@@ -618,8 +618,8 @@ Public Class FrmSelectChequeRecH
             con.Dispose()
             trans.Dispose()
 
-            odbc = Nothing
-            odbcD = Nothing
+            ChequeRecH_ = Nothing
+            ChequeRecD_ = Nothing
 
             ProgressBarItem1.Visible = False
         End Try
