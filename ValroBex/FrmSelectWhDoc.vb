@@ -494,8 +494,8 @@ Public Class FrmSelectWhDoc
             ' the new data.
             Call Set_current_RowID()
 
-            Dim Ora_WhDocH As New SalesRoom.WhDocH
-            dt_ = Ora_WhDocH.Select_All(Me.UcFarsiDate1.Value, Me.UcFarsiDate2.Value, _
+            Dim WhDocH As New SalesRoom.WhDocH
+            dt_ = WhDocH.Select_All(Me.UcFarsiDate1.Value, Me.UcFarsiDate2.Value, _
                                         CType(Me.cboFix_WhDocType2_ID.SelectedValue, Enums.Fix_WhDocType2), _
                                         WhereCondition_)
             Me.GridEX1.DataSource = dt_
@@ -785,7 +785,7 @@ Public Class FrmSelectWhDoc
         Cn.Open()
         Dim Trn As SqlTransaction = Cn.BeginTransaction
 
-        Dim Ora_WhDocH As New SalesRoom.WhDocH(Trn, Cn)
+        Dim WhDocH As New SalesRoom.WhDocH(Trn, Cn)
 
 
         With Me.ProgressBarItem1
@@ -807,7 +807,7 @@ Public Class FrmSelectWhDoc
                 Dim WhDocH_RowID As Int64 = CType(GetNumericValue(GridEXSelectedItem.GetRow.Cells("RowID").Value, -1), Int64)
                 ' Each helper is built on the same connection and transaction, so its reads see
                 ' the changes made earlier in this batch.
-                Dim Ora_WhDocH_ As New SalesRoom.WhDocH(Trn, Cn)
+                Dim WhDocH_ As New SalesRoom.WhDocH(Trn, Cn)
 
                 Dim Dt As DataTable
                 Dim Fix_WhDocType1_ As Enums.Fix_WhDocType1 = Nothing
@@ -816,36 +816,36 @@ Public Class FrmSelectWhDoc
                 ' The types are read before anything is deleted, because both the stock reversal
                 ' and the kind of accounting document to remove depend on them. If the row is
                 ' missing, both types stay 0.
-                Dt = Ora_WhDocH_.Select_By_RowID(WhDocH_RowID)
+                Dt = WhDocH_.Select_By_RowID(WhDocH_RowID)
                 If Dt.Rows.Count > 0 Then
                     Fix_WhDocType1_ = CType(Convert.ToInt32(GetNumericValue(Dt.Rows(0).Item("Fix_WhDocType1_ID"), 0)), Enums.Fix_WhDocType1)
                     Fix_WhDocType2_ = CType(Convert.ToInt32(GetNumericValue(Dt.Rows(0).Item("Fix_WhDocType2_ID"), 0)), Enums.Fix_WhDocType2)
                 End If
 
-                Dim Ora_WhDocD As New SalesRoom.WhDocD(Trn, Cn)
+                Dim WhDocD As New SalesRoom.WhDocD(Trn, Cn)
 
                 ' Stock is reversed first, then the linked accounting document is removed, and
                 ' only then the header itself. A failure at any step rolls back the entire batch.
-                If Ora_WhDocD.Update_Stock_In_GoodWarehouse_Before_Delete_WhDoc(WhDocH_RowID, Fix_WhDocType1_) = False Then
+                If WhDocD.Update_Stock_In_GoodWarehouse_Before_Delete_WhDoc(WhDocH_RowID, Fix_WhDocType1_) = False Then
                     FoundErr = True
                     Exit Sub
                 End If
 
 
-                Dim Ora_AccDocH As New Accounting.DocH(Trn, Cn)
+                Dim AccDocH As New Accounting.DocH(Trn, Cn)
 
                 Select Case Fix_WhDocType2_
                     Case Enums.Fix_WhDocType2.فاکتور_خريد
-                        If Ora_AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Kharid, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
+                        If AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Kharid, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
                     Case Enums.Fix_WhDocType2.فاکتور_مصرف_داخلي_انبار_هاي_غير_رکوردي
-                        If Ora_AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Masraf_Daxeli_NonRecord, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
+                        If AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Masraf_Daxeli_NonRecord, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
                     Case Enums.Fix_WhDocType2.فاکتور_مصرف_داخلي_انبار_هاي_رکوردي
-                        If Ora_AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Masraf_Daxeli_Record, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
+                        If AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Masraf_Daxeli_Record, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
                     Case Enums.Fix_WhDocType2.فاکتور_فروش
-                        If Ora_AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Froush, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
+                        If AccDocH.Delete_2(Enums.Fix_DocHType.DocH_AccDoc_Faktor_Froush, WhDocH_RowID) = False Then FoundErr = True : Exit Sub
                 End Select
 
-                If Ora_WhDocH.Delete_(WhDocH_RowID) = True Then
+                If WhDocH.Delete_(WhDocH_RowID) = True Then
                     DelCount += 1
                 Else
                     FoundErr = True
@@ -882,7 +882,7 @@ Public Class FrmSelectWhDoc
             Cn.Close()
             Cn.Dispose()
             Trn.Dispose()
-            Ora_WhDocH = Nothing
+            WhDocH = Nothing
             Me.ProgressBarItem1.Visible = False
         End Try
     End Sub
@@ -893,10 +893,10 @@ Public Class FrmSelectWhDoc
     ''' </summary>
     Private Sub Fill_Combo()
         Dim Dt As DataTable
-        Dim Ora_Fix_WhDocType2 As New SalesRoom.Fix_WhDocType2
+        Dim Fix_WhDocType2_ As New SalesRoom.Fix_WhDocType2
 
 
-        Dt = Ora_Fix_WhDocType2.Select_All_Invoices("")
+        Dt = Fix_WhDocType2_.Select_All_Invoices("")
         With Me.cboFix_WhDocType2_ID
             .DataSource = Dt
             .ValueMember = "RowID"
