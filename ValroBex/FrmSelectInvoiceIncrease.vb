@@ -365,7 +365,7 @@ Public Class FrmSelectInvoiceIncrease
 
         CN.Open()
         Dim TR As SqlClient.SqlTransaction = CN.BeginTransaction
-        Dim DC_sepidar As New SR_DatabaseLayer.Salesroom.InvoiceIncrease(TR, CN)
+        Dim InvoiceIncrease_ As New SR_DatabaseLayer.Salesroom.InvoiceIncrease(TR, CN)
 
         With ProgressBarItem1
             .Visible = True
@@ -381,7 +381,7 @@ Public Class FrmSelectInvoiceIncrease
             For Each SelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 Dim RowID As Int64 = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(SelectedItem.GetRow.Cells("RowID").Value, -1D))
 
-                If DC_sepidar.Delete_(RowID) = True Then
+                If InvoiceIncrease_.Delete_(RowID) = True Then
                     CountDeleted += 1
                 Else
                     IsError = True
@@ -413,7 +413,7 @@ Public Class FrmSelectInvoiceIncrease
             CN.Close()
             CN.Dispose()
             TR.Dispose()
-            DC_sepidar = Nothing
+            InvoiceIncrease_ = Nothing
             ProgressBarItem1.Visible = False
         End Try
 
