@@ -242,8 +242,8 @@ Public Class FrmSelectServices
 
             Set_current_RowID()
 
-            Dim Customer_DL As New SR_DatabaseLayer.Salesroom.Good
-            dt_ = Customer_DL.Select_All(cboIsActive_Service.SelectedIndex, SR_Common.Enums.Fix_GoodType.Service, WhereCondition_)
+            Dim Good_ As New SR_DatabaseLayer.Salesroom.Good
+            dt_ = Good_.Select_All(cboIsActive_Service.SelectedIndex, SR_Common.Enums.Fix_GoodType.Service, WhereCondition_)
 
             GridEX1.DataSource = dt_
             SetFastReportDataTable()
