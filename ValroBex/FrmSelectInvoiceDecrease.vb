@@ -353,7 +353,7 @@ Public Class FrmSelectInvoiceDecrease
         ' while it is shown.
         cn.Open()
         Dim Trn As SqlClient.SqlTransaction = cn.BeginTransaction()
-        Dim myFinance As New Salesroom.InvoiceDecrease(Trn, cn)
+        Dim InvoiceDecrease_ As New Salesroom.InvoiceDecrease(Trn, cn)
         '
         ProgressBarItem1.Visible = True
         ProgressBarItem1.Maximum = GridEX1.SelectedItems.Count
@@ -369,7 +369,7 @@ Public Class FrmSelectInvoiceDecrease
                 Dim RowID_ As Int64 = CLng(AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
                 ' A True result counts one deleted row. False stops the loop and moves the grid to
                 ' the row that failed.
-                If myFinance.Delete_(RowID_) Then
+                If InvoiceDecrease_.Delete_(RowID_) Then
                     ErrorCount += 1
                 Else
                     ErrCheck = True
@@ -405,7 +405,7 @@ Public Class FrmSelectInvoiceDecrease
             cn.Close()
             cn.Dispose()
             Trn.Dispose()
-            myFinance = Nothing
+            InvoiceDecrease_ = Nothing
             '
             ProgressBarItem1.Visible = False
             End Try
