@@ -347,7 +347,7 @@ Public Class FrmSelectInvoiceDecrease
         If GridEX1.SelectedItems.Count = 0 Then Exit Sub
         '
         Dim cn As New SqlClient.SqlConnection(PublicVariables.CnString)
-        Dim ErrorCount As Integer = 0
+        Dim DeletedCount As Integer = 0
         Dim ErrCheck As Boolean = False
         ' The connection and transaction are open before the confirmation prompt and stay open
         ' while it is shown.
@@ -370,7 +370,7 @@ Public Class FrmSelectInvoiceDecrease
                 ' A True result counts one deleted row. False stops the loop and moves the grid to
                 ' the row that failed.
                 If InvoiceDecrease_.Delete_(RowID_) Then
-                    ErrorCount += 1
+                    DeletedCount += 1
                 Else
                     ErrCheck = True
                     GridEX1.MoveTo(row.GetRow)
@@ -393,8 +393,8 @@ Public Class FrmSelectInvoiceDecrease
             Try
             If ErrCheck = False Then
                 Trn.Commit()
-                If ErrorCount > 0 Then
-                    Msg.Info("تعداد " + ErrorCount.ToString() + " رکورد حذف گردید ", "توجه")
+                If DeletedCount > 0 Then
+                    Msg.Info("تعداد " + DeletedCount.ToString() + " رکورد حذف گردید ", "توجه")
                     Fill_Grid()
                 End If
             Else
