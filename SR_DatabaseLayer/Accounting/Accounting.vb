@@ -95,11 +95,11 @@ Namespace Accounting
         Public Function Invoice(ByVal WhDocH_ID As Long) As Boolean
             Try
                 Dim H As DataRow = Table("SELECT * FROM WhDocH WHERE RowID = @ID", "@ID", WhDocH_ID).Rows(0)
-                Dim T As Integer = Array.IndexOf(New Integer() {0, 1, 21, 22, 2}, CInt(H("Fix_WhDocType2_ID")))
+                Dim T As Integer = Array.IndexOf(New Integer() {SR_Common.Enums.Fix_WhDocType2.None, SR_Common.Enums.Fix_WhDocType2.Purchase, SR_Common.Enums.Fix_WhDocType2.Sale, SR_Common.Enums.Fix_WhDocType2.PurchaseReturn, SR_Common.Enums.Fix_WhDocType2.SaleReturn}, CInt(H("Fix_WhDocType2_ID")))
                 If T < 1 Then Return True
                 Dim Desc As String = "فاکتور شماره " & H("DocNo").ToString()
                 Dim D As Long = NewDoc(T, WhDocH_ID, H("FDate"), Desc)
-                Dim Person As Object = H("Person_ID"), Paid As Boolean = (T = 1 OrElse T = 4)
+                Dim Person As Object = H("Person_ID"), Paid As Boolean = (T = SR_Common.Enums.Fix_DocHType.DocH_AccDoc_Faktor_Kharid OrElse T = SR_Common.Enums.Fix_DocHType.DocH_AccDoc_Faktor_Masraf_Daxeli_Record)
                 Dim Cards As DataTable = Table("SELECT BankAccount_ID, SettlePrice FROM WhDocHBankAccount WHERE WhDocH_ID = @ID", "@ID", WhDocH_ID)
                 If Paid Then
                     Pair(D, CInt(Choose(T, 6, 7, 8, 9)), 0, Nothing, 5, 1, Person, CDec(H("PayablePrice")), Desc)
@@ -144,7 +144,7 @@ Namespace Accounting
                 Dim Desc As String = "تغییر وضعیت چک شماره " & R("PageSerial").ToString()
                 Dim Type As Integer = CInt(Choose(Kind, 2, 3, 1, 1))
                 Dim ID As Object = R(CStr(Choose(Kind, "Coffer_ID", "BankAccount_ID", "Person_ID", "H_Person_ID")))
-                Pair(NewDoc(If(Kind <= 2, 8, 5), ChequeRecD_ID, R("FDate"), Desc), Acc1(Type), Type, ID, 3, 0, Nothing, CDec(R("ChequePrice")), Desc)
+                Pair(NewDoc(If(Kind <= 2, SR_Common.Enums.Fix_DocHType.Get_ChequeRec_PaidStatuseReocord, SR_Common.Enums.Fix_DocHType.ChequeRec), ChequeRecD_ID, R("FDate"), Desc), Acc1(Type), Type, ID, 3, 0, Nothing, CDec(R("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequeRec")
@@ -182,7 +182,7 @@ Namespace Accounting
                 Dim R As DataRow = Table("SELECT D.Person_ID, D.FDate, H.Person_ID AS H_Person_ID, H.ChequePrice, H.PageSerial FROM ChequeRecD D INNER JOIN ChequeRecH H ON H.RowID = D.ChequeRecH_ID WHERE D.RowID = @ID",
                                          "@ID", ChequeRecD_ID).Rows(0)
                 Dim Desc As String = "تغییر وضعیت چک شماره " & R("PageSerial").ToString()
-                Pair(NewDoc(5, ChequeRecD_ID, R("FDate"), Desc), 5, 1, R("H_Person_ID"), 5, 1, R("Person_ID"), CDec(R("ChequePrice")), Desc)
+                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequeRec, ChequeRecD_ID, R("FDate"), Desc), 5, 1, R("H_Person_ID"), 5, 1, R("Person_ID"), CDec(R("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequeRec_7")
@@ -194,7 +194,7 @@ Namespace Accounting
             Try
                 Dim H As DataRow = Table("SELECT H.*, BP.PageSerial FROM ChequePayH H LEFT JOIN ChequeBookPage BP ON BP.RowID = H.ChequeBookPage_ID WHERE H.RowID = @ID", "@ID", ChequePayH_ID).Rows(0)
                 Dim Desc As String = "پرداخت چک شماره " & H("PageSerial").ToString()
-                Pair(NewDoc(6, ChequePayH_ID, H("FDate1"), Desc), 5, 1, H("Person_ID"), 4, 0, Nothing, CDec(H("ChequePrice")), Desc)
+                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequePayH, ChequePayH_ID, H("FDate1"), Desc), 5, 1, H("Person_ID"), 4, 0, Nothing, CDec(H("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequePay_1")
@@ -208,7 +208,7 @@ Namespace Accounting
                                          " LEFT JOIN ChequeBookPage BP ON BP.RowID = H.ChequeBookPage_ID LEFT JOIN ChequeBook CB ON CB.RowID = BP.ChequeBook_ID WHERE D.RowID = @ID",
                                          "@ID", ChequePayD_ID).Rows(0)
                 Dim Desc As String = "پاس شدن چک شماره " & R("PageSerial").ToString()
-                Pair(NewDoc(6, ChequePayD_ID, R("FDate"), Desc), 4, 0, Nothing, 2, 3, R("BankAccount_ID"), CDec(R("ChequePrice")), Desc)
+                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequePayH, ChequePayD_ID, R("FDate"), Desc), 4, 0, Nothing, 2, 3, R("BankAccount_ID"), CDec(R("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequePay_2")
@@ -222,7 +222,7 @@ Namespace Accounting
                                          "@ID", SimpleDoc_ID).Rows(0)
                 Dim Desc As String = R("TypeName").ToString() & " شماره " & R("DocNo").ToString()
                 Dim T1 As Integer = CInt(R("Debtor_Fix_Acc2Type_ID")), T2 As Integer = CInt(R("Creditor_Fix_Acc2Type_ID"))
-                Pair(NewDoc(7, SimpleDoc_ID, R("FDate"), Desc), Acc1(T1), T1, R("AccID_Debtor"), Acc1(T2), T2, R("AccID_Creditor"), CDec(R("DocPrice")), Desc)
+                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.SimpleDoc, SimpleDoc_ID, R("FDate"), Desc), Acc1(T1), T1, R("AccID_Debtor"), Acc1(T2), T2, R("AccID_Creditor"), CDec(R("DocPrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.SimpleDoc")
