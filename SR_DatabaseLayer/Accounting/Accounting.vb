@@ -68,7 +68,7 @@ Namespace Accounting
 
         ''' <summary>The first-level account of a second-level account type (person, coffer, bank account, expense type).</summary>
         Private Shared Function Acc1(ByVal Fix_Acc2Type_ID As Integer) As Integer
-            Return CInt(Choose(Fix_Acc2Type_ID, 5, 1, 2, 10))
+            Return CInt(Choose(Fix_Acc2Type_ID, 5, SR_Common.Enums.Fix_Acc1.COFFERS, SR_Common.Enums.Fix_Acc1.BANK_ACCOUNTS, 10))
         End Function
 
         Private Function NewDoc(ByVal Fix_DocHType_ID As Integer, ByVal RelateRowID As Long, ByVal FDate As Object, ByVal RowDesc As String) As Long
@@ -102,16 +102,16 @@ Namespace Accounting
                 Dim Person As Object = H("Person_ID"), Paid As Boolean = (T = SR_Common.Enums.Fix_DocHType.DocH_AccDoc_Faktor_Kharid OrElse T = SR_Common.Enums.Fix_DocHType.DocH_AccDoc_Faktor_Masraf_Daxeli_Record)
                 Dim Cards As DataTable = Table("SELECT BankAccount_ID, SettlePrice FROM WhDocHBankAccount WHERE WhDocH_ID = @ID", "@ID", WhDocH_ID)
                 If Paid Then
-                    Pair(D, CInt(Choose(T, 6, 7, 8, 9)), 0, Nothing, 5, 1, Person, CDec(H("PayablePrice")), Desc)
-                    Pair(D, 5, 1, Person, 1, 2, H("Coffer_ID"), CDec(H("SettlePrice")), Desc)
+                    Pair(D, CInt(Choose(T, 6, SR_Common.Enums.Fix_Acc1.SALE, 8, 9)), 0, Nothing, 5, SR_Common.Enums.Fix_Acc2Type.Person, Person, CDec(H("PayablePrice")), Desc)
+                    Pair(D, 5, SR_Common.Enums.Fix_Acc2Type.Person, Person, SR_Common.Enums.Fix_Acc1.COFFERS, SR_Common.Enums.Fix_Acc2Type.Coffer, H("Coffer_ID"), CDec(H("SettlePrice")), Desc)
                     For Each C As DataRow In Cards.Rows
-                        Pair(D, 5, 1, Person, 2, 3, C("BankAccount_ID"), CDec(C("SettlePrice")), Desc)
+                        Pair(D, 5, SR_Common.Enums.Fix_Acc2Type.Person, Person, SR_Common.Enums.Fix_Acc1.BANK_ACCOUNTS, SR_Common.Enums.Fix_Acc2Type.BankAccount, C("BankAccount_ID"), CDec(C("SettlePrice")), Desc)
                     Next
                 Else
-                    Pair(D, 5, 1, Person, CInt(Choose(T, 6, 7, 8, 9)), 0, Nothing, CDec(H("PayablePrice")), Desc)
-                    Pair(D, 1, 2, H("Coffer_ID"), 5, 1, Person, CDec(H("SettlePrice")), Desc)
+                    Pair(D, 5, SR_Common.Enums.Fix_Acc2Type.Person, Person, CInt(Choose(T, 6, SR_Common.Enums.Fix_Acc1.SALE, 8, 9)), 0, Nothing, CDec(H("PayablePrice")), Desc)
+                    Pair(D, SR_Common.Enums.Fix_Acc1.COFFERS, SR_Common.Enums.Fix_Acc2Type.Coffer, H("Coffer_ID"), 5, SR_Common.Enums.Fix_Acc2Type.Person, Person, CDec(H("SettlePrice")), Desc)
                     For Each C As DataRow In Cards.Rows
-                        Pair(D, 2, 3, C("BankAccount_ID"), 5, 1, Person, CDec(C("SettlePrice")), Desc)
+                        Pair(D, SR_Common.Enums.Fix_Acc1.BANK_ACCOUNTS, SR_Common.Enums.Fix_Acc2Type.BankAccount, C("BankAccount_ID"), 5, SR_Common.Enums.Fix_Acc2Type.Person, Person, CDec(C("SettlePrice")), Desc)
                     Next
                 End If
                 Return True
@@ -125,7 +125,7 @@ Namespace Accounting
             Try
                 Dim H As DataRow = Table("SELECT * FROM ChequeRecH WHERE RowID = @ID", "@ID", ChequeRecH_ID).Rows(0)
                 Dim Desc As String = "دریافت چک شماره " & H("PageSerial").ToString()
-                Pair(NewDoc(10, ChequeRecH_ID, H("FDate1"), Desc), 3, 0, Nothing, 5, 1, H("Person_ID"), CDec(H("ChequePrice")), Desc)
+                Pair(NewDoc(10, ChequeRecH_ID, H("FDate1"), Desc), SR_Common.Enums.Fix_Acc1.CHECK_RECIVE, 0, Nothing, 5, SR_Common.Enums.Fix_Acc2Type.Person, H("Person_ID"), CDec(H("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequeRec_1")
@@ -142,9 +142,9 @@ Namespace Accounting
                 Dim R As DataRow = Table("SELECT D.*, H.Person_ID AS H_Person_ID, H.ChequePrice, H.PageSerial FROM ChequeRecD D INNER JOIN ChequeRecH H ON H.RowID = D.ChequeRecH_ID WHERE D.RowID = @ID",
                                          "@ID", ChequeRecD_ID).Rows(0)
                 Dim Desc As String = "تغییر وضعیت چک شماره " & R("PageSerial").ToString()
-                Dim Type As Integer = CInt(Choose(Kind, 2, 3, 1, 1))
+                Dim Type As Integer = CInt(Choose(Kind, SR_Common.Enums.Fix_Acc2Type.Coffer, SR_Common.Enums.Fix_Acc2Type.BankAccount, SR_Common.Enums.Fix_Acc2Type.Person, SR_Common.Enums.Fix_Acc2Type.Person))
                 Dim ID As Object = R(CStr(Choose(Kind, "Coffer_ID", "BankAccount_ID", "Person_ID", "H_Person_ID")))
-                Pair(NewDoc(If(Kind <= 2, SR_Common.Enums.Fix_DocHType.Get_ChequeRec_PaidStatuseReocord, SR_Common.Enums.Fix_DocHType.ChequeRec), ChequeRecD_ID, R("FDate"), Desc), Acc1(Type), Type, ID, 3, 0, Nothing, CDec(R("ChequePrice")), Desc)
+                Pair(NewDoc(If(Kind <= 2, SR_Common.Enums.Fix_DocHType.Get_ChequeRec_PaidStatuseReocord, SR_Common.Enums.Fix_DocHType.ChequeRec), ChequeRecD_ID, R("FDate"), Desc), Acc1(Type), Type, ID, SR_Common.Enums.Fix_Acc1.CHECK_RECIVE, 0, Nothing, CDec(R("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequeRec")
@@ -182,7 +182,7 @@ Namespace Accounting
                 Dim R As DataRow = Table("SELECT D.Person_ID, D.FDate, H.Person_ID AS H_Person_ID, H.ChequePrice, H.PageSerial FROM ChequeRecD D INNER JOIN ChequeRecH H ON H.RowID = D.ChequeRecH_ID WHERE D.RowID = @ID",
                                          "@ID", ChequeRecD_ID).Rows(0)
                 Dim Desc As String = "تغییر وضعیت چک شماره " & R("PageSerial").ToString()
-                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequeRec, ChequeRecD_ID, R("FDate"), Desc), 5, 1, R("H_Person_ID"), 5, 1, R("Person_ID"), CDec(R("ChequePrice")), Desc)
+                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequeRec, ChequeRecD_ID, R("FDate"), Desc), 5, SR_Common.Enums.Fix_Acc2Type.Person, R("H_Person_ID"), 5, SR_Common.Enums.Fix_Acc2Type.Person, R("Person_ID"), CDec(R("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequeRec_7")
@@ -194,7 +194,7 @@ Namespace Accounting
             Try
                 Dim H As DataRow = Table("SELECT H.*, BP.PageSerial FROM ChequePayH H LEFT JOIN ChequeBookPage BP ON BP.RowID = H.ChequeBookPage_ID WHERE H.RowID = @ID", "@ID", ChequePayH_ID).Rows(0)
                 Dim Desc As String = "پرداخت چک شماره " & H("PageSerial").ToString()
-                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequePayH, ChequePayH_ID, H("FDate1"), Desc), 5, 1, H("Person_ID"), 4, 0, Nothing, CDec(H("ChequePrice")), Desc)
+                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequePayH, ChequePayH_ID, H("FDate1"), Desc), 5, SR_Common.Enums.Fix_Acc2Type.Person, H("Person_ID"), 4, 0, Nothing, CDec(H("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequePay_1")
@@ -208,7 +208,7 @@ Namespace Accounting
                                          " LEFT JOIN ChequeBookPage BP ON BP.RowID = H.ChequeBookPage_ID LEFT JOIN ChequeBook CB ON CB.RowID = BP.ChequeBook_ID WHERE D.RowID = @ID",
                                          "@ID", ChequePayD_ID).Rows(0)
                 Dim Desc As String = "پاس شدن چک شماره " & R("PageSerial").ToString()
-                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequePayH, ChequePayD_ID, R("FDate"), Desc), 4, 0, Nothing, 2, 3, R("BankAccount_ID"), CDec(R("ChequePrice")), Desc)
+                Pair(NewDoc(SR_Common.Enums.Fix_DocHType.ChequePayH, ChequePayD_ID, R("FDate"), Desc), 4, 0, Nothing, SR_Common.Enums.Fix_Acc1.BANK_ACCOUNTS, SR_Common.Enums.Fix_Acc2Type.BankAccount, R("BankAccount_ID"), CDec(R("ChequePrice")), Desc)
                 Return True
             Catch
                 Return Fail("AutoDoc.ChequePay_2")
@@ -238,9 +238,9 @@ Namespace Accounting
                 Dim FDate As Object = If(IsDBNull(R("FDate")) OrElse R("FDate").ToString() = "", FDateNow(), R("FDate"))
                 Dim D As Long = NewDoc(9, Person_ID, FDate, "مانده اول دوره " & R("RowName").ToString())
                 If Kind = 1 Then
-                    Pair(D, 5, 1, Person_ID, 11, 0, Nothing, CDec(R("RemainderTot")), "")
+                    Pair(D, 5, SR_Common.Enums.Fix_Acc2Type.Person, Person_ID, 11, 0, Nothing, CDec(R("RemainderTot")), "")
                 Else
-                    Pair(D, 11, 0, Nothing, 5, 1, Person_ID, CDec(R("RemainderTot")), "")
+                    Pair(D, 11, 0, Nothing, 5, SR_Common.Enums.Fix_Acc2Type.Person, Person_ID, CDec(R("RemainderTot")), "")
                 End If
                 Return True
             Catch
