@@ -79,8 +79,8 @@ Public Module DatabaseHelper
     ''' <summary>The IsActive filter of the list windows: 0 active rows, 1 inactive rows, else all.</summary>
     Public Function IsActiveCondition(ByVal IsActive As Integer, Optional ByVal Prefix As String = "") As String
         Select Case IsActive
-            Case 0 : Return "(" & Prefix & "IsActive = 1)"
-            Case 1 : Return "(" & Prefix & "IsActive = 0)"
+            Case Enums.IsActive.Active : Return "(" & Prefix & "IsActive = 1)"
+            Case Enums.IsActive.InActive : Return "(" & Prefix & "IsActive = 0)"
             Case Else : Return "(1 = 1)"
         End Select
     End Function
