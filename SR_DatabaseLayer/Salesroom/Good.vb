@@ -41,7 +41,7 @@ Namespace Salesroom
 
         ''' <summary>The rows of one good type: 1 goods, 2 services; other values (all but services, products) every type but services.</summary>
         Friend Shared Function GoodTypeCondition(ByVal Fix_GoodType_ID As Integer) As String
-            If Fix_GoodType_ID = 1 OrElse Fix_GoodType_ID = 2 Then Return "(Fix_GoodType_ID = " & Fix_GoodType_ID & ")"
+            If Fix_GoodType_ID = Enums.Fix_GoodType.Kala OrElse Fix_GoodType_ID = Enums.Fix_GoodType.Service Then Return "(Fix_GoodType_ID = " & Fix_GoodType_ID & ")"
             Return "(Fix_GoodType_ID <> 2)"
         End Function
 
