@@ -49,7 +49,7 @@ Public Class DataLayer1Tests
         Return Dt.Rows(0)(Column)
     End Function
 
-    ''' <summary>V1: the seeded administrator logs in with admin / admin; a wrong password or an unknown name finds nobody; a changed password works at once.</summary>
+    ''' <summary>The seeded administrator logs in with admin / admin; a wrong password or an unknown name finds nobody; a changed password works at once.</summary>
     <Fact>
     Public Sub LoginFindsTheUserOnlyWithHisPassword()
         Dim U As New Security.UserInfo
@@ -66,7 +66,7 @@ Public Class DataLayer1Tests
         Assert.Equal(1L, U.Get_RowID("admin", "s3cret"))
     End Sub
 
-    ''' <summary>V64, V65, V1: a new user with his settings row and a role; he may use only the access codes his active roles hold.</summary>
+    ''' <summary>A new user with his settings row and a role; he may use only the access codes his active roles hold.</summary>
     <Fact>
     Public Sub UserMayUseWhatHisRolesHold()
         Dim UserGuid = Functions.Get_UniqueIdentifier(), RoleGuid = Functions.Get_UniqueIdentifier()
@@ -101,7 +101,7 @@ Public Class DataLayer1Tests
         Assert.Equal(0, New Security.UserInfo().Select_All(All, "AND (RowID = " & UserID & ")").Rows.Count)
     End Sub
 
-    ''' <summary>V6 and the other named lists (V3, V7, V12, V13, V16, V17, V18): insert in a transaction, the list's active / inactive / all filter and its where clause, unique names, update, delete.</summary>
+    ''' <summary>Measure units and the other named lists: insert in a transaction, the list's active / inactive / all filter and its where clause, unique names, update, delete.</summary>
     <Fact>
     Public Sub NamedListsInsertFilterUpdateDelete()
         Assert.True(InTransaction(Function(Tr, Cn) New MeasureUnit(Tr, Cn).Insert_("کارتن", "") AndAlso New MeasureUnit(Tr, Cn).Insert_("بسته", "ده عددی")))
@@ -126,7 +126,7 @@ Public Class DataLayer1Tests
         Assert.Equal(9D, CDec(Value(New TaxGroupGood().Select_All(All, ""), "TaxPercent")))
     End Sub
 
-    ''' <summary>V2: a person with his category's and discount group's names, the next free code, his picture, and the lookup by code.</summary>
+    ''' <summary>A person with his category's and discount group's names, the next free code, his picture, and the lookup by code.</summary>
     <Fact>
     Public Sub PersonInsertSelectUpdateDelete()
         Assert.True(New PersonCategory().Insert_("همکاران", ""))
@@ -155,7 +155,7 @@ Public Class DataLayer1Tests
         Assert.Equal(-1L, P.Get_RowID("1"))
     End Sub
 
-    ''' <summary>V2: a person deleted (as his list deletes, in a transaction) takes the accounting document of his opening remainder with him.</summary>
+    ''' <summary>A person deleted (as his list deletes, in a transaction) takes the accounting document of his opening remainder with him.</summary>
     <Fact>
     Public Sub PersonDeletedTakesHisOpeningRemainderDocument()
         Assert.True(New Person().Insert_(1, RowCode:="1", RowName:="علی", RemainderTot:=1000D))
@@ -166,7 +166,7 @@ Public Class DataLayer1Tests
         Assert.Equal(0, CInt(DatabaseHelper.ExecuteScalar(Nothing, Nothing, "SELECT (SELECT COUNT(*) FROM DocH) + (SELECT COUNT(*) FROM DocD)")))
     End Sub
 
-    ''' <summary>V4, V9: a good with its codes, a packaging unit with its own price, and a product made from it; found by any of its codes.</summary>
+    ''' <summary>A good with its codes, a packaging unit with its own price, and a product made from it; found by any of its codes.</summary>
     <Fact>
     Public Sub GoodWithUnitsCodesAndFormula()
         Dim G As New Good
@@ -217,7 +217,7 @@ Public Class DataLayer1Tests
         Assert.Equal(0, Units.Select_All(Sugar, All, "").Rows.Count)
     End Sub
 
-    ''' <summary>V5: the category tree: children of a parent (-1 the top level), their count and the next code under a parent.</summary>
+    ''' <summary>The category tree: children of a parent (-1 the top level), their count and the next code under a parent.</summary>
     <Fact>
     Public Sub GoodCategoryTree()
         Dim C As New GoodCategory
@@ -235,7 +235,7 @@ Public Class DataLayer1Tests
         Assert.Equal(1, C.Get_CountChilds(Food, Active))
     End Sub
 
-    ''' <summary>V10, V11: a cheque book makes its pages; a void page or one a cheque used is not offered again.</summary>
+    ''' <summary>A cheque book makes its pages; a void page or one a cheque used is not offered again.</summary>
     <Fact>
     Public Sub ChequeBookPagesInUse()
         Assert.True(New BankAccount().Insert_("100", "ملی", False, ""))
@@ -258,7 +258,7 @@ Public Class DataLayer1Tests
         Assert.Equal(0, Pages.Select_All(BookID, "").Rows.Count)
     End Sub
 
-    ''' <summary>V61, V62: the settings saved are what the program loads into PublicVariables at login.</summary>
+    ''' <summary>The settings saved are what the program loads into PublicVariables at login.</summary>
     <Fact>
     Public Sub SettingsSavedAreLoaded()
         Assert.True(New General.AppSettings().Update_("فروشگاه", "", 2D, 9D, False, True, True, 1, True, False, 3, 4, False, False, True, False, True, False, False))
@@ -274,7 +274,7 @@ Public Class DataLayer1Tests
         Assert.Equal("فروشگاه", Value(New General.AppSettings().Select_By_RowID(), "InvoiceHeader"))
     End Sub
 
-    ''' <summary>V19, V66: a designed layout is stored and read back; fixed records are edited only with their access code.</summary>
+    ''' <summary>A designed layout is stored and read back; fixed records are edited only with their access code.</summary>
     <Fact>
     Public Sub ReportLayoutsAndFixedRecords()
         Dim R As New General.Fix_Reports

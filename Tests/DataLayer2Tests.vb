@@ -81,7 +81,7 @@ Public Class DataLayer2Tests
         Return String.Join(",", Dt.Rows.Cast(Of DataRow).Select(Function(R) CDec(R(Column)).ToString("0.##")))
     End Function
 
-    ''' <summary>V20 and V21: the two invoices leave 7 of A and 3 of B; the purchase posts purchases against the person, the sale the person against sales and the cash against the person.</summary>
+    ''' <summary>The two invoices leave 7 of A and 3 of B; the purchase posts purchases against the person, the sale the person against sales and the cash against the person.</summary>
     <Fact>
     Public Sub InvoicesMoveStockAndPostTheirDocuments()
         Assert.Equal(7D, Functions.Get_Stock(GoodA, Warehouse))
@@ -103,7 +103,7 @@ Public Class DataLayer2Tests
         Assert.Equal(0D, Functions.Get_LastRemainderAcc2(Enums.Fix_Acc2Type.Coffer, Coffer, Enums.RemainderType.Debtor))
     End Sub
 
-    ''' <summary>V23: a sale return paid in cash is checked against the coffer inside its own save (FrmNewWhDoc): 2000 paid from the 1050 the sale left shows -950, and the rolled-back save leaves 1050.</summary>
+    ''' <summary>A sale return paid in cash is checked against the coffer inside its own save (FrmNewWhDoc): 2000 paid from the 1050 the sale left shows -950, and the rolled-back save leaves 1050.</summary>
     <Fact>
     Public Sub SaleReturnPaidBeyondTheCofferShowsNegativeInsideTheSave()
         Using Cn = OpenConnection()
@@ -117,7 +117,7 @@ Public Class DataLayer2Tests
         Assert.Equal(1050D, Functions.Get_LastRemainderAcc2(Enums.Fix_Acc2Type.Coffer, Coffer, Enums.RemainderType.Creditor))
     End Sub
 
-    ''' <summary>V32: a cheque of 500 received from the person, then cashed into the coffer (FrmNewChequeRecD_1's steps); undoing the change puts it back in hand.</summary>
+    ''' <summary>A cheque of 500 received from the person, then cashed into the coffer (FrmNewChequeRecD_1's steps); undoing the change puts it back in hand.</summary>
     <Fact>
     Public Sub ChequeReceivedIsCashedThroughItsStatusChange()
         Dim H As Long
@@ -158,7 +158,7 @@ Public Class DataLayer2Tests
         Assert.Equal(500D, Functions.Get_LastRemainderAcc1(Enums.Fix_Acc1.CHECK_RECIVE, Enums.RemainderType.Debtor))
     End Sub
 
-    ''' <summary>V37–V60: the report queries on the two invoices, against sums worked out by hand.</summary>
+    ''' <summary>The report queries on the two invoices, against sums worked out by hand.</summary>
     <Fact>
     Public Sub ReportsAddUpTheInvoices()
         Dim R As New Reports

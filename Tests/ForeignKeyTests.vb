@@ -35,7 +35,7 @@ Public Class ForeignKeyTests
     End Function
 
     ''' <summary>
-    ''' V12 coffers: the coffer the administrator's settings name (the seed one) is refused with the
+    ''' Coffers: the coffer the administrator's settings name (the seed one) is refused with the
     ''' message and stays; a new coffer nothing uses is deleted.
     ''' </summary>
     <Fact>
@@ -59,7 +59,7 @@ Public Class ForeignKeyTests
     End Sub
 
     ''' <summary>
-    ''' V4 goods: a good an invoice line uses is refused, and the measure units the data layer
+    ''' Goods: a good an invoice line uses is refused, and the measure units the data layer
     ''' deleted before it come back with the list's rollback. Once the invoice is deleted (its lines
     ''' before its header) the good goes, its units with it.
     ''' </summary>

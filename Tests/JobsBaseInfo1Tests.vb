@@ -2,7 +2,7 @@ Imports Xunit
 Imports SR_Common
 
 ''' <summary>
-''' Base information lists V2 to V10: each list window with its FrmNew… form, as the user drives
+''' Base information lists, persons to bank accounts: each list window with its FrmNew… form, as the user drives
 ''' them (the grid toolbar's new / edit / view / delete, the form's save buttons, the where
 ''' builder), on a database of their own.
 ''' </summary>
@@ -119,7 +119,7 @@ Public Class JobsBaseInfo1Tests
     End Sub
 
     ''' <summary>
-    ''' V2 persons: a person's type comes back into the edit form as saved, and a person with no
+    ''' Persons: a person's type comes back into the edit form as saved, and a person with no
     ''' opening remainder is saved with the remainder type that says so.
     ''' </summary>
     <Fact>
@@ -137,7 +137,7 @@ Public Class JobsBaseInfo1Tests
             End Sub)
     End Sub
 
-    ''' <summary>V2 persons: after save-and-new of a debtor, the next person, with no balance, is saved as having no remainder.</summary>
+    ''' <summary>Persons: after save-and-new of a debtor, the next person, with no balance, is saved as having no remainder.</summary>
     <Fact>
     Public Sub PersonAfterADebtorSavedAndNewHasNoRemainder()
         Using S As New ValroBex.FrmSelectPerson
@@ -155,38 +155,38 @@ Public Class JobsBaseInfo1Tests
         Assert.Equal({1, CInt(Enums.Fix_PersonRemainderType.PersonOE)}, Saved.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))))
     End Sub
 
-    ''' <summary>V3 person categories.</summary>
+    ''' <summary>Person categories.</summary>
     <Fact>
     Public Sub PersonCategoriesRound()
         Round(Of ValroBex.FrmSelectPersonCategory, ValroBex.FrmNewPersonCategory)(Nothing)
     End Sub
 
-    ''' <summary>V6 measure units.</summary>
+    ''' <summary>Measure units.</summary>
     <Fact>
     Public Sub MeasureUnitsRound()
         Round(Of ValroBex.FrmSelectMeasureUnit, ValroBex.FrmNewMeasureUnit)(Nothing)
     End Sub
 
-    ''' <summary>V7 warehouses.</summary>
+    ''' <summary>Warehouses.</summary>
     <Fact>
     Public Sub WarehousesRound()
         Round(Of ValroBex.FrmSelectWarehouse, ValroBex.FrmNewWarehouse)(Nothing)
     End Sub
 
-    ''' <summary>V8 services.</summary>
+    ''' <summary>Services.</summary>
     <Fact>
     Public Sub ServicesRound()
         Round(Of ValroBex.FrmSelectServices, ValroBex.FrmNewServices)(Sub(F) SetText(F, "txtRowCode", "501"))
     End Sub
 
-    ''' <summary>V10 bank accounts.</summary>
+    ''' <summary>Bank accounts.</summary>
     <Fact>
     Public Sub BankAccountsRound()
         Round(Of ValroBex.FrmSelectBankAccount, ValroBex.FrmNewBankAccount)(Sub(F) SetText(F, "txtRowCode", "4455"))
     End Sub
 
     ''' <summary>
-    ''' V4 goods: a good saved with its Iran code beside its barcode, found in the list, then a
+    ''' Goods: a good saved with its Iran code beside its barcode, found in the list, then a
     ''' second measure unit (a box of ten) given to it through the good's measure-unit list, whose
     ''' unit picker (in English) shows its select button apart from its clear button, and whose
     ''' pick list shows its select and exit buttons.
@@ -240,7 +240,7 @@ Public Class JobsBaseInfo1Tests
     End Sub
 
     ''' <summary>
-    ''' V5 good categories, the tree: a category under another shows under it, and the tree's
+    ''' Good categories, the tree: a category under another shows under it, and the tree's
     ''' command opens the list of the chosen category's children.
     ''' </summary>
     <Fact>
@@ -263,7 +263,7 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
-    ''' <summary>V5 good categories: new from a category's list of children makes a child of it.</summary>
+    ''' <summary>Good categories: new from a category's list of children makes a child of it.</summary>
     <Fact>
     Public Sub GoodCategoryMadeFromTheChildrenListIsAChild()
         Dim C As New SR_DatabaseLayer.Salesroom.GoodCategory
@@ -281,7 +281,7 @@ Public Class JobsBaseInfo1Tests
     End Sub
 
     ''' <summary>
-    ''' V9 production formulas: a product's formula entered through the products list (new opens
+    ''' Production formulas: a product's formula entered through the products list (new opens
     ''' the product's formula list, whose new takes a primary good and its amount) makes it a
     ''' product in that list; deleting the product there takes its formula away.
     ''' </summary>
@@ -355,7 +355,7 @@ Public Class JobsBaseInfo1Tests
         Assert.Equal(1, Units())
     End Sub
 
-    ''' <summary>V7: a warehouse made inactive in its edit form leaves the list of active ones and shows among the inactive.</summary>
+    ''' <summary>A warehouse made inactive in its edit form leaves the list of active ones and shows among the inactive.</summary>
     <Fact>
     Public Sub WarehouseMadeInactiveMovesToTheInactiveList()
         Using S As New ValroBex.FrmSelectWarehouse
@@ -377,7 +377,7 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
-    ''' <summary>V6: the measure unit the system defines is not deleted; the user is told so.</summary>
+    ''' <summary>The measure unit the system defines is not deleted; the user is told so.</summary>
     <Fact>
     Public Sub MeasureUnitOfTheSystemIsNotDeleted()
         Using S As New ValroBex.FrmSelectMeasureUnit
@@ -389,7 +389,7 @@ Public Class JobsBaseInfo1Tests
         End Using
     End Sub
 
-    ''' <summary>V5 good categories (the list).</summary>
+    ''' <summary>Good categories (the list).</summary>
     <Fact>
     Public Sub GoodCategoriesRound()
         Round(Of ValroBex.FrmSelectGoodCategory, ValroBex.FrmNewGoodCategory)(Sub(F) SetText(F, "txtRowCode", "7"))

@@ -2,7 +2,7 @@ Imports Xunit
 Imports SR_Common
 
 ''' <summary>
-''' Base information lists V11 to V19: each list window with its FrmNew… form, as the user drives
+''' Base information lists, cheque books to fixed reports: each list window with its FrmNew… form, as the user drives
 ''' them (toolbar new / edit / delete, the form's save buttons), on a database of their own.
 ''' </summary>
 <Collection("DataLayer1")>
@@ -118,7 +118,7 @@ Public Class JobsBaseInfo2Tests
     End Function
 
     ''' <summary>
-    ''' V11 cheque books: a new book on a bank account makes one page a serial from its first
+    ''' Cheque books: a new book on a bank account makes one page a serial from its first
     ''' serial; its page list shows them; an edit to the count makes the pages again; a page is
     ''' voided through FrmNewChequeBookPage; the book is deleted.
     ''' </summary>
@@ -166,14 +166,14 @@ Public Class JobsBaseInfo2Tests
         End Using
     End Sub
 
-    ''' <summary>V12 coffers: new, edit, view and delete through FrmNewCoffer.</summary>
+    ''' <summary>Coffers: new, edit, view and delete through FrmNewCoffer.</summary>
     <Fact>
     Public Sub CofferListNewEditDelete()
         Round(Of ValroBex.FrmSelectCoffer, ValroBex.FrmNewCoffer)(Nothing)
     End Sub
 
     ''' <summary>
-    ''' V13 coding systems: the round through FrmNewCodingSystems; a coding system the program
+    ''' Coding systems: the round through FrmNewCodingSystems; a coding system the program
     ''' brought with it is not deleted (its message comes before any confirmation).
     ''' </summary>
     <Fact>
@@ -188,38 +188,38 @@ Public Class JobsBaseInfo2Tests
         End Using
     End Sub
 
-    ''' <summary>V14 discount groups of persons: new (with its percent), edit, view and delete through FrmNewDiscountGroupPerson.</summary>
+    ''' <summary>Discount groups of persons: new (with its percent), edit, view and delete through FrmNewDiscountGroupPerson.</summary>
     <Fact>
     Public Sub DiscountGroupPersonListNewEditDelete()
         Round(Of ValroBex.FrmSelectDiscountGroupPerson, ValroBex.FrmNewDiscountGroupPerson)(Sub(F) SetText(F, "txtDiscountPercent", "12.5"))
     End Sub
 
-    ''' <summary>V14 discount groups of goods: new (with its percent), edit, view and delete through FrmNewDiscountGroupGood.</summary>
+    ''' <summary>Discount groups of goods: new (with its percent), edit, view and delete through FrmNewDiscountGroupGood.</summary>
     <Fact>
     Public Sub DiscountGroupGoodListNewEditDelete()
         Round(Of ValroBex.FrmSelectDiscountGroupGood, ValroBex.FrmNewDiscountGroupGood)(Sub(F) SetText(F, "txtDiscountPercent", "12.5"))
     End Sub
 
-    ''' <summary>V15 tax groups of goods: new (with its percent), edit, view and delete through FrmNewTaxGroupGood.</summary>
+    ''' <summary>Tax groups of goods: new (with its percent), edit, view and delete through FrmNewTaxGroupGood.</summary>
     <Fact>
     Public Sub TaxGroupGoodListNewEditDelete()
         Round(Of ValroBex.FrmSelectTaxGroupGood, ValroBex.FrmNewTaxGroupGood)(Sub(F) SetText(F, "txtTaxPercent", "9"))
     End Sub
 
-    ''' <summary>V16 invoice increase items: new, edit, view and delete through FrmNewInvoiceIncrease.</summary>
+    ''' <summary>Invoice increase items: new, edit, view and delete through FrmNewInvoiceIncrease.</summary>
     <Fact>
     Public Sub InvoiceIncreaseListNewEditDelete()
         Round(Of ValroBex.FrmSelectInvoiceIncrease, ValroBex.FrmNewInvoiceIncrease)(Nothing)
     End Sub
 
-    ''' <summary>V16 invoice decrease items: new, edit, view and delete through FrmNewInvoiceDecrease.</summary>
+    ''' <summary>Invoice decrease items: new, edit, view and delete through FrmNewInvoiceDecrease.</summary>
     <Fact>
     Public Sub InvoiceDecreaseListNewEditDelete()
         Round(Of ValroBex.FrmSelectInvoiceDecrease, ValroBex.FrmNewInvoiceDecrease)(Nothing)
     End Sub
 
     ''' <summary>
-    ''' V17 num-pad categories and goods: the category's round, then a good linked to a key of a
+    ''' Num-pad categories and goods: the category's round, then a good linked to a key of a
     ''' category through its goods list (FrmSelectGoodNumPad, FrmNewGoodNumPad); a good already
     ''' linked is refused a second key.
     ''' </summary>
@@ -253,13 +253,13 @@ Public Class JobsBaseInfo2Tests
         End Using
     End Sub
 
-    ''' <summary>V18 expense types: new, edit, view and delete through FrmNewExpenseType.</summary>
+    ''' <summary>Expense types: new, edit, view and delete through FrmNewExpenseType.</summary>
     <Fact>
     Public Sub ExpenseTypeListNewEditDelete()
         Round(Of ValroBex.FrmSelectExpenseType, ValroBex.FrmNewExpenseType)(Nothing)
     End Sub
     ''' <summary>
-    ''' V19 fixed reports: each report of the list opens in the designer with the data its layout
+    ''' Fixed reports: each report of the list opens in the designer with the data its layout
     ''' expects registered and no error; a layout saved there is read back the next time.
     ''' </summary>
     <Fact>
@@ -326,7 +326,7 @@ Public Class JobsBaseInfo2Tests
     End Sub
 
     ''' <summary>
-    ''' V11's rules: a cheque book's name is unique on its bank account only, so another account
+    ''' The cheque books' rules: a cheque book's name is unique on its bank account only, so another account
     ''' may use it; a book needs an account, and a serial and count that are numbers.
     ''' </summary>
     <Fact>
@@ -360,7 +360,7 @@ Public Class JobsBaseInfo2Tests
     End Sub
 
     ''' <summary>
-    ''' V11 once a cheque has been paid from a book: its serial and count are locked and an edit
+    ''' Cheque books, once a cheque has been paid from a book: its serial and count are locked and an edit
     ''' keeps its pages; the used page is not edited; the book is not deleted.
     ''' </summary>
     <Fact>

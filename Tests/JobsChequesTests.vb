@@ -4,7 +4,7 @@ Imports SR_DatabaseLayer
 Imports ValroBex
 
 ''' <summary>
-''' V31 to V35, the cheques paid and received, the simple receipt / payment documents, the
+''' The cheques paid and received, the simple receipt / payment documents, the
 ''' accounting documents and the due-cheque alarms, through the program's own forms on a new
 ''' database holding a person, a bank account with a cheque book of three pages, and the coffer.
 ''' </summary>
@@ -103,7 +103,7 @@ Public Class JobsChequesTests
     End Function
 
     ''' <summary>
-    ''' V31: a cheque paid entered in FrmNewChequePayH shows in the list of cheques not passed with
+    ''' A cheque paid entered in FrmNewChequePayH shows in the list of cheques not passed with
     ''' its first status and its accounting document; passing it there (FrmNewChequePayD_1) moves
     ''' it to the archive, and the archive's undo of the last operation brings it back.
     ''' </summary>
@@ -130,7 +130,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V31: a cheque paid opened from the list for editing (F2) shows its own cheque book page and
+    ''' A cheque paid opened from the list for editing (F2) shows its own cheque book page and
     ''' saves the new amount with its accounting document.
     ''' </summary>
     <Fact>
@@ -147,7 +147,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V31: several cheques selected in the list (its select-all button) are passed together in
+    ''' Several cheques selected in the list (its select-all button) are passed together in
     ''' FrmNewChequePayD_1_Batch, each with its pass line and accounting document.
     ''' </summary>
     <Fact>
@@ -165,7 +165,7 @@ Public Class JobsChequesTests
         Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM DocH WHERE Fix_DocHType_ID = 6")))
     End Sub
 
-    ''' <summary>V31: in the batch pass, a cheque id not found (the list gives -1 for a row it cannot read) adds no row, and the cheque after it fills its own row and is passed.</summary>
+    ''' <summary>In the batch pass, a cheque id not found (the list gives -1 for a row it cannot read) adds no row, and the cheque after it fills its own row and is passed.</summary>
     <Fact>
     Public Sub BatchPassKeepsTheChequesAfterOneNotFoundInTheirRows()
         Assert.Empty(PayCheque(5001, 1000, Nothing))
@@ -177,7 +177,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V31, V34: a cheque issued after another is passed keeps the pass's accounting document, and
+    ''' A cheque issued after another is passed keeps the pass's accounting document, and
     ''' deleting it from the list takes only its own.
     ''' </summary>
     <Fact>
@@ -194,7 +194,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V31: a cheque paid deleted from the list (answered yes) goes with its status line and its
+    ''' A cheque paid deleted from the list (answered yes) goes with its status line and its
     ''' accounting document, and its cheque book page is offered again; answered no, nothing goes.
     ''' </summary>
     <Fact>
@@ -211,7 +211,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V31 rules: a cheque book page already used is not offered for a second cheque; with the setting
+    ''' The rules of cheques paid: a cheque book page already used is not offered for a second cheque; with the setting
     ''' that keeps bank accounts from going negative, passing a cheque the account cannot cover is
     ''' refused and rolled back; a cheque already passed cannot be passed again.
     ''' </summary>
@@ -237,7 +237,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V32: a cheque received entered in FrmNewChequeRecH shows in the list of cheques not cashed;
+    ''' A cheque received entered in FrmNewChequeRecH shows in the list of cheques not cashed;
     ''' cashing it into the coffer there (FrmNewChequeRecD_1) moves it to the list of cashed ones
     ''' with its status line and the cashing document; undoing the last operation there puts it
     ''' back.
@@ -266,7 +266,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V32 rules: a cheque number that is not a number is refused; a cheque deposited in the bank
+    ''' The rules of cheques received: a cheque number that is not a number is refused; a cheque deposited in the bank
     ''' (FrmNewChequeRecD_4) leaves the coffer's list for the deposited list and can no longer be
     ''' cashed at the coffer, only announced cashed from the bank (FrmNewChequeRecD_5).
     ''' </summary>
@@ -296,7 +296,7 @@ Public Class JobsChequesTests
         Assert.Equal(CInt(Enums.Fix_ChequeRecStatus.Cashed), CInt(Scalar("SELECT Fix_ChequeRecStatus_ID FROM ChequeRecH")))
     End Sub
 
-    ''' <summary>V32 rule: a cheque number with a decimal point is refused, not saved rounded.</summary>
+    ''' <summary>A received cheque's number with a decimal point is refused, not saved rounded.</summary>
     <Fact>
     Public Sub ChequeReceivedNumberWithADecimalPointIsRefused()
         Dim List = Open(Of FrmSelectChequeRecH)()
@@ -305,7 +305,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V32: a deposited cheque cashed from the bank and undone in the list of cashed cheques is back
+    ''' A deposited cheque cashed from the bank and undone in the list of cashed cheques is back
     ''' in the deposited list, and can be cashed from the bank again.
     ''' </summary>
     <Fact>
@@ -332,7 +332,7 @@ Public Class JobsChequesTests
     End Function
 
     ''' <summary>
-    ''' V32 rule: a cheque received, spent to another person (FrmNewChequeRecD_3) and given back by
+    ''' A cheque received, spent to another person (FrmNewChequeRecD_3) and given back by
     ''' that person (FrmNewChequeRecD_7, from the list of spent cheques) leaves that person square
     ''' and takes back the credit of the person who gave it.
     ''' </summary>
@@ -358,7 +358,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V32: a deposited cheque's deposit is undone from the list of deposited cheques (back in
+    ''' A deposited cheque's deposit is undone from the list of deposited cheques (back in
     ''' hand); deposited again and returned by the bank there (FrmNewChequeRecD_6), it is a
     ''' returned cheque and the person who gave it owes it again.
     ''' </summary>
@@ -401,7 +401,7 @@ Public Class JobsChequesTests
     End Function
 
     ''' <summary>
-    ''' V33: a cash receipt from the person saved in FrmNewSimpleDoc shows in FrmSelectSimpleDoc
+    ''' A cash receipt from the person saved in FrmNewSimpleDoc shows in FrmSelectSimpleDoc
     ''' with its accounting document: the coffer debtor and the person creditor.
     ''' </summary>
     <Fact>
@@ -414,7 +414,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V33 rules: a zero amount and a number already used by that type are refused; with the
+    ''' The simple documents' rules: a zero amount and a number already used by that type are refused; with the
     ''' setting that keeps the coffer from going negative, a cash payment the coffer cannot cover is
     ''' refused and rolled back, and one it can cover is saved.
     ''' </summary>
@@ -432,7 +432,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V34: FrmReportDoc opens empty, lists the documents of the date range once searched, and
+    ''' FrmReportDoc opens empty, lists the documents of the date range once searched, and
     ''' shows the lines of the current document below.
     ''' </summary>
     <Fact>
@@ -449,7 +449,7 @@ Public Class JobsChequesTests
     End Sub
 
     ''' <summary>
-    ''' V35: at start the alarm of cheques paid opens only when its setting is on and a cheque not
+    ''' At start the alarm of cheques paid opens only when its setting is on and a cheque not
     ''' passed falls due within its days; the alarm lists only those.
     ''' </summary>
     <Fact>

@@ -77,7 +77,7 @@ Public Class JobsOperationsTests
     End Function
 
     ''' <summary>
-    ''' V20 to V24, FrmNewWhDoc in each mode its menu opens: a scanned good saved with the person
+    ''' FrmNewWhDoc in each mode its menu opens: a scanned good saved with the person
     ''' makes a document of that kind priced at the good's purchase or sale price, and moves the
     ''' stock (10 before) by its direction. The wastage menu makes an input document of its own
     ''' kind, with no person and no price.
@@ -102,7 +102,7 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
-    ''' V20, FrmNewWhDoc's shortcut help button: the help window has a line for each key the form acts
+    ''' FrmNewWhDoc's shortcut help button: the help window has a line for each key the form acts
     ''' on and each reserved barcode.
     ''' </summary>
     <Fact>
@@ -116,7 +116,7 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
-    ''' V20, a price or quantity typed after spaces on the current line ("  2500++", "  250+") sets
+    ''' A price or quantity typed after spaces on the current line ("  2500++", "  250+") sets
     ''' the whole number typed.
     ''' </summary>
     <Fact>
@@ -133,7 +133,7 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
-    ''' V25, an invoice opened for edit as its list opens it: a quantity typed as "3+" on its line
+    ''' An invoice opened for edit as its list opens it: a quantity typed as "3+" on its line
     ''' replaces the line and the stock; the cash and card-reader settle forms then record the
     ''' amounts paid.
     ''' </summary>
@@ -165,7 +165,7 @@ Public Class JobsOperationsTests
         Assert.Equal(500D, CDec(Sql("SELECT SUM(SettlePrice) FROM WhDocHBankAccount WHERE WhDocH_ID = @I", "@I", Id)))
     End Sub
 
-    ''' <summary>V25: a purchase return of 4 edited down to 3 re-posts its accounting document: the person is debited 3,000.</summary>
+    ''' <summary>A purchase return of 4 edited down to 3 re-posts its accounting document: the person is debited 3,000.</summary>
     <Fact>
     Public Sub EditedPurchaseReturnPostsItsNewAmount()
         Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
@@ -186,7 +186,7 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
-    ''' V26, an invoice closed unsaved stays as a cancelled draft with its line; the draft list
+    ''' An invoice closed unsaved stays as a cancelled draft with its line; the draft list
     ''' restores it into a new invoice of its kind and direction (a purchase return goes out, as a
     ''' sale does), and saving that invoice takes the draft away.
     ''' </summary>
@@ -213,7 +213,7 @@ Public Class JobsOperationsTests
         Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM WhDocHTemp")))
     End Sub
 
-    ''' <summary>V27, a manufacture document: the product scanned comes in, its formula's primary good goes out.</summary>
+    ''' <summary>A manufacture document: the product scanned comes in, its formula's primary good goes out.</summary>
     <Fact>
     Public Sub ManufactureTakesTheFormulaGoodsOut()
         Sql("INSERT INTO Good (Main_MeasureUnit_ID, Default_MeasureUnit_ID, Fix_GoodType_ID, RowCode, RowName) VALUES (1, 1, 1, '300', @N)", "@N", "Product")
@@ -227,7 +227,7 @@ Public Class JobsOperationsTests
         Assert.Equal(8D, Stock(1, 1))
     End Sub
 
-    ''' <summary>V28, the wastage list as its menu opens it lists the wastage documents and no other kind.</summary>
+    ''' <summary>The wastage list as its menu opens it lists the wastage documents and no other kind.</summary>
     <Fact>
     Public Sub WastageListShowsOnlyWastage()
         For Each T In {Enums.Fix_WhDocType2.Input_OmoorTolidi_Zaye, Enums.Fix_WhDocType2.Purchase}
@@ -245,7 +245,7 @@ Public Class JobsOperationsTests
         Assert.Equal(CLng(Enums.Fix_WhDocType2.Input_OmoorTolidi_Zaye), CLng(G.CurrentRow.Cells("Fix_WhDocType2_ID").Value))
     End Sub
 
-    ''' <summary>V29, a shift document moves the scanned good from one warehouse to the other.</summary>
+    ''' <summary>A shift document moves the scanned good from one warehouse to the other.</summary>
     <Fact>
     Public Sub ShiftMovesStockBetweenWarehouses()
         Sql("INSERT INTO Warehouse (RowName) VALUES (@N)", "@N", "Second")
@@ -259,7 +259,7 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
-    ''' V29, a shift whose save fails midway (here its destination's number is beyond what a stock
+    ''' A shift whose save fails midway (here its destination's number is beyond what a stock
     ''' document keeps) leaves nothing saved and the stock as it was.
     ''' </summary>
     <Fact>
@@ -275,7 +275,7 @@ Public Class JobsOperationsTests
         F.Close()
     End Sub
 
-    ''' <summary>V30, a stock-count document sets the stock to the quantity counted.</summary>
+    ''' <summary>A stock-count document sets the stock to the quantity counted.</summary>
     <Fact>
     Public Sub StockCountSetsTheCountedStock()
         Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
@@ -286,7 +286,7 @@ Public Class JobsOperationsTests
         Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM WarehouseComputationDocH")))
     End Sub
 
-    ''' <summary>V30, after Save and New the next stock count can be of another warehouse again.</summary>
+    ''' <summary>After Save and New the next stock count can be of another warehouse again.</summary>
     <Fact>
     Public Sub StockCountSaveAndNewFreesTheWarehouse()
         Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
@@ -298,7 +298,7 @@ Public Class JobsOperationsTests
         F.Close()
     End Sub
     ''' <summary>
-    ''' V25, deleting a sale from the invoice list gives its goods back to the stock and takes its
+    ''' Deleting a sale from the invoice list gives its goods back to the stock and takes its
     ''' accounting document away with it.
     ''' </summary>
     <Fact>
@@ -322,7 +322,7 @@ Public Class JobsOperationsTests
     End Sub
 
     ''' <summary>
-    ''' V25, an invoice printed from the invoice list while its report was never designed (no layout
+    ''' An invoice printed from the invoice list while its report was never designed (no layout
     ''' stored) opens the report's preview, not an error.
     ''' </summary>
     <Fact>

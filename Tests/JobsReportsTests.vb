@@ -6,7 +6,7 @@ Imports SR_DatabaseLayer.Salesroom
 Imports SR_DatabaseLayer.Accounting
 
 ''' <summary>
-''' The report windows (V36–V60) as FrmMain opens them, on a fresh database holding, dated today: a
+''' The report windows as FrmMain opens them, on a fresh database holding, dated today: a
 ''' purchase from person P1 of 10 of good A at 100 and 2 of a service S at 50, a sale to him of 3 of A
 ''' at 150 settled in cash, a sale of 1 of A at 150 to P2 on credit, a cheque of 500 received from P1
 ''' and one of 400 paid to him, and a cash receipt of 300 from him into the coffer.
@@ -112,7 +112,7 @@ Public Class JobsReportsTests
         Return String.Join(",", Values)
     End Function
 
-    ''' <summary>V44–V47: the invoices, their lines and the cheques of the person picked (of all with none picked); the where builder narrows the invoices to the sales.</summary>
+    ''' <summary>The invoices, their lines and the cheques of the person picked (of all with none picked); the where builder narrows the invoices to the sales.</summary>
     <Fact>
     Public Sub PersonReportsShowThePickedPersonsInvoicesAndCheques()
         Using F = Open(Of ValroBex.FrmReportPersonInvoices)()
@@ -146,7 +146,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V44: the where builder's Not Equal leaves out the invoices of that kind.</summary>
+    ''' <summary>The where builder's Not Equal leaves out the invoices of that kind.</summary>
     <Fact>
     Public Sub WhereBuilderNotEqualLeavesOutThatKind()
         Using F = Open(Of ValroBex.FrmReportPersonInvoices)()
@@ -155,7 +155,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V48, V49: P2 owes the 150 of his credit sale; P1 is owed what he was credited less what he was debited.</summary>
+    ''' <summary>P2 owes the 150 of his credit sale; P1 is owed what he was credited less what he was debited.</summary>
     <Fact>
     Public Sub DebtorsAndCreditorsListThePersonsByTheirRemainder()
         Using F = Open(Of ValroBex.FrmReportDebtors)()
@@ -171,7 +171,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V36: the account book of P1 runs its remainder line by line to the 1500 he is owed; the toolbar's search panel keeps its debits.</summary>
+    ''' <summary>The account book of P1 runs its remainder line by line to the 1500 he is owed; the toolbar's search panel keeps its debits.</summary>
     <Fact>
     Public Sub AccountBookRunsThePersonsRemainder()
         Using F = Open(Of ValroBex.FrmReportAccountBook)()
@@ -196,7 +196,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V37, V42: sales 600 against their purchase price 400; each sale invoice with its own profit.</summary>
+    ''' <summary>Sales 600 against their purchase price 400; each sale invoice with its own profit.</summary>
     <Fact>
     Public Sub ProfitReportsSetTheSalesAgainstTheirPurchasePrice()
         Using F = Open(Of ValroBex.FrmReportProfit)()
@@ -209,7 +209,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V38: the yearly chart of the invoice type picked puts this month's sales at 600.</summary>
+    ''' <summary>The yearly chart of the invoice type picked puts this month's sales at 600.</summary>
     <Fact>
     Public Sub InvoicesChartSumsThisMonthsSales()
         Using F = Open(Of ValroBex.FrmReportWhDocH)()
@@ -220,7 +220,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V39–V41, V43: the sale lines, their count by good, the daily sum of the sales, and the count and sum of each invoice type.</summary>
+    ''' <summary>The sale lines, their count by good, the daily sum of the sales, and the count and sum of each invoice type.</summary>
     <Fact>
     Public Sub InvoiceReportsCountAndSumTheSales()
         Using F = Open(Of ValroBex.FrmReportWhDocDItems)()
@@ -246,7 +246,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V50, V51: the lines of goods on sales and of services on purchases, and their quantities a person.</summary>
+    ''' <summary>The lines of goods on sales and of services on purchases, and their quantities a person.</summary>
     <Fact>
     Public Sub GoodAndServiceInvoiceDetailsKeepGoodsAndServicesApart()
         Using F = Open(Of ValroBex.FrmReportGoodInvoicesDetails)()
@@ -271,7 +271,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V50–V52: View on the last row of the sale lines of goods, the purchase lines of services and good A's cardex shows that row's invoice.</summary>
+    ''' <summary>View on the last row of the sale lines of goods, the purchase lines of services and good A's cardex shows that row's invoice.</summary>
     <Fact>
     Public Sub InvoiceDetailsAndCardexViewTheRowsInvoice()
         Dim Goods = Open(Of ValroBex.FrmReportGoodInvoicesDetails)(), Services = Open(Of ValroBex.FrmReportServiceInvoicesDetails)(), Cardex = Open(Of ValroBex.FrmReportGoodCardex)()
@@ -291,7 +291,7 @@ Public Class JobsReportsTests
         Next
     End Sub
 
-    ''' <summary>V44–V47, V50–V53: a double-click on a report's row shows that row's invoice, cheque or good.</summary>
+    ''' <summary>A double-click on a report's row shows that row's invoice, cheque or good.</summary>
     <Fact>
     Public Sub DoubleClickOnAReportRowViewsIt()
         Dim Services = Open(Of ValroBex.FrmReportServiceInvoicesDetails)(), Stock = Open(Of ValroBex.FrmReportStock)()
@@ -322,7 +322,7 @@ Public Class JobsReportsTests
         Next
     End Sub
 
-    ''' <summary>V52–V55: good A's movements, its stock of 6 and its worth, and A at or below its order point of 8.</summary>
+    ''' <summary>Good A's movements, its stock of 6 and its worth, and A at or below its order point of 8.</summary>
     <Fact>
     Public Sub StockReportsFollowTheGoodsMovements()
         Using F = Open(Of ValroBex.FrmReportGoodCardex)()
@@ -348,7 +348,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V56–V58: the cheques paid and received today, and today's cash receipt.</summary>
+    ''' <summary>The cheques paid and received today, and today's cash receipt.</summary>
     <Fact>
     Public Sub ChequeAndSimpleDocumentReportsShowTodays()
         Using F = Open(Of ValroBex.FrmReportCheckPay)()
@@ -366,7 +366,7 @@ Public Class JobsReportsTests
     End Sub
 
     ''' <summary>
-    ''' V59: the sheets 1, of the dates given or of all, give each account's debits and credits; the
+    ''' The sheets 1, of the dates given or of all, give each account's debits and credits; the
     ''' sheets 2 its balance, the larger side less the smaller: P1, debited 850 and credited 2350, 1500 credit; the
     ''' search bar of the second-level ones (in Arabic) laid out as designed.
     ''' </summary>
@@ -395,7 +395,7 @@ Public Class JobsReportsTests
         Next
     End Sub
 
-    ''' <summary>V59: a search again keeps on sheet 1 the account that was current.</summary>
+    ''' <summary>A search again keeps on sheet 1 the account that was current.</summary>
     <Fact>
     Public Sub BalanceSheetSearchKeepsTheCurrentAccount()
         Using F = Open(Of ValroBex.FrmReportBalanceSheet_1)()
@@ -407,7 +407,7 @@ Public Class JobsReportsTests
         End Using
     End Sub
 
-    ''' <summary>V60: the cash in the coffer (450 + 300) and in cheques received (500); its button lists the coffers.</summary>
+    ''' <summary>The cash in the coffer (450 + 300) and in cheques received (500); its button lists the coffers.</summary>
     <Fact>
     Public Sub CashBalanceAddsCofferAndChequesInHand()
         Using F = Open(Of ValroBex.FrmReportCashBalance)()
@@ -421,7 +421,7 @@ Public Class JobsReportsTests
     End Sub
 
     ''' <summary>
-    ''' V60's forecast: the 600 sold today, over the ten days ending today, is 60 a day, and the five
+    ''' The cash balance's forecast: the 600 sold today, over the ten days ending today, is 60 a day, and the five
     ''' days from today to the date forecast give 300.
     ''' </summary>
     <Fact>
@@ -436,7 +436,7 @@ Public Class JobsReportsTests
     End Sub
 
     ''' <summary>
-    ''' A report printed (V48 here, every report window the same): the toolbar's print shows the
+    ''' A report printed (the debtors report here, every report window the same): the toolbar's print shows the
     ''' grid's preview, and its reports window hands the rows to the report, whose preview shows them.
     ''' </summary>
     <Fact>

@@ -5,7 +5,7 @@ Imports SR_Common
 Imports SR_DatabaseLayer
 
 ''' <summary>
-''' The tools and the main window (V61-V81): settings, users and roles, documents made final, backup,
+''' The tools and the main window: settings, users and roles, documents made final, backup,
 ''' password, lock, window commands, menu screen and desktop, version check, about, exit, test window;
 ''' each through the program's own forms on a database of its own made from Schema.sql, the
 ''' administrator logged in.
@@ -116,7 +116,7 @@ Public Class JobsToolsTests
         End Sub
     End Class
 
-    ''' <summary>V61, FrmAppSettings: a discount over 100 is refused and nothing saved; good values are saved and read back into the program's settings.</summary>
+    ''' <summary>FrmAppSettings: a discount over 100 is refused and nothing saved; good values are saved and read back into the program's settings.</summary>
     <Fact>
     Public Sub AppSettingsRefuseADiscountOver100AndSaveGoodValues()
         Using F As New ValroBex.FrmAppSettings
@@ -135,7 +135,7 @@ Public Class JobsToolsTests
     End Sub
 
     ''' <summary>
-    ''' V62, FrmAppUserSettings: the saved default coffer and print layout are shown chosen in their
+    ''' FrmAppUserSettings: the saved default coffer and print layout are shown chosen in their
     ''' combos (a stored number finds its row), so a save passes; a print count of 0 is refused.
     ''' </summary>
     <Fact>
@@ -154,7 +154,7 @@ Public Class JobsToolsTests
         Assert.Equal(2L, CLng(Scalar("SELECT DefaultFix_Reports_ID FROM AppUserSettings WHERE UserInfo_ID = 1")))
     End Sub
 
-    ''' <summary>V63, FrmAppGraphicalSettings: with the owner rule on, the forms' view mode is forced to the first; the picture becomes the main window's background.</summary>
+    ''' <summary>FrmAppGraphicalSettings: with the owner rule on, the forms' view mode is forced to the first; the picture becomes the main window's background.</summary>
     <Fact>
     Public Sub GraphicalSettingsForceTheViewModeUnderTheOwnerRuleAndSetTheBackground()
         Dim S = Settings()
@@ -186,7 +186,7 @@ Public Class JobsToolsTests
         End Try
     End Sub
 
-    ''' <summary>V64, FrmNewUserInfo: a repeat that differs is refused; a new user is saved with his settings row and can log in.</summary>
+    ''' <summary>FrmNewUserInfo: a repeat that differs is refused; a new user is saved with his settings row and can log in.</summary>
     <Fact>
     Public Sub NewUserIsRefusedOnADifferentRepeatAndThenSavedAndCanLogIn()
         Using F As New ValroBex.FrmNewUserInfo
@@ -207,7 +207,7 @@ Public Class JobsToolsTests
     End Sub
 
     ''' <summary>
-    ''' V65, FrmSelectRolesFix_AppObject and FrmSelectUserInfoRoles: a role given the person menus and
+    ''' FrmSelectRolesFix_AppObject and FrmSelectUserInfoRoles: a role given the person menus and
     ''' a user given that role; logged in as him, FrmMain shows only the menus the role's codes allow.
     ''' </summary>
     <Fact>
@@ -247,7 +247,7 @@ Public Class JobsToolsTests
         End Using
     End Sub
 
-    ''' <summary>V66, FrmUpdateRecordStatusType: documents dated up to the chosen day become final (status 2), later ones stay; a wrong date is refused.</summary>
+    ''' <summary>FrmUpdateRecordStatusType: documents dated up to the chosen day become final (status 2), later ones stay; a wrong date is refused.</summary>
     <Fact>
     Public Sub DocumentsUpToTheDateBecomeFinalAndLaterOnesStay()
         DatabaseHelper.ExecuteCommand(Nothing, Nothing, "INSERT INTO WhDocH (Fix_WhDocType2_ID, FDate, Fix_RecordStatusType_ID) VALUES (1, '1400/05/01', 1); " &
@@ -263,7 +263,7 @@ Public Class JobsToolsTests
         Assert.Equal(1L, CLng(Scalar("SELECT Fix_RecordStatusType_ID FROM WhDocH WHERE FDate = '1400/07/01'")))
     End Sub
 
-    ''' <summary>V66, FrmUpdateRecordStatusType: save and close, once the documents are made final, closes the window.</summary>
+    ''' <summary>FrmUpdateRecordStatusType: save and close, once the documents are made final, closes the window.</summary>
     <Fact>
     Public Sub SaveAndCloseClosesTheFinalDocumentsWindow()
         Using F As New ValroBex.FrmUpdateRecordStatusType
@@ -275,7 +275,7 @@ Public Class JobsToolsTests
     End Sub
 
     ''' <summary>
-    ''' V67, FrmBackUp: no folder chosen is refused; the backup, on a thread of its own, writes the
+    ''' FrmBackUp: no folder chosen is refused; the backup, on a thread of its own, writes the
     ''' program's database (FendebexPOSDB, by its name) to a file in the chosen folder and its success
     ''' message shows on the window's thread.
     ''' </summary>
@@ -310,7 +310,7 @@ Public Class JobsToolsTests
         End Try
     End Sub
 
-    ''' <summary>V69, FrmChangePassword: a repeat that differs is refused and both boxes emptied; then the user logs in with the new password only.</summary>
+    ''' <summary>FrmChangePassword: a repeat that differs is refused and both boxes emptied; then the user logs in with the new password only.</summary>
     <Fact>
     Public Sub ChangePasswordRefusesADifferentRepeatThenTheNewOneLogsIn()
         Using F As New ValroBex.FrmChangePassword With {.RowID_ = 1}
@@ -328,7 +328,7 @@ Public Class JobsToolsTests
         Assert.Equal(1L, New Security.UserInfo().Get_RowID("admin", "newpw"))
     End Sub
 
-    ''' <summary>V71, FrmMain: printing the reserved barcodes shows their preview and no error.</summary>
+    ''' <summary>FrmMain: printing the reserved barcodes shows their preview and no error.</summary>
     <Fact>
     Public Sub ReservedBarcodesArePreviewed()
         Using M As New ValroBex.FrmMain
@@ -338,7 +338,7 @@ Public Class JobsToolsTests
         End Using
     End Sub
 
-    ''' <summary>V72, FrmLock: a wrong password keeps the screen locked with its message; the user's own password opens it.</summary>
+    ''' <summary>FrmLock: a wrong password keeps the screen locked with its message; the user's own password opens it.</summary>
     <Fact>
     Public Sub LockOpensOnlyWithTheUsersPassword()
         Using F As New ValroBex.FrmLock
@@ -355,7 +355,7 @@ Public Class JobsToolsTests
         End Using
     End Sub
 
-    ''' <summary>V74, FrmMain's window commands: minimize all minimizes every child, close all closes them; the dock bar command shows and hides the dock bar.</summary>
+    ''' <summary>FrmMain's window commands: minimize all minimizes every child, close all closes them; the dock bar command shows and hides the dock bar.</summary>
     <Fact>
     Public Sub WindowCommandsMinimizeAndCloseAllChildren()
         Dim M As New ValroBex.FrmMain
@@ -378,7 +378,7 @@ Public Class JobsToolsTests
         End Try
     End Sub
 
-    ''' <summary>V74, FrmMain in the Melvetia edition: the tool bar gets the window list and the edition's 24x24 buttons.</summary>
+    ''' <summary>FrmMain in the Melvetia edition: the tool bar gets the window list and the edition's 24x24 buttons.</summary>
     <Fact>
     Public Sub MelvetiaEditionPutsTheWindowListOnTheToolBar()
         Dim SavedProduct = PublicVariables.ProductName_, SavedSkin = MelriRia.Skin.DefaultSkin.ActiveSkinName
@@ -397,7 +397,7 @@ Public Class JobsToolsTests
     End Sub
 
     ''' <summary>
-    ''' V75, GN_FrmMenu: the menu screen shows the menu tree; the desktop opens once, maximised inside the
+    ''' GN_FrmMenu: the menu screen shows the menu tree; the desktop opens once, maximised inside the
     ''' main window, with a tile for each command, and a tile opens its window.
     ''' </summary>
     <Fact>
@@ -428,7 +428,7 @@ Public Class JobsToolsTests
     End Sub
 
     ''' <summary>
-    ''' V76, FrmTransferFromMelvetiaVer_1_0_3_9: it reads the older version's tables (Acc3, Acc2, KALA,
+    ''' FrmTransferFromMelvetiaVer_1_0_3_9: it reads the older version's tables (Acc3, Acc2, KALA,
     ''' Invoices, InvoiceDet, Store_Simple_Docs) from the database its box names; a source that cannot
     ''' be read gives empty tables, so every step reports its success and brings nothing over.
     ''' </summary>
@@ -445,7 +445,7 @@ Public Class JobsToolsTests
         Assert.Equal(Persons, CLng(Scalar("SELECT COUNT(*) FROM Person")))
     End Sub
 
-    ''' <summary>V77, FrmImageViaWebCam: the stand-in camera shows a frame and saving hands it to the caller.</summary>
+    ''' <summary>FrmImageViaWebCam: the stand-in camera shows a frame and saving hands it to the caller.</summary>
     <Fact>
     Public Sub WebCamSavesItsFrame()
         Using F As New ValroBex.FrmImageViaWebCam
@@ -456,7 +456,7 @@ Public Class JobsToolsTests
     End Sub
 
     ''' <summary>
-    ''' V78 and V79: a later version at NewVersionUrl opens FrmNewerVersion with it and stops the
+    ''' A later version at NewVersionUrl opens FrmNewerVersion with it and stops the
     ''' one-shot timer; the start timer hands over to the site visits; About says whether an update is
     ''' needed and that nothing could be read when the site is down.
     ''' </summary>
@@ -495,7 +495,7 @@ Public Class JobsToolsTests
         End Try
     End Sub
 
-    ''' <summary>V80 and V67, FrmMain's closing: No keeps the program open; Yes with the automatic backup on opens the backup window first.</summary>
+    ''' <summary>FrmMain's closing: No keeps the program open; Yes with the automatic backup on opens the backup window first.</summary>
     <Fact>
     Public Sub ExitAsksAndOffersTheBackupWhenItIsAutomatic()
         Dim S = Settings()
@@ -519,7 +519,7 @@ Public Class JobsToolsTests
         End Try
     End Sub
 
-    ''' <summary>V81, FrmMain's test button opens the test window.</summary>
+    ''' <summary>FrmMain's test button opens the test window.</summary>
     <Fact>
     Public Sub TestButtonOpensTheTestWindow()
         Using M As New ValroBex.FrmMain

@@ -42,7 +42,7 @@ Public Class MelriRiaTests
         Return mark
     End Function
 
-    ' M1: two conditions picked in the where builder's grid make the clause the form runs.
+    ' Two conditions picked in the where builder's grid make the clause the form runs.
     <Fact>
     Public Sub WhereBuilderJoinsTwoConditionsIntoTheClause()
         Dim mark = AddPersons({"1", "رضا کریمی", 1}, {"2", "رضا احمدی", 2}, {"3", "مریم احمدی", 2})
@@ -91,14 +91,14 @@ Public Class MelriRiaTests
         Return Table("SELECT RowName FROM Person WHERE RowName LIKE N'%" & mark & "' " & wb.WhereClause).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
     End Function
 
-    ' M1: Not Equal leaves out the rows of that text, whatever its Persian or Arabic letter forms.
+    ' The where builder's Not Equal leaves out the rows of that text, whatever its Persian or Arabic letter forms.
     <Fact>
     Public Sub WhereBuilderNotEqualLeavesOutThatText()
         Dim mark = AddPersons({"1", "کریم", 1}, {"2", "رضا", 1})
         Assert.Equal({"رضا " & mark}, PersonsPicked(mark, "RowName", "NotEquel", "کریم " & mark))
     End Sub
 
-    ' M1: a fractional number typed where the decimal separator is not a dot picks the rows of that number.
+    ' The where builder: a fractional number typed where the decimal separator is not a dot picks the rows of that number.
     <Fact>
     Public Sub WhereBuilderFindsAFractionalNumberWithACommaSeparator()
         Dim mark = AddPersons({"1", "کریم", 1}, {"2", "رضا", 1})
@@ -115,7 +115,7 @@ Public Class MelriRiaTests
         End Try
     End Sub
 
-    ' M2: the picker's dialog searches its table and returns the row picked.
+    ' The picker's dialog searches its table and returns the row picked.
     <Fact>
     Public Sub ForeignKeySelectorSearchesAndReturnsThePickedRow()
         Dim mark = AddPersons({"7", "حسن رضایی", 1}, {"8", "علی حسنی", 1})
@@ -136,7 +136,7 @@ Public Class MelriRiaTests
         dlg.Dispose()
     End Sub
 
-    ' M2: the picker's dialog opened with no where clause and no order lists its table's rows.
+    ' The picker's dialog opened with no where clause and no order lists its table's rows.
     <Fact>
     Public Sub ForeignKeySelectorListsRowsWithNoWhereClauseOrOrder()
         Dim mark = AddPersons({"9", "سارا امینی", 1})
@@ -148,7 +148,7 @@ Public Class MelriRiaTests
         dlg.Dispose()
     End Sub
 
-    ' M2, the picker with a code box: setting ID shows the row; an id with no row clears the selection.
+    ' The picker with a code box: setting ID shows the row; an id with no row clears the selection.
     <Fact>
     Public Sub CodePickerShowsTheRowOfAnIdAndClearsForAMissingOne()
         Dim mark = AddPersons({"5", "زهرا نوری", 2})
@@ -163,7 +163,7 @@ Public Class MelriRiaTests
         Assert.Equal(2, changed)
     End Sub
 
-    ' M2, the picker with a name box: a row picked in its dialog is already shown when the change is raised.
+    ' The picker with a name box: a row picked in its dialog is already shown when the change is raised.
     <Fact>
     Public Sub NamePickerRaisesItsChangeWithThePickedName()
         Dim mark = AddPersons({"6", "نرگس کاظمی", 1})
@@ -183,7 +183,7 @@ Public Class MelriRiaTests
         Assert.Equal("نرگس کاظمی " & mark, seen)
     End Sub
 
-    ' M3: View is passed on to the owner form only when its grid has a current row.
+    ' The grid toolbar's View is passed on to the owner form only when its grid has a current row.
     <Fact>
     Public Sub GridToolBarRaisesViewOnlyForARow()
         Dim grid As New GridEX
@@ -205,7 +205,7 @@ Public Class MelriRiaTests
         f.Dispose()
     End Sub
 
-    ' M4: a date that is not a right Persian date is refused on leaving the box; empty passes.
+    ' A date that is not a right Persian date is refused on leaving the box; empty passes.
     <Fact>
     Public Sub FarsiDateRefusesABadDate()
         Dim d As New MelriRia.ucFarsiDate
@@ -219,7 +219,7 @@ Public Class MelriRiaTests
         f.Dispose()
     End Sub
 
-    ' M4: the amount is shown grouped as it is typed, and read back as a number.
+    ' The amount is shown grouped as it is typed, and read back as a number.
     <Fact>
     Public Sub MoneyGroupsTheAmountAsTyped()
         Dim m As New MelriRia.ucMoney

@@ -3,7 +3,7 @@ Imports Xunit
 Imports SR_DatabaseLayer
 
 ''' <summary>
-''' V68, RestoreDB: the restore program puts a backup of the program's database (FendebexPOSDB, by
+''' RestoreDB: the restore program puts a backup of the program's database (FendebexPOSDB, by
 ''' its name) back over the changes made since; a backup file that is not there is refused and the
 ''' database stays as it is.
 ''' </summary>

@@ -23,7 +23,7 @@ Public Class ValroBexTests
     End Function
 
     ''' <summary>
-    ''' V1, FrmLogin: an empty password is refused with its message before any look-up and is not
+    ''' FrmLogin: an empty password is refused with its message before any look-up and is not
     ''' counted; a wrong one is refused with its message and counted towards the three that end the
     ''' program; nobody is logged in by either.
     ''' </summary>
