@@ -22,9 +22,6 @@ Public Class DataLayer1Tests
     Private ReadOnly SavedCn As Object = CnField.GetValue(Nothing)
     Private ReadOnly SavedUser As PublicVariables.UserInfoRow = PublicVariables.CurrentUserInfo_
 
-    ' The list windows' IsActive combo: active, inactive, all.
-    Private Const Active As Integer = 0, InActive As Integer = 1, All As Integer = 2
-
     Public Sub New()
         CnField.SetValue(Nothing, TestServer.NewDatabase())
         PublicVariables.CurrentUserInfo_ = New PublicVariables.UserInfoRow With {.RowID = 1, .IsAdmin = True}
@@ -98,7 +95,7 @@ Public Class DataLayer1Tests
         Assert.True(New Security.Roles().Delete_(RoleID))
         Assert.True(New Security.UserInfo().Delete_(UserID))
         Assert.Equal(0, New General.AppUserSettings().Select_By_RowID(UserID).Rows.Count)
-        Assert.Equal(0, New Security.UserInfo().Select_All(All, "AND (RowID = " & UserID & ")").Rows.Count)
+        Assert.Equal(0, New Security.UserInfo().Select_All(Enums.IsActive.All, "AND (RowID = " & UserID & ")").Rows.Count)
     End Sub
 
     ''' <summary>Measure units and the other named lists: insert in a transaction, the list's active / inactive / all filter and its where clause, unique names, update, delete.</summary>
@@ -106,7 +103,7 @@ Public Class DataLayer1Tests
     Public Sub NamedListsInsertFilterUpdateDelete()
         Assert.True(InTransaction(Function(Tr, Cn) New MeasureUnit(Tr, Cn).Insert_("کارتن", "") AndAlso New MeasureUnit(Tr, Cn).Insert_("بسته", "ده عددی")))
         Dim M As New MeasureUnit
-        Dim Rows = M.Select_All(All, "and (RowName = N'کارتن')")
+        Dim Rows = M.Select_All(Enums.IsActive.All, "and (RowName = N'کارتن')")
         Assert.Equal(1, Rows.Rows.Count)
         Dim ID = CLng(Value(Rows, "RowID"))
         Assert.Equal("مدیر سیستم", Value(Rows, "InsertedBy_N"))
@@ -114,16 +111,16 @@ Public Class DataLayer1Tests
         Assert.True(M.IsUnique_RowName("کارتن", ID))
 
         Assert.True(M.Update_(ID, "کارتن بزرگ", "", False))
-        Assert.Equal(2, M.Select_All(Active, "and (1=1)").Rows.Count)     ' the seeded unit and the pack
-        Assert.Equal("کارتن بزرگ", Value(M.Select_All(InActive, "and (1=1)"), "RowName"))
+        Assert.Equal(2, M.Select_All(Enums.IsActive.Active, "and (1=1)").Rows.Count)     ' the seeded unit and the pack
+        Assert.Equal("کارتن بزرگ", Value(M.Select_All(Enums.IsActive.InActive, "and (1=1)"), "RowName"))
         Dim Row = M.Select_By_RowID(ID)
         Assert.Equal(2, CInt(Value(Row, "RowUpdateVersion")))
         Assert.Equal("مدیر سیستم", Value(Row, "UpdatedBy_N"))
         Assert.True(M.Delete_(ID))
-        Assert.Equal(2, M.Select_All(All, "").Rows.Count)
+        Assert.Equal(2, M.Select_All(Enums.IsActive.All, "").Rows.Count)
 
         Assert.True(New TaxGroupGood().Insert_("مالیات", "", 9D))
-        Assert.Equal(9D, CDec(Value(New TaxGroupGood().Select_All(All, ""), "TaxPercent")))
+        Assert.Equal(9D, CDec(Value(New TaxGroupGood().Select_All(Enums.IsActive.All, ""), "TaxPercent")))
     End Sub
 
     ''' <summary>A person with his category's and discount group's names, the next free code, his picture, and the lookup by code.</summary>
@@ -149,7 +146,7 @@ Public Class DataLayer1Tests
         Assert.Null(P.GetImage_(ID))
 
         Assert.True(P.Update_(ID, 3, 1, 1, "1", "علی رضایی", "", "", "", "", "", "", "", "", "", "1392/05/10", 0D, "", True, -1))
-        Assert.Equal("تامین کننده", Value(P.Select_All(Active, "AND (RowCode = N'1')"), "Fix_PersonType_ID_N"))
+        Assert.Equal("تامین کننده", Value(P.Select_All(Enums.IsActive.Active, "AND (RowCode = N'1')"), "Fix_PersonType_ID_N"))
         Assert.False(P.IsUnique_RowCode("1"))
         Assert.True(P.Delete_(ID))
         Assert.Equal(-1L, P.Get_RowID("1"))
@@ -173,14 +170,14 @@ Public Class DataLayer1Tests
         Assert.True(New MeasureUnit().Insert_("بسته", ""))
         Assert.True(G.Insert_(-1, 1, 1, Enums.Fix_GoodType.Kala, "111", "قند", "", "", 100D, 150D, "", Guid.NewGuid(), -1, -1, 0D, 0D, ""))
         Assert.True(G.Insert_(-1, 1, 1, Enums.Fix_GoodType.Kala, "222", "شیرینی", "", "", 500D, 800D, "", Guid.NewGuid(), -1, -1, 0D, 0D, ""))
-        Dim Sugar = G.Get_RowID(All, Enums.Fix_GoodType.Kala, "111"), Sweet = G.Get_RowID(All, Enums.Fix_GoodType.Kala, "222")
+        Dim Sugar = G.Get_RowID(Enums.IsActive.All, Enums.Fix_GoodType.Kala, "111"), Sweet = G.Get_RowID(Enums.IsActive.All, Enums.Fix_GoodType.Kala, "222")
         Assert.False(G.IsUnique_RowCode("111", Enums.Fix_GoodType.Kala, -1))
         Assert.True(G.IsUnique_RowCode("111", Enums.Fix_GoodType.Service, -1))   ' codes are unique within a good type
 
         Dim Codes As New GoodCodingSystems
         Assert.True(Codes.Insert_(Sugar, 1, "111") AndAlso Codes.Insert_(Sugar, 2, "626111"))
-        Assert.Equal(Sugar, Codes.Get_Good_ID(Active, "626111"))
-        Dim CodeRows = Codes.Select_All(Sugar, All, "")
+        Assert.Equal(Sugar, Codes.Get_Good_ID(Enums.IsActive.Active, "626111"))
+        Dim CodeRows = Codes.Select_All(Sugar, Enums.IsActive.All, "")
         Assert.Equal(3, CodeRows.Rows.Count)                                         ' one row per coding system
         Assert.True(CBool(CodeRows.Select("RowID = 1")(0)("IsDefaultCodingSystems")))
         Assert.Equal("626111", Value(G.Select_By_RowID(Sugar), "IranCode"))
@@ -192,29 +189,29 @@ Public Class DataLayer1Tests
         Assert.Equal(1D, CDec(Units.Get_TransformRatio(Sugar, 1)))
         Assert.Equal(1400D, CDec(G.Get_SalePrice(Sugar, 2)))
         Assert.Equal(150D, CDec(G.Get_SalePrice(Sugar, 1)))
-        Dim UnitID = CLng(Value(Units.Select_All(Sugar, All, ""), "RowID"))
+        Dim UnitID = CLng(Value(Units.Select_All(Sugar, Enums.IsActive.All, ""), "RowID"))
         Assert.True(New GoodMeasureUnitCodingSystems().Insert_(UnitID, 1, "111-10"))
-        Assert.Equal(2L, New GoodMeasureUnitCodingSystems().Get_MeasureUnit_ID(All, "111-10"))
+        Assert.Equal(2L, New GoodMeasureUnitCodingSystems().Get_MeasureUnit_ID(Enums.IsActive.All, "111-10"))
         Assert.True(G.IsExist_RowCode_In_GoodMeasureUnitCodingSystems("111-10"))
 
         Dim F As New ProductionFormula
-        Assert.Equal(-1L, G.Get_RowID_Product(All, "222"))
+        Assert.Equal(-1L, G.Get_RowID_Product(Enums.IsActive.All, "222"))
         Assert.True(F.Insert_(Sweet, Sugar, 0.5D, ""))
         Assert.False(F.IsUnique_Primary_Good_ID(Sweet, Sugar, -1))
-        Assert.Equal(Sweet, G.Get_RowID_Product(All, "222"))
+        Assert.Equal(Sweet, G.Get_RowID_Product(Enums.IsActive.All, "222"))
         Assert.Equal("قند", Value(F.Select_ProductionFormula(Sweet, ""), "Primary_Good_ID_N"))
         Assert.Equal("شیرینی", Value(F.Select_Products(""), "Product_Good_ID_N"))
 
         Assert.True(G.Update_(Sugar, -1, 1, 1, Enums.Fix_GoodType.Kala, "111", "قند حبه", "", "", 100D, 160D, "", True, -1, -1, 5D, 0D))
-        Assert.Equal(2, G.Select_All(Active, Enums.Fix_GoodType.Kala, "").Rows.Count)
-        Assert.Equal(0, G.Select_All(Active, Enums.Fix_GoodType.Service, "").Rows.Count)
+        Assert.Equal(2, G.Select_All(Enums.IsActive.Active, Enums.Fix_GoodType.Kala, "").Rows.Count)
+        Assert.Equal(0, G.Select_All(Enums.IsActive.Active, Enums.Fix_GoodType.Service, "").Rows.Count)
         Assert.True(F.Delete2_(Sweet))
         Assert.True(Codes.Delete_By_Good_ID(Sugar))
-        Assert.Equal(-1L, Codes.Get_Good_ID(Active, "626111"))
+        Assert.Equal(-1L, Codes.Get_Good_ID(Enums.IsActive.Active, "626111"))
         Assert.True(G.Delete_(Sweet))
         Assert.True(G.Delete_(Sugar))                                                ' its units and their codes go with it
-        Assert.Equal(-1L, New GoodMeasureUnitCodingSystems().Get_MeasureUnit_ID(All, "111-10"))
-        Assert.Equal(0, Units.Select_All(Sugar, All, "").Rows.Count)
+        Assert.Equal(-1L, New GoodMeasureUnitCodingSystems().Get_MeasureUnit_ID(Enums.IsActive.All, "111-10"))
+        Assert.Equal(0, Units.Select_All(Sugar, Enums.IsActive.All, "").Rows.Count)
     End Sub
 
     ''' <summary>The category tree: children of a parent (-1 the top level), their count and the next code under a parent.</summary>
@@ -222,17 +219,17 @@ Public Class DataLayer1Tests
     Public Sub GoodCategoryTree()
         Dim C As New GoodCategory
         Assert.True(C.Insert_(-1, "1", "خوراکی", ""))
-        Dim Food = CLng(Value(C.Select_All_(All, -1, ""), "RowID"))
+        Dim Food = CLng(Value(C.Select_All_(Enums.IsActive.All, -1, ""), "RowID"))
         Assert.Equal(1L, C.Get_New_RowCode(Food))
         Assert.True(C.Insert_(Food, "1", "لبنیات", "") AndAlso C.Insert_(Food, "2", "نان", ""))
         Assert.False(C.IsUnique_RowName("نان", Food, -1))
         Assert.True(C.IsUnique_RowName("نان", -1, -1))                   ' names are unique under one parent
-        Assert.Equal(2, C.Get_CountChilds(Food, All))
+        Assert.Equal(2, C.Get_CountChilds(Food, Enums.IsActive.All))
         Assert.Equal(3L, C.Get_New_RowCode(Food))
-        Dim Children = C.Select_All_(All, Food, "")
+        Dim Children = C.Select_All_(Enums.IsActive.All, Food, "")
         Assert.Equal("خوراکی", Value(Children, "GoodCategory_ID_N"))
         Assert.True(C.Update_(CLng(Value(Children, "RowID")), Food, "1", "لبنیات", "", False))
-        Assert.Equal(1, C.Get_CountChilds(Food, Active))
+        Assert.Equal(1, C.Get_CountChilds(Food, Enums.IsActive.Active))
     End Sub
 
     ''' <summary>A cheque book makes its pages; a void page or one a cheque used is not offered again.</summary>
@@ -241,11 +238,11 @@ Public Class DataLayer1Tests
         Assert.True(New BankAccount().Insert_("100", "ملی", False, ""))
         Dim Book As New ChequeBook, Pages As New ChequeBookPage
         Assert.True(Book.Insert_(1, "دسته ۱", 5001, 3, ""))
-        Dim BookID = Book.Get_RowID(All, 1, "دسته ۱")
+        Dim BookID = Book.Get_RowID(Enums.IsActive.All, 1, "دسته ۱")
         For Serial As Long = 5001 To 5003
             Assert.True(Pages.Insert_(BookID, Serial))
         Next
-        Assert.Equal("ملی", Value(Book.Select_All(All, -1, ""), "BankAccount_ID_N"))
+        Assert.Equal("ملی", Value(Book.Select_All(Enums.IsActive.All, -1, ""), "BankAccount_ID_N"))
         Dim PageRows = Pages.Select_All(BookID, "")
         Assert.True(Pages.Update_(CLng(PageRows.Rows(0)("RowID")), True))
         DatabaseHelper.ExecuteCommand(Nothing, Nothing, "INSERT INTO ChequePayH (ChequeBookPage_ID, Person_ID, ChequePrice) VALUES (@P, NULL, 100)", "@P", PageRows.Rows(1)("RowID"))

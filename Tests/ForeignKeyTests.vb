@@ -67,7 +67,7 @@ Public Class ForeignKeyTests
     Public Sub UsedGoodIsKeptWithItsUnitsUntilItsInvoiceGoes()
         Dim G As New SR_DatabaseLayer.Salesroom.Good, Units As New SR_DatabaseLayer.Salesroom.GoodMeasureUnit
         Assert.True(G.Insert_(-1, 1, 1, 1, "10", "Good one"))
-        Dim GoodID = G.Get_RowID(2, 1, "10")
+        Dim GoodID = G.Get_RowID(Enums.IsActive.All, 1, "10")
         Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
         Assert.True(Units.Insert_(GoodID, 2, 12, 0, 0, "", Guid.NewGuid()))
         Dim DocID = CLng(SR_DatabaseLayer.DatabaseHelper.ExecuteScalar(Nothing, Nothing, "INSERT INTO WhDocH (Fix_WhDocType1_ID, Fix_WhDocType2_ID, Warehouse_ID, DocNo) VALUES (1, 1, 1, 1); SELECT SCOPE_IDENTITY()"))
@@ -78,10 +78,10 @@ Public Class ForeignKeyTests
             Assert.False(New SR_DatabaseLayer.Salesroom.Good(Tr, Cn).Delete_(GoodID))
             Tr.Rollback()
         End Using
-        Assert.Equal(1, Units.Select_All(GoodID, 2, "").Rows.Count)
+        Assert.Equal(1, Units.Select_All(GoodID, Enums.IsActive.All, "").Rows.Count)
         Assert.True(New SR_DatabaseLayer.Salesroom.WhDocH().Delete_(DocID))
         Assert.True(G.Delete_(GoodID))
-        Assert.Equal(0, Units.Select_All(GoodID, 2, "").Rows.Count)
+        Assert.Equal(0, Units.Select_All(GoodID, Enums.IsActive.All, "").Rows.Count)
     End Sub
 
 End Class

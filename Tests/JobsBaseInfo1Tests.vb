@@ -194,7 +194,7 @@ Public Class JobsBaseInfo1Tests
     <Fact>
     Public Sub GoodSavedWithItsCodesAndASecondMeasureUnit()
         Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
-        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(0, "AND RowName = 'Box'").Rows(0)("RowID"))
+        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(Enums.IsActive.Active, "AND RowName = 'Box'").Rows(0)("RowID"))
         Using S As New ValroBex.FrmSelectGood
             S.Show()
             Drive(Of ValroBex.FrmNewGood)(S, "Add", Sub(F)
@@ -247,7 +247,7 @@ Public Class JobsBaseInfo1Tests
     Public Sub GoodCategoryTreeNestsAndOpensTheChildrenList()
         Dim C As New SR_DatabaseLayer.Salesroom.GoodCategory
         Assert.True(C.Insert_(-1, "1", "Food", ""))
-        Dim Food As Long = CLng(C.Select_All_(2, -1, "").Rows(0)("RowID"))
+        Dim Food As Long = CLng(C.Select_All_(Enums.IsActive.All, -1, "").Rows(0)("RowID"))
         Assert.True(C.Insert_(Food, "1", "Rice", ""))
         Using T As New ValroBex.FrmTreeGoodCategory
             T.Show()
@@ -268,7 +268,7 @@ Public Class JobsBaseInfo1Tests
     Public Sub GoodCategoryMadeFromTheChildrenListIsAChild()
         Dim C As New SR_DatabaseLayer.Salesroom.GoodCategory
         Assert.True(C.Insert_(-1, "1", "Food", ""))
-        Dim Food As Long = CLng(C.Select_All_(2, -1, "").Rows(0)("RowID"))
+        Dim Food As Long = CLng(C.Select_All_(Enums.IsActive.All, -1, "").Rows(0)("RowID"))
         Using S As New ValroBex.FrmSelectGoodCategory With {.GoodCategory_ID_ = Food}
             S.Show()
             Drive(Of ValroBex.FrmNewGoodCategory)(S, "Add", Sub(F)
@@ -290,7 +290,7 @@ Public Class JobsBaseInfo1Tests
         Dim G As New SR_DatabaseLayer.Salesroom.Good
         Assert.True(G.Insert_(Main_MeasureUnit_ID:=1, Default_MeasureUnit_ID:=1, RowCode:="1", RowName:="Bread"))
         Assert.True(G.Insert_(Main_MeasureUnit_ID:=1, Default_MeasureUnit_ID:=1, RowCode:="2", RowName:="Flour"))
-        Dim Id = Function(Name As String) CLng(G.Select_All(2, "AND RowName = '" & Name & "'").Rows(0)("RowID"))
+        Dim Id = Function(Name As String) CLng(G.Select_All(Enums.IsActive.All, "AND RowName = '" & Name & "'").Rows(0)("RowID"))
         Using P As New ValroBex.FrmSelectGood_Products
             P.Show()
             Assert.Equal(0, Grid(P).RowCount)
@@ -320,7 +320,7 @@ Public Class JobsBaseInfo1Tests
     <Fact>
     Public Sub GoodPricesAndSecondUnitsAreChecked()
         Dim G As New SR_DatabaseLayer.Salesroom.Good
-        Dim Goods = Function() G.Select_All(2, "").Rows.Count
+        Dim Goods = Function() G.Select_All(Enums.IsActive.All, "").Rows.Count
         Using F As New ValroBex.FrmNewGood
             F.Show()
             SetText(F, "txtRowCode", "1001")
@@ -335,11 +335,11 @@ Public Class JobsBaseInfo1Tests
             Assert.Equal(1, Goods())
         End Using
         Assert.True(New SR_DatabaseLayer.Salesroom.MeasureUnit().Insert_("Box", ""))
-        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(0, "AND RowName = 'Box'").Rows(0)("RowID"))
-        Dim Units = Function() New SR_DatabaseLayer.Salesroom.GoodMeasureUnit().Select_All(2, "").Rows.Count
+        Dim Box As Long = CLng(New SR_DatabaseLayer.Salesroom.MeasureUnit().Select_All(Enums.IsActive.Active, "AND RowName = 'Box'").Rows(0)("RowID"))
+        Dim Units = Function() New SR_DatabaseLayer.Salesroom.GoodMeasureUnit().Select_All(Enums.IsActive.All, "").Rows.Count
         Dim Try_ = Function(Unit As Long, Ratio As String) As List(Of String)
                        Using F As New ValroBex.FrmNewGoodMeasureUnit
-                           F.Good_ID = CLng(G.Select_All(2, "").Rows(0)("RowID"))
+                           F.Good_ID = CLng(G.Select_All(Enums.IsActive.All, "").Rows(0)("RowID"))
                            F.Show()
                            Ui.Member(F, "ucfMeasureUnit_ID").ID = Unit
                            SetText(F, "txtTransformRatio", Ratio)
