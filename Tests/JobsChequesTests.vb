@@ -60,16 +60,10 @@ Public Class JobsChequesTests
     ''' <summary>Ui.Press, giving back the text of each message shown (the message box form keeps it in a field).</summary>
     Private Shared Function Said(ByVal F As Form, ByVal Method As String, Optional ByVal Answer As String = "") As List(Of String)
         Dim Texts As New List(Of String)
-        Using T As New Timer With {.Interval = 10}
-            AddHandler T.Tick, Sub()
-                                   For Each M In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal)
-                                       Dim Fi = M.GetType().GetField("msgbox_text", Ui.Flags)
-                                       If Fi IsNot Nothing AndAlso Not Texts.Contains(CStr(Fi.GetValue(M))) Then Texts.Add(CStr(Fi.GetValue(M)))
-                                   Next
-                               End Sub
-            T.Start()
-            Ui.Press(F, Method, Answer)
-        End Using
+        Ui.Press(F, Method, Answer, Sub(M)
+                                        Dim Fi = M.GetType().GetField("msgbox_text", Ui.Flags)
+                                        If Fi IsNot Nothing AndAlso Not Texts.Contains(CStr(Fi.GetValue(M))) Then Texts.Add(CStr(Fi.GetValue(M)))
+                                    End Sub)
         Return Texts
     End Function
 

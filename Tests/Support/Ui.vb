@@ -39,13 +39,14 @@ Public Module Ui
     ''' that opens meanwhile (a message box) is answered with the button whose text is Answer (its
     ''' first button when Answer is empty) and its caption and text are given back.
     ''' </summary>
-    Public Function Press(ByVal F As Object, ByVal Method As String, Optional ByVal Answer As String = "") As List(Of String)
+    Public Function Press(ByVal F As Object, ByVal Method As String, Optional ByVal Answer As String = "", Optional ByVal Seen As Action(Of Form) = Nothing) As List(Of String)
         Dim Shown As New List(Of String)
         Dim Before = Application.OpenForms.Cast(Of Form)().ToList()
         Using T As New Timer With {.Interval = 50}
             AddHandler T.Tick, Sub()
                                    For Each M As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not Before.Contains(x) AndAlso x.Modal).ToList()
                                        Shown.Add(M.Text & ": " & String.Join(" ", M.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                       If Seen IsNot Nothing Then Seen(M)
                                        Dim B = M.Controls.OfType(Of Button)().FirstOrDefault(Function(x) Answer <> "" AndAlso x.Text.Contains(Answer))
                                        If B IsNot Nothing Then B.PerformClick() Else M.Close()
                                    Next
