@@ -165,13 +165,13 @@ Public Class FrmFix_ReportDesiner
                 Dim MS As New System.IO.MemoryStream(CType(DBDR("ReportFile"), Byte()))
                 Dim Report1 As New FastReport.Report
 
+                Report1.Load(MS)
+
                 With Report1
-                    ' Data is registered on the new report before the stored layout is loaded into
-                    ' it, so both branches register the data in the same way.
+                    ' Data is registered after the stored layout is loaded, because loading a layout
+                    ' replaces the report's contents.
                     Report1 = ValroBex.General.Fix_Reports.Report_RegisterData(Report1, CType(RowID_, ValroBex.General.Fix_Reports.FixedReports))
                 End With
-
-                Report1.Load(MS)
 
                 Me.DesignerControl1.Report = Report1
             End If
