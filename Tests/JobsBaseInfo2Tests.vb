@@ -260,7 +260,8 @@ Public Class JobsBaseInfo2Tests
     End Sub
     ''' <summary>
     ''' Fixed reports: each report of the list opens in the designer with the data its layout
-    ''' expects registered and no error; a layout saved there is read back the next time.
+    ''' expects registered and no error; a layout saved there is read back the next time, with the
+    ''' data still registered.
     ''' </summary>
     <Fact>
     Public Sub FixedReportsOpenInTheDesignerAndKeepTheirLayout()
@@ -280,7 +281,11 @@ Public Class JobsBaseInfo2Tests
             Next
             Grid(S).MoveTo(4)
             Dialog(Of ValroBex.FrmFix_ReportDesiner)(S, "UcGridToolBar1_Edit_Click",
-                Sub(D) Assert.Equal("layout 4", CType(Ui.Member(D, "DesignerControl1"), FastReport.Design.StandardDesigner.DesignerControl).Report.Layout))
+                Sub(D)
+                    Dim R = CType(Ui.Member(D, "DesignerControl1"), FastReport.Design.StandardDesigner.DesignerControl).Report
+                    Assert.Equal("layout 4", R.Layout)
+                    Assert.Contains(R.DataSourceNames, Function(N) R.GetDataSource(N) IsNot Nothing)
+                End Sub)
         End Using
     End Sub
 

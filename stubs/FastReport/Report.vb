@@ -58,14 +58,15 @@ Namespace FastReport
         End Sub
 
         ''' <summary>
-        ''' Replaces the definition (no stream or an empty one, as for a layout never designed, is an
-        ''' empty definition). Data already registered stays; the definition's other source names are
-        ''' added without data.
+        ''' Replaces the report's contents, as the engine does: the data registered before is dropped,
+        ''' and the definition (no stream or an empty one, as for a layout never designed, is an empty
+        ''' definition) and its source names, without data, take its place. Register data after Load.
         ''' </summary>
         Public Sub Load(ByVal Stream As IO.Stream)
             Dim Text As String = If(Stream Is Nothing, "", New IO.StreamReader(Stream).ReadToEnd)
             Dim X = If(Text.Trim = "", <Report/>, XElement.Parse(Text, LoadOptions.PreserveWhitespace))
             Layout = If(X.<Layout>.Value, "")
+            Sources_.Clear()
             For Each D In X.<DataSource>
                 If Not Sources_.Contains(D.@Name) Then Sources_.Add(D.@Name, Nothing)
             Next
