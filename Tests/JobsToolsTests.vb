@@ -276,18 +276,18 @@ Public Class JobsToolsTests
 
     ''' <summary>
     ''' FrmBackUp: no folder chosen is refused; the backup, on a thread of its own, writes the
-    ''' program's database (FendebexPOSDB, by its name) to a file in the chosen folder and its success
-    ''' message shows on the window's thread.
+    ''' program's database (the one its connection is on, here not named FendebexPOSDB) to a file in
+    ''' the chosen folder and its success message shows on the window's thread.
     ''' </summary>
     <Fact>
     Public Sub BackupRefusesNoFolderAndWritesTheBackupFile()
         Dim Folder = Path.Combine(Path.GetTempPath(), "jtools-backup-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
-        Dim Mdf = Path.Combine(Folder, "FendebexPOSDB.mdf")
+        Dim Mdf = Path.Combine(Folder, "BackUpTestDB.mdf")
         SqlServer.SqlSession.MakeDatabase(TestServer.SchemaFile(), Mdf)
         Ui.UseDatabase(TestServer.MasterConnectionString)
-        DatabaseHelper.ExecuteCommand(Nothing, Nothing, "EXEC sp_attach_db @Name, @File", "@Name", "FendebexPOSDB", "@File", Mdf)
-        Ui.UseDatabase(TestServer.ConnectionStringFor("FendebexPOSDB"))
+        DatabaseHelper.ExecuteCommand(Nothing, Nothing, "EXEC sp_attach_db @Name, @File", "@Name", "BackUpTestDB", "@File", Mdf)
+        Ui.UseDatabase(TestServer.ConnectionStringFor("BackUpTestDB"))
         Try
             Using F As New ValroBex.FrmBackUp
                 F.Show()
@@ -305,7 +305,7 @@ Public Class JobsToolsTests
             End Using
         Finally
             Ui.UseDatabase(TestServer.MasterConnectionString)
-            DatabaseHelper.ExecuteCommand(Nothing, Nothing, "EXEC sp_detach_db @Name", "@Name", "FendebexPOSDB")
+            DatabaseHelper.ExecuteCommand(Nothing, Nothing, "EXEC sp_detach_db @Name", "@Name", "BackUpTestDB")
             Directory.Delete(Folder, True)
         End Try
     End Sub

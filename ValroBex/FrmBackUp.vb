@@ -133,7 +133,8 @@ Public Class FrmBackUp
             ' Timeout is in seconds, so a large database has time to finish.
             Cmd.CommandTimeout = 2000
             Cmd.CommandType = CommandType.Text
-            Cmd.CommandText = "BACKUP DATABASE FendebexPOSDB TO disk = @BackUpPath"
+            Cmd.CommandText = "BACKUP DATABASE @DbName TO disk = @BackUpPath"
+            Cmd.Parameters.AddWithValue("@DbName", Cnn.Database)
             Cmd.Parameters.AddWithValue("@BackUpPath", Me.strBackUpPath)
             Cmd.ExecuteNonQuery()
             Cmd = Nothing

@@ -221,7 +221,9 @@ Public Class SqlSession
             Case "BACKUP", "RESTORE"
                 Dim diskAt = toks.FindIndex(Function(t) t.Upper = "DISK")
                 Dim target = CStr(Scalar(TSql.Translate(toks.GetRange(diskAt + 2, 1), "SELECT")))
-                BackupRestore(first = "BACKUP", toks(2).Name, LocalPath(target))
+                ' the database as a name or as a variable holding it
+                Dim db = If(toks(2).Kind = "V"c, CStr(Scalar(TSql.Translate(toks.GetRange(2, 1), "SELECT"))), toks(2).Name)
+                BackupRestore(first = "BACKUP", db, LocalPath(target))
                 Return
         End Select
         If first = "SELECT" AndAlso toks.Count > 2 AndAlso toks(1).Kind = "V"c AndAlso toks(2).Text = "=" Then
