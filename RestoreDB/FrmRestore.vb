@@ -38,15 +38,16 @@ Public Class FrmRestore
     End Sub
 
     ''' <summary>
-    ''' Replaces FendebexPOSDB with the backup file named in txtPath. It runs on the server's master
-    ''' database (the program's connection string with its catalog changed), since a database in use
-    ''' cannot be replaced. A failure is shown and gives False.
+    ''' Replaces the database named by the program's connection string with the backup file named in
+    ''' txtPath. It runs on the server's master database (the same connection string with its catalog
+    ''' changed), since a database in use cannot be replaced. A failure is shown and gives False.
     ''' </summary>
     Private Function RestoreDataBase() As Boolean
         Try
             Dim Cn As New SqlConnectionStringBuilder(PublicVariables.CnString) With {.InitialCatalog = "master"}
-            Using Cnn As New SqlConnection(Cn.ConnectionString), Cmd As New SqlCommand("RESTORE DATABASE FendebexPOSDB FROM DISK = @BackUpPath WITH REPLACE", Cnn)
+            Using Cnn As New SqlConnection(Cn.ConnectionString), Cmd As New SqlCommand("RESTORE DATABASE @DbName FROM DISK = @BackUpPath WITH REPLACE", Cnn)
                 Cmd.CommandTimeout = 2000
+                Cmd.Parameters.AddWithValue("@DbName", New SqlConnectionStringBuilder(PublicVariables.CnString).InitialCatalog)
                 Cmd.Parameters.AddWithValue("@BackUpPath", txtPath.Text)
                 Cnn.Open()
                 Cmd.ExecuteNonQuery()
