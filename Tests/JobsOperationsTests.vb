@@ -227,6 +227,38 @@ Public Class JobsOperationsTests
         Assert.Equal(8D, Stock(1, 1))
     End Sub
 
+    ''' <summary>
+    ''' A manufacture document whose save throws (here its warehouse's number is beyond what the
+    ''' save keeps), new or edited, is not taken as saved: the form stays open and nothing changes.
+    ''' </summary>
+    <Fact>
+    Public Sub ManufactureThatFailsStaysOpenAndSavesNothing()
+        Sql("INSERT INTO Good (Main_MeasureUnit_ID, Default_MeasureUnit_ID, Fix_GoodType_ID, RowCode, RowName) VALUES (1, 1, 1, '300', @N)", "@N", "Product")
+        Sql("INSERT INTO GoodMeasureUnit (Good_ID, MeasureUnit_ID, TransformRatio) VALUES (2, 1, 1)")
+        Sql("INSERT INTO ProductionFormula (Product_Good_ID, Primary_Good_ID, ConsumeValue) VALUES (2, 1, 2)")
+        Sql("INSERT INTO GoodWarehouse (Good_ID, Warehouse_ID, Stock) VALUES (1, 1, 10)")
+        Sql("INSERT INTO Warehouse (RowID, RowName) VALUES (40000, @N)", "@N", "Far")
+        Dim F = Open(New ValroBex.FrmNewManufactureDoc)
+        CObj(Ui.Member(F, "cboWarehouse_ID")).SelectedValue = 40000L
+        Scan(F, "300")
+        Ui.Press(F, "btnSaveAndClose_Click", "Yes")
+        Assert.False(F.IsDisposed)
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM ManufactureDocH")))
+        F.Close()
+
+        Dim N = Open(New ValroBex.FrmNewManufactureDoc)
+        CObj(Ui.Member(N, "cboWarehouse_ID")).SelectedValue = 1L
+        Scan(N, "300")
+        Assert.Empty(Ui.Press(N, "btnSaveAndClose_Click", "Yes"))
+        Dim E = Open(New ValroBex.FrmNewManufactureDoc With {.FormMode_ = Enums.FrmNewEditModes.Edit, .RowID_ = CLng(Sql("SELECT RowID FROM ManufactureDocH"))})
+        CObj(Ui.Member(E, "cboWarehouse_ID")).SelectedValue = 40000L
+        Ui.Press(E, "btnSaveAndClose_Click", "Yes")
+        Assert.False(E.IsDisposed)
+        Assert.Equal(1L, CLng(Sql("SELECT Warehouse_ID FROM ManufactureDocH")))
+        Assert.Equal(1D, Stock(2, 1))
+        E.Close()
+    End Sub
+
     ''' <summary>The wastage list as its menu opens it lists the wastage documents and no other kind.</summary>
     <Fact>
     Public Sub WastageListShowsOnlyWastage()
