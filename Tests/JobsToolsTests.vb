@@ -445,6 +445,30 @@ Public Class JobsToolsTests
         Assert.Equal(Persons, CLng(Scalar("SELECT COUNT(*) FROM Person")))
     End Sub
 
+    ''' <summary>
+    ''' A legacy receipt (Store_Simple_Docs type 10: the cash debited, the person credited) comes over
+    ''' as a cash receipt (Fix_SimpleDocType 1), a legacy payment (type 11: the person debited, the
+    ''' cash credited) as a withdrawal from the coffer (3).
+    ''' </summary>
+    <Fact>
+    Public Sub TransferKeepsReceiptsAndPaymentsApart()
+        Dim Source = TestServer.NewDatabase()
+        Using Cn As New SqlClient.SqlConnection(Source), Cmd As New SqlClient.SqlCommand(
+            "CREATE TABLE Acc3 (AccID NVARCHAR(20), AccName NVARCHAR(50), Acc3TypeID INT, Num1 INT, Mon1 MONEY, Des NVARCHAR(50), INFO1 NVARCHAR(50), INFO2 NVARCHAR(50), INFO3 NVARCHAR(50), INFO4 NVARCHAR(50), INFO5 NVARCHAR(50), INFO6 NVARCHAR(50), INFO7 NVARCHAR(50), INFO8 NVARCHAR(50), INFO9 NVARCHAR(50));" &
+            "CREATE TABLE Store_Simple_Docs (SimpleDocTypeID INT, FDate NVARCHAR(10), Tot MONEY, AccID_Bed NVARCHAR(20), AccID_Bes NVARCHAR(20), Des NVARCHAR(50));" &
+            "INSERT INTO Acc3 (AccID, AccName, Acc3TypeID, Num1, Mon1) VALUES (N'5001', N'شخص قدیمی', 1, 2, 0);" &
+            "INSERT INTO Store_Simple_Docs VALUES (10, N'1390/01/01', 1000, NULL, N'5001', N''), (11, N'1390/01/02', 2000, N'5001', NULL, N'');", Cn)
+            Cn.Open() : Cmd.ExecuteNonQuery()
+        End Using
+        Using F As New ValroBex.FrmTransferFromMelvetiaVer_1_0_3_9
+            Ui.Press(F, "ThisForm_Load")
+            SetText(F, "txtConnStringSource", Source)
+            Ui.Press(F, "btnDo1_Click")
+        End Using
+        Dim Kinds = DatabaseHelper.GetDataTable(Nothing, Nothing, "SELECT Fix_SimpleDocType_ID FROM SimpleDoc ORDER BY DocPrice").Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0)))
+        Assert.Equal({1, 3}, Kinds)
+    End Sub
+
     ''' <summary>FrmImageViaWebCam: the stand-in camera shows a frame and saving hands it to the caller.</summary>
     <Fact>
     Public Sub WebCamSavesItsFrame()

@@ -533,7 +533,7 @@ Public Class FrmTransferFromMelvetiaVer_1_0_3_9
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  BedCodeArc, PersonBesCode, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
@@ -576,7 +576,7 @@ Public Class FrmTransferFromMelvetiaVer_1_0_3_9
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  PersonBedCode, BesCodeArc, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
@@ -1008,9 +1008,9 @@ Line1:
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    ' SimpleDocTypeID 10 is stored as CurrencyPayment. The document number is
+                    ' SimpleDocTypeID 10 is stored as ReceiveFromPerson. The document number is
                     ' requested per row inside this transaction. Tot falls back to 0 when missing.
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  BedCodeArc, PersonBesCode, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
@@ -1046,7 +1046,7 @@ Line1:
 
             ' SimpleDocTypeID 11 mirrors the loop above. The debit side is the person from
             ' AccID_Bed, the credit side is fixed at 1, and the document is stored as
-            ' ReceiveFromPerson.
+            ' CurrencyPayment.
             For i As Integer = 0 To ACC3_Persons.Rows.Count - 1
 
                 Dim PersonBedCode As Long = -1
@@ -1058,7 +1058,7 @@ Line1:
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  PersonBedCode, BesCodeArc, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
