@@ -430,7 +430,7 @@ Public Class JobsToolsTests
     ''' <summary>
     ''' FrmTransferFromMelvetiaVer_1_0_3_9: it reads the older version's tables (Acc3, Acc2, KALA,
     ''' Invoices, InvoiceDet, Store_Simple_Docs) from the database its box names; a source that cannot
-    ''' be read gives empty tables, so every step reports its success and brings nothing over.
+    ''' be read fails every step, each showing the server's error, and brings nothing over.
     ''' </summary>
     <Fact>
     Public Sub TransferFromADatabaseWithoutTheOldTablesBringsNothing()
@@ -438,9 +438,13 @@ Public Class JobsToolsTests
         Using F As New ValroBex.FrmTransferFromMelvetiaVer_1_0_3_9
             Ui.Press(F, "ThisForm_Load")
             SetText(F, "txtConnStringSource", TestServer.NewDatabase())
-            Ui.Press(F, "btnDo1_Click")
+            Dim Boxes As New List(Of Form), Texts As New List(Of String)
+            Ui.Press(F, "btnDo1_Click", , Sub(M)
+                                              If Not Boxes.Contains(M) Then Boxes.Add(M) : Texts.Add(CStr(M.GetType().GetField("msgbox_text", Ui.Flags).GetValue(M)))
+                                          End Sub)
             Dim Lines = CType(Ui.Member(F, "txtInfo"), Control).Text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-            Assert.Equal(5, Lines.Count(Function(l) l.EndsWith("با موفقیت انجام شد")))
+            Assert.Equal(5, Lines.Count(Function(l) l.EndsWith("شکست خورد")))
+            Assert.Equal({"Acc3", "Acc3", "Acc2", "Store_Simple_Docs", "Invoices"}, Texts.Select(Function(t) t.Split("'"c)(1)))
         End Using
         Assert.Equal(Persons, CLng(Scalar("SELECT COUNT(*) FROM Person")))
     End Sub

@@ -691,8 +691,9 @@ Line2:
 
             Dim Person As New SR_DatabaseLayer.Salesroom.Person(Tran, Cn)
 
-            ' If the source read fails, an empty table comes back. The loop then runs zero times,
-            ' and the step commits nothing and reports success.
+            ' If the source read fails, Get_Acc3_Persons keeps the error text and rethrows, so the
+            ' step ends in the Catch below with nothing committed, shows the error and reports
+            ' failure.
             Dim ACC3_Persons As DataTable = Get_Acc3_Persons()
             With ProgressBarX1
                 .Visible = True
@@ -1525,8 +1526,8 @@ Line2:
 
     ''' <summary>
     ''' This reads every legacy invoice header in RowID order, from the source connection string. On
-    ''' any error it returns an empty table, and Transfer_5 then imports nothing and reports
-    ''' success.
+    ''' any error it keeps the error text in LastErrorDesc_ and rethrows, so Transfer_5 shows it
+    ''' and reports failure.
     ''' </summary>
     Private Function Get_Invoices() As DataTable
 
@@ -1559,9 +1560,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1679,8 +1682,9 @@ Line2:
     End Function
 
     ''' <summary>
-    ''' This returns an invoice's detail rows in RowID order. It returns an empty table on error, in
-    ''' which case the header is still imported with no lines.
+    ''' This returns an invoice's detail rows in RowID order. On error it keeps the error text in
+    ''' LastErrorDesc_ and rethrows, so Transfer_5 leaves this invoice uncommitted, shows the error
+    ''' and reports failure.
     ''' </summary>
     Private Function Get_InvoiceDet(ByVal InvoiceId_ As Long) As DataTable
 
@@ -1713,9 +1717,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1819,9 +1825,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1873,9 +1881,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1925,9 +1935,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1977,9 +1989,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
