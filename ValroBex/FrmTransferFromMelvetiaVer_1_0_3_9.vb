@@ -533,7 +533,7 @@ Public Class FrmTransferFromMelvetiaVer_1_0_3_9
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  BedCodeArc, PersonBesCode, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
@@ -576,7 +576,7 @@ Public Class FrmTransferFromMelvetiaVer_1_0_3_9
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  PersonBedCode, BesCodeArc, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
@@ -691,8 +691,9 @@ Line2:
 
             Dim Person As New SR_DatabaseLayer.Salesroom.Person(Tran, Cn)
 
-            ' If the source read fails, an empty table comes back. The loop then runs zero times,
-            ' and the step commits nothing and reports success.
+            ' If the source read fails, Get_Acc3_Persons keeps the error text and rethrows, so the
+            ' step ends in the Catch below with nothing committed, shows the error and reports
+            ' failure.
             Dim ACC3_Persons As DataTable = Get_Acc3_Persons()
             With ProgressBarX1
                 .Visible = True
@@ -1008,9 +1009,9 @@ Line1:
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    ' SimpleDocTypeID 10 is stored as CurrencyPayment. The document number is
+                    ' SimpleDocTypeID 10 is stored as ReceiveFromPerson. The document number is
                     ' requested per row inside this transaction. Tot falls back to 0 when missing.
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  BedCodeArc, PersonBesCode, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
@@ -1046,7 +1047,7 @@ Line1:
 
             ' SimpleDocTypeID 11 mirrors the loop above. The debit side is the person from
             ' AccID_Bed, the credit side is fixed at 1, and the document is stored as
-            ' ReceiveFromPerson.
+            ' CurrencyPayment.
             For i As Integer = 0 To ACC3_Persons.Rows.Count - 1
 
                 Dim PersonBedCode As Long = -1
@@ -1058,7 +1059,7 @@ Line1:
                 Dim uuid As Guid = Functions.Get_UniqueIdentifier
 
                 With SimpleDoc
-                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.ReceiveFromPerson), _
+                    If .Insert_(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment, .Get_New_DocNo(SR_Common.Enums.Fix_SimpleDocType.CurrencyPayment), _
                  AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("FDate"), ""), _
                  AmirLibrary.AmirValidation.Validating.GetNumericValue(ACC3_Persons.Rows(i)("Tot"), 0), _
                  PersonBedCode, BesCodeArc, , AmirLibrary.AmirValidation.Validating.GetStringValue(ACC3_Persons.Rows(i)("Des"), ""), uuid) = False Then
@@ -1525,8 +1526,8 @@ Line2:
 
     ''' <summary>
     ''' This reads every legacy invoice header in RowID order, from the source connection string. On
-    ''' any error it returns an empty table, and Transfer_5 then imports nothing and reports
-    ''' success.
+    ''' any error it keeps the error text in LastErrorDesc_ and rethrows, so Transfer_5 shows it
+    ''' and reports failure.
     ''' </summary>
     Private Function Get_Invoices() As DataTable
 
@@ -1559,9 +1560,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1679,8 +1682,9 @@ Line2:
     End Function
 
     ''' <summary>
-    ''' This returns an invoice's detail rows in RowID order. It returns an empty table on error, in
-    ''' which case the header is still imported with no lines.
+    ''' This returns an invoice's detail rows in RowID order. On error it keeps the error text in
+    ''' LastErrorDesc_ and rethrows, so Transfer_5 leaves this invoice uncommitted, shows the error
+    ''' and reports failure.
     ''' </summary>
     Private Function Get_InvoiceDet(ByVal InvoiceId_ As Long) As DataTable
 
@@ -1713,9 +1717,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1819,9 +1825,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1873,9 +1881,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1925,9 +1935,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
@@ -1977,9 +1989,11 @@ Line2:
             da.Fill(dt)
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
         Catch ex As Exception
-
+            PublicVariables.LastErrorDesc_ = ex.Message
+            Throw
 
         Finally
             cmd.Dispose()
